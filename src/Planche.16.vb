@@ -1,0 +1,191 @@
+Option Strict Off
+Option Explicit On
+Imports System.Math
+Imports Microsoft.VisualBasic
+
+Partial Public Class Planche
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+#End Region
+
+    '=========================================================================
+    Private Function AjouteContour(ByVal Elément As Object, ByRef ContourZone As Collection, ByVal DS1 As Dessin) As Coordonnées
+
+        ' When points already exist, the element is walked from the end nearer the last point, so
+        ' pieces join whichever way each was drawn.
+        If ContourZone.Count > 0 Then
+            Dim Point1 As Point3D = ContourZone(ContourZone.Count)
+            Dim P As Coordonnées = Point1.Coor
+            Select Case Elément.GetType.ToString
+                Case "Vallevo.ModuleGéométrie+Droite"
+                    Dim D As Droite = Monter(Elément, DS1.Matrice)
+                    ' Only the far end of a line is added, because the near end is taken to
+                    ' coincide with the last point already in the outline.
+                    If DistPP(P, D.Origine.Coor) < DistPP(P, D.Extrémité.Coor) Then
+                        ContourZone.Add(New Point3D(D.Extrémité.Coor))
+                        AjouteContour = (Replace(D.Extrémité.Coor, DS1.Matrice))
+                    Else
+                        ContourZone.Add(New Point3D(D.Origine.Coor))
+                        AjouteContour = (Replace(D.Origine.Coor, DS1.Matrice))
+
+                    End If
+                Case "Vallevo.ModuleGéométrie+Cercle"
+                    Dim C As Cercle = Monter(Elément, DS1.Matrice)
+                    If DistPP(P, C.PointAlpha(C.Alpha0)) < DistPP(P, C.PointAlpha(C.Alpha1)) Then
+                        ' Unlike a line, an arc, curve or spline adds all its points, including
+                        ' the one at the joining end.
+                        For i = 1 To C.Points.Count
+                            ContourZone.Add(New Point3D(C.Points(i))) 'point3D
+                        Next i
+                        AjouteContour = (Replace(C.Points(C.Points.Count), DS1.Matrice))
+                    Else
+                        ' Reversed order, so the outline continues from the end nearest the
+                        ' previous piece.
+                        For i = C.Points.Count To 1 Step -1
+                            ContourZone.Add(New Point3D(C.Points(i))) 'point3D
+                        Next i
+                        AjouteContour = (Replace(C.Points(1), DS1.Matrice))
+                    End If
+                Case "Vallevo.ModuleGéométrie+Bézier"
+                    Dim B As Bézier = Monter(Elément, DS1.Matrice)
+                    If DistPP(P, B.Lieu(1)) < DistPP(P, B.Lieu(B.Lieu.Count)) Then
+                        For i = 1 To B.Lieu.Count
+                            ContourZone.Add(New Point3D(B.Lieu(i))) 'point3D
+                        Next i
+                        AjouteContour = (Replace(B.Lieu(B.Lieu.Count), DS1.Matrice))
+                    Else
+                        For i = B.Lieu.Count To 1 Step -1
+                            ContourZone.Add(New Point3D(B.Lieu(i))) 'point3D
+                        Next i
+                        AjouteContour = (Replace(B.Lieu(1), DS1.Matrice))
+                    End If
+                Case "Vallevo.ModuleGéométrie+CourbeLT"
+                    Dim CB As CourbeLT = Monter(Elément, DS1.Matrice)
+                    If DistPP(P, CB.Points(1)) < DistPP(P, CB.Points(CB.Points.Count)) Then
+                        For i = 1 To CB.Points.Count
+                            ContourZone.Add(New Point3D(CB.Points(i))) 'point3D
+                        Next i
+                        AjouteContour = (Replace(CB.Points(CB.Points.Count), DS1.Matrice))
+                    Else
+                        For i = CB.Points.Count To 1 Step -1
+                            ContourZone.Add(New Point3D(CB.Points(i))) 'point3D
+                        Next i
+                        AjouteContour = (Replace(CB.Points(1), DS1.Matrice))
+                    End If
+            End Select
+        Else
+            ' The first element keeps its stored direction, and both ends of a line are added.
+            Select Case Elément.GetType.ToString
+                Case "Vallevo.ModuleGéométrie+Droite"
+                    Dim D As Droite = Monter(Elément, Dessin1.Matrice)
+                    ContourZone.Add(New Point3D(D.Origine.Coor))
+                    ContourZone.Add(New Point3D(D.Extrémité.Coor))
+                    AjouteContour = (Replace(D.Extrémité.Coor, DS1.Matrice))
+                Case "Vallevo.ModuleGéométrie+Cercle"
+                    Dim C As Cercle = Monter(Elément, DS1.Matrice)
+                    For i = 1 To C.Points.Count
+                        ContourZone.Add(New Point3D(C.Points(i))) 'Point3D
+                    Next i
+                    AjouteContour = (Replace(C.Points(C.Points.Count), DS1.Matrice))
+                Case "Vallevo.ModuleGéométrie+Bézier"
+                    Dim B As Bézier = Monter(Elément, DS1.Matrice)
+                    For i = 1 To B.Lieu.Count
+                        ContourZone.Add(New Point3D(B.Lieu(i))) 'Point3D
+                    Next i
+                    AjouteContour = (Replace(B.Lieu(B.Lieu.Count), DS1.Matrice))
+                Case "Vallevo.ModuleGéométrie+CourbeLT"
+                    Dim CB As CourbeLT = Monter(Elément, DS1.Matrice)
+                    For i = 1 To CB.Points.Count
+                        ContourZone.Add(New Point3D(CB.Points(i))) 'Point3D
+                    Next i
+                    AjouteContour = (Replace(CB.Points(CB.Points.Count), DS1.Matrice))
+            End Select
+        End If
+    End Function
+
+    '=========================================================================
+    Private Function ContourZone(ByVal Contour As Collection, ByVal DS1 As Dessin) As Collection
+
+
+        ContourZone = New Collection
+        'Retourner le contour ordonné
+        Dim P1 As Coordonnées
+        Dim Dist As Double
+        Dim Caractéristique
+        Dim Imin As Integer
+        ' Contour must hold at least one element, otherwise reading Contour(1) fails.
+        P1 = AjouteContour(Contour(1), ContourZone, DS1)
+        ' Removed at once so the search below cannot pick the first element again.
+        Contour.Remove(1)
+        'Ordonner le contour
+        While Contour.Count > 0
+            ' A large starting value, so the first endpoint examined always replaces it.
+            Dist = 1000000000.0#
+            Imin = 0
+            ' Both ends of every remaining element are tested. A strict comparison keeps the
+            ' earlier element on a tie.
+            For i = 1 To Contour.Count
+                Caractéristique = Contour(i)
+                Select Case Caractéristique.GetType.ToString
+                    Case "Vallevo.ModuleGéométrie+Droite"
+                        Dim D As Droite = Caractéristique
+                        If DistPP(P1, D.Origine.Coor) < Dist Then
+                            Dist = DistPP(P1, D.Origine.Coor)
+                            Imin = i
+                        End If
+                        If DistPP(P1, D.Extrémité.Coor) < Dist Then
+                            Dist = DistPP(P1, D.Extrémité.Coor)
+                            Imin = i
+                        End If
+                    Case "Vallevo.ModuleGéométrie+Cercle"
+                        Dim C As Cercle = Caractéristique
+                        If DistPP(P1, C.PointAlpha(C.Alpha0)) < Dist Then
+                            Dist = DistPP(P1, C.PointAlpha(C.Alpha0))
+                            Imin = i
+                        End If
+                        If DistPP(P1, C.PointAlpha(C.Alpha1)) < Dist Then
+                            Dist = DistPP(P1, C.PointAlpha(C.Alpha1))
+                            Imin = i
+                        End If
+                    Case "Vallevo.ModuleGéométrie+Bézier"
+                        Dim B As Bézier = Caractéristique
+                        If DistPP(P1, B.Lieu(1)) < Dist Then
+                            Dist = DistPP(P1, B.Lieu(1))
+                            Imin = i
+                        End If
+                        If DistPP(P1, B.Lieu(B.Lieu.Count)) < Dist Then
+                            Dist = DistPP(P1, B.Lieu(B.Lieu.Count))
+                            Imin = i
+                        End If
+                    Case "Vallevo.ModuleGéométrie+CourbeLT"
+                        Dim CB As CourbeLT = Caractéristique
+                        If DistPP(P1, CB.Points(1)) < Dist Then
+                            Dist = DistPP(P1, CB.Points(1))
+                            Imin = i
+                        End If
+                        If DistPP(P1, CB.Points(CB.Points.Count)) < Dist Then
+                            Dist = DistPP(P1, CB.Points(CB.Points.Count))
+                            Imin = i
+                        End If
+                End Select
+            Next i
+            ' The gap must be strictly below 1.0 drawing unit. For example, 0.999 is accepted and
+            ' 1.0 is rejected.
+            If Dist < 1.0# And Imin > 0 And Imin <= Contour.Count Then
+                Caractéristique = Contour(Imin)
+                P1 = AjouteContour(Caractéristique, ContourZone, DS1)
+                ' Removed only after its points are added, so it is never matched twice.
+                Contour.Remove(Imin)
+            Else
+                ' On a gap, the points gathered so far are returned, and the unused elements stay
+                ' in Contour.
+                MsgBox("Les éléments sélectionnés ne définissent pas un contour fermé", MsgBoxStyle.Information, "ZONE")
+                Exit Function
+            End If
+        End While
+
+    End Function
+
+
+End Class

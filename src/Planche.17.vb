@@ -1,0 +1,496 @@
+Imports System.Math
+Imports System.Drawing.Drawing2D
+Imports System.ComponentModel
+Imports System.Text.RegularExpressions
+Imports System.Runtime.InteropServices
+
+Partial Public Class Planche
+    Inherits System.Windows.Forms.Form
+
+#Region " Procédures de menu "
+    
+    ''' <summary>
+    ''' Draws the hatches of the closed outline in Contour with the chosen angle and spacing and
+    ''' records them in a new figure of Géométrie. The dialog's choices are stored even when it is
+    ''' cancelled, and hatching then goes ahead with the previous settings.
+    ''' </summary>
+    Private Sub Hachurer()
+        Dim Gr2 As Graphics = Dessin1.PictureBox1.CreateGraphics
+        ' With no outline there is nothing to cut, so it leaves before the dialog opens.
+        If Contour.Count = 0 Then Exit Sub
+        Dim DroiteH As Droite
+        Dim Opt As New OptionsHachures
+        ' Checks the radio button that matches the stored angle. An angle outside these six values
+        ' leaves none checked, and the angle is kept unless one is picked.
+        If AngleHachures = -Math.PI / 3 Then Opt.RadioButton1.Checked = True
+        If AngleHachures = -Math.PI / 4 Then Opt.RadioButton2.Checked = True
+        If AngleHachures = -Math.PI / 6 Then Opt.RadioButton3.Checked = True
+        If AngleHachures = Math.PI / 6 Then Opt.RadioButton4.Checked = True
+        If AngleHachures = Math.PI / 4 Then Opt.RadioButton5.Checked = True
+        If AngleHachures = Math.PI / 3 Then Opt.RadioButton6.Checked = True
+        Opt.Ecartement.Value = CShort(EcartementHachures)
+        Opt.Alluminium.Checked = Allu
+        If Opt.ShowDialog() = DialogResult.OK Then
+            If Opt.RadioButton1.Checked = True Then AngleHachures = -Math.PI / 3
+            If Opt.RadioButton2.Checked = True Then AngleHachures = -Math.PI / 4
+            If Opt.RadioButton3.Checked = True Then AngleHachures = -Math.PI / 6
+            If Opt.RadioButton4.Checked = True Then AngleHachures = Math.PI / 6
+            If Opt.RadioButton5.Checked = True Then AngleHachures = Math.PI / 4
+            If Opt.RadioButton6.Checked = True Then AngleHachures = Math.PI / 3
+            EcartementHachures = CShort(Opt.Ecartement.Value)
+            Allu = Opt.Alluminium.Checked
+        End If
+        Opt.Dispose()
+        Me.Refresh()
+        Cursor.Current = Cursors.WaitCursor
+
+        Dim Pt As Coordonnées
+        ' A positive angle starts the sweep from the left edge of the paper and a negative one
+        ' from the right edge. Dividing by EchDessin converts paper units into drawing units.
+        If AngleHachures > 0 Then
+            Pt = New Coordonnées(-Dessin1.CentrageH / Dessin1.EchDessin, Dessin1.CentrageV / Dessin1.EchDessin, Dessin1.Profondeur)
+        Else
+            Pt = New Coordonnées((Dessin1.LargeurPapier - Dessin1.CentrageH) / Dessin1.EchDessin, Dessin1.CentrageV / Dessin1.EchDessin, Dessin1.Profondeur)
+        End If
+        DroiteH = New Droite(0, 1)
+        ' The start is pulled back 1000 paper units along the direction and the end pushed far
+        ' ahead, so the line crosses the whole outline before it is clipped.
+        DroiteH.Pt0.X = Pt.X - 1000 * Cos(AngleHachures) / Dessin1.EchDessin
+        DroiteH.Pt0.Y = Pt.Y - 1000 * Sin(AngleHachures) / Dessin1.EchDessin
+        DroiteH.Pt0.Z = Dessin1.Profondeur
+        DroiteH.Pt1.X = Pt.X + 1000000 * Cos(AngleHachures)
+        DroiteH.Pt1.Y = Pt.Y + 1000000 * Sin(AngleHachures)
+        DroiteH.Pt1.Z = Dessin1.Profondeur
+        ' Surf is reset so the area shown at the end covers only this run.
+        Surf = 0
+        FigureCourante = NouvelleFigure(Géométrie)
+        Dim I As Integer
+        Dim RapportH As Single
+        Dim X0, X1, Y0, Y1 As Single
+        ' The number of lines is the paper diagonal divided by the spacing. For example, a 297 x
+        ' 210 sheet has a diagonal of about 363.7, so a spacing of 5 gives 72 lines.
+        For I = 1 To Sqrt(Dessin1.LargeurPapier ^ 2 + Dessin1.HauteurPapier ^ 2) / EcartementHachures
+            ' In aluminium mode even-numbered lines move 1.5 spacings and odd ones move 1, which
+            ' gives alternating gaps. The step (sin, -cos) is perpendicular to the direction (cos,
+            ' sin), so each line moves sideways and its angle does not change.
+            If Allu And I = 2 * Int(I / 2) Then
+                DroiteH.Pt0.X = DroiteH.Pt0.X + EcartementHachures * Math.Sin(AngleHachures) * 1.5 / Dessin1.EchDessin
+                DroiteH.Pt0.Y = DroiteH.Pt0.Y - EcartementHachures * Math.Cos(AngleHachures) * 1.5 / Dessin1.EchDessin
+                DroiteH.Pt1.X = DroiteH.Pt1.X + EcartementHachures * Math.Sin(AngleHachures) * 1.5 / Dessin1.EchDessin
+                DroiteH.Pt1.Y = DroiteH.Pt1.Y - EcartementHachures * Math.Cos(AngleHachures) * 1.5 / Dessin1.EchDessin
+            Else
+                DroiteH.Pt0.X = DroiteH.Pt0.X + EcartementHachures * Math.Sin(AngleHachures) / Dessin1.EchDessin
+                DroiteH.Pt0.Y = DroiteH.Pt0.Y - EcartementHachures * Math.Cos(AngleHachures) / Dessin1.EchDessin
+                DroiteH.Pt1.X = DroiteH.Pt1.X + EcartementHachures * Math.Sin(AngleHachures) / Dessin1.EchDessin
+                DroiteH.Pt1.Y = DroiteH.Pt1.Y - EcartementHachures * Math.Cos(AngleHachures) / Dessin1.EchDessin
+            End If
+            Hachure(DroiteH, Contour, Dessin1, FigureCourante)
+            ' DoEvents lets the window repaint during a long sweep. It can reset Cursor.Current,
+            ' so the wait cursor is set again after it.
+            Application.DoEvents()
+
+            ' The loop stops early once Contour is empty.
+            If Contour.Count = 0 Then Exit For
+            Cursor.Current = Cursors.WaitCursor
+            Me.Refresh()
+            ' u0 and u1 are the parameters of the clipped span along the line. Each end is mapped
+            ' to screen pixels by RapportGlobal and the H0/dH and V0/dV offsets. Y is subtracted
+            ' from V0 because screen Y grows downward.
+            X0 = (DroiteH.u0 * (DroiteH.Pt1.X - DroiteH.Pt0.X) + DroiteH.Pt0.X) * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH
+            X1 = (DroiteH.u1 * (DroiteH.Pt1.X - DroiteH.Pt0.X) + DroiteH.Pt0.X) * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH
+            Y0 = Dessin1.V0 - ((DroiteH.u0 * (DroiteH.Pt1.Y - DroiteH.Pt0.Y) + DroiteH.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV)
+            Y1 = Dessin1.V0 - ((DroiteH.u1 * (DroiteH.Pt1.Y - DroiteH.Pt0.Y) + DroiteH.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV)
+            Gr2.DrawLine(New Pen(CouleurEffacé), X0, Y0, X1, Y1)
+        Next
+        ' The area is reported only for plain hatching.
+        If Allu = False Then MsgBox("Surface hachurée ~ " & Int(Surf), , Mode)
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub Remplir()
+        Dim Gr2 As Graphics = Dessin1.PictureBox1.CreateGraphics
+        Dim ukGraphicsPath As New System.Drawing.Drawing2D.GraphicsPath
+        Dim Elément As Object
+        Dim Droite1 As Droite
+        Dim PtX0, PtX1 As PointF
+        Dim ELU As String
+        For Each Elément In Contour
+            ELU = Elément.GetType.ToString
+            If ELU = "Vallevo.ModuleGéométrie+Droite" Then
+                Droite1 = Monter(Elément, Dessin1.Matrice, Nothing)
+                PtX0 = New PointF(Droite1.Pt0.X * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH, Dessin1.V0 - (Droite1.Pt0.Y * Dessin1.RapportGlobal + Dessin1.dV))
+                PtX1 = New PointF(Droite1.Pt1.X * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH, Dessin1.V0 - (Droite1.Pt1.Y * Dessin1.RapportGlobal + Dessin1.dV))
+                ukGraphicsPath.AddLine(PtX0, PtX1)
+                Gr2.FillPath(New SolidBrush(CouleurParDéfaut), ukGraphicsPath)
+            End If
+        Next
+        MsgBox("Pause")
+    End Sub
+
+    ''' <summary>
+    ''' Resets the menus before printing the sheet.
+    ''' </summary>
+    Private Sub MnuSortieImprimante_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuSortieImprimante.Click
+        MenuInitialise()
+        Dessin1.Imprimer()
+        HelpProvider1.SetHelpKeyword(Me, "Imprimer")
+    End Sub
+
+    Private Sub MnuSortieBitmap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSortieBitmap.Click
+        ' Enters capture mode; the capture itself does not happen in this handler.
+        Dessin1.ModeCapture = True
+        Mode = "Capture"
+        AfficheInfoBulle("Capture d'image (Bitmap)")
+        HelpProvider1.SetHelpKeyword(Me, "Image Bitmap")
+    End Sub
+
+    Private Sub MnuTrait_Select(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTrait.Select
+        MenuInitialise()
+        HelpProvider1.SetHelpKeyword(Me, "Trait")
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
+    End Sub
+
+    ''' <summary>
+    ''' Closing a visible sheet asks for confirmation. Yes deletes the dimensions, texts, symbols
+    ''' and zones whose Tag equals this sheet's Tag and keeps every other element. No cancels the
+    ''' close. A hidden sheet closes without asking and keeps its elements.
+    ''' </summary>
+    Private Sub Planche_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        If Me.Visible = True Then
+            Dim Check As MsgBoxResult = MsgBox(Dessin1.Titre, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "SUPPRIMER")
+            If Check = MsgBoxResult.Yes Then
+                ' The collection is rebuilt instead of having items removed while it is being
+                ' enumerated.
+                Dim Stemp As New Collection()
+                Dim Elément As Object
+                For Each Elément In Géométrie
+                    ' Types are matched by their full name as a string, so renaming the namespace
+                    ' or the classes silently stops the deletion.
+                    If Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Cote" Or Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Texte" Or Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Symbole" Or Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Zone" Then
+                        If Elément.Tag = Me.Tag Then
+                        Else
+                            Stemp.Add(Elément)
+                        End If
+                    Else
+                        Stemp.Add(Elément)
+                    End If
+                Next
+                Géométrie = Stemp
+            Else
+                e.Cancel = True
+            End If
+        End If
+
+    End Sub
+
+    Private Sub MnuDésactverQuadrillage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuDésactverQuadrillage.Click
+        Dessin1.CadrillageActif = False
+        Me.ContextMenu = Nothing
+        Me.Refresh()
+    End Sub
+
+    Private Sub MnuPasDuQuadrillage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPasDuQuadrillage.Click
+        ' The spacing is shown in user units and stored multiplied by Unité. Val returns 0 for
+        ' empty or non-numeric text, so a cancelled box sets the spacing to 0.
+        Dessin1.EcartementDeGrille = Val(InputBox("Ecartement de la grille", "Quadrillage", Dessin1.EcartementDeGrille / Unité)) * Unité
+        Dessin1.Grillager()
+        Me.Refresh()
+    End Sub
+
+    Private Sub MnuCouleurQuadrillage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCouleurQuadrillage.Click
+        ColorDialog1.Color = CouleurLigneRappel
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
+            CouleurLigneRappel = ColorDialog1.Color
+            Me.Refresh()
+        End If
+    End Sub
+
+    Private Sub MnuPlancheMarge_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuPlancheMarge.Click
+        Dim Chaine As String = InputBox("Largeur de marge", "MARGE", Marge)
+        Marge = Numcara(Chaine)
+        ' The margin is shared, so the frame of every open Planche child is rebuilt, not only this
+        ' one.
+        For Each Planchette As Form In Fmère.MdiChildren
+            If Planchette.GetType.ToString = "Vallevo.Planche" Then
+                Dim PA As Planche = CType(Planchette, Planche)
+                PA.Dessin1.Encadrement()
+            End If
+        Next Planchette
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' The chosen colour is kept in CouleurImposée. It is applied to the zone right away only in
+    ''' edit mode.
+    ''' </summary>
+    Private Sub MnuZoneCouleur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuZoneCouleur.Click
+        AfficheInfoBulle("Couleur")
+        ColorDialog1.Color = CouleurParDéfaut
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
+            CouleurImposée = ColorDialog1.Color
+            If Mode = "Editer" Then
+                Zone1.Couleur = CouleurImposée
+                ' Removing the zone and adding it again before index Iédit puts the edited zone
+                ' back at the same position in the 1-based collection.
+                Géométrie.Remove(Iédit)
+                Géométrie.Add(Zone1, , Iédit)
+                PetitPoucet()
+                Me.Refresh()
+            End If
+        End If
+    End Sub
+
+    Private Sub MenuZone_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuZone.Popup
+        If Mode = "Editer" Then
+            MnuZoneOpaque.Visible = True
+            MnuZoneTransparent.Visible = True
+            MnuZoneDessus.Visible = True
+            MnuZoneDessous.Visible = True
+            ' A Transparence below 255 counts as transparent. Only 255 is opaque.
+            If Zone1.Transparence < 255 Then
+                MnuZoneOpaque.Checked = False
+                MnuZoneTransparent.Checked = True
+                Séparateur.Visible = False
+            Else
+                MnuZoneOpaque.Checked = True
+                MnuZoneTransparent.Checked = False
+                Séparateur.Visible = True
+            End If
+        Else
+            MnuZoneOpaque.Visible = False
+            MnuZoneTransparent.Visible = False
+            Séparateur.Visible = False
+            MnuZoneDessus.Visible = False
+            MnuZoneDessous.Visible = False
+        End If
+        HelpProvider1.SetHelpKeyword(Me, "Bouton ZONE (2D)")
+    End Sub
+
+    Private Sub MnuZoneOpaque_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuZoneOpaque.Click
+        Zone1.Transparence = 255
+        Géométrie.Remove(Iédit)
+        Géométrie.Add(Zone1, , Iédit)
+        PetitPoucet()
+        Me.Refresh()
+        Me.ContextMenu = Nothing
+    End Sub
+
+    Private Sub MnuZoneTransparent_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuZoneTransparent.Click
+        ' Opacité is used as the transparency value of the zone.
+        Zone1.Transparence = Opacité
+        Géométrie.Remove(Iédit)
+        Géométrie.Add(Zone1, , Iédit)
+        PetitPoucet()
+        Me.Refresh()
+        Me.ContextMenu = Nothing
+    End Sub
+
+    Private Sub MnuZoneDessus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuZoneDessus.Click
+        ' The zone moves to the end of Géométrie, so Iédit no longer points at it. Clearing the
+        ' context menu ends this edit.
+        Géométrie.Remove(Iédit)
+        Géométrie.Add(Zone1)
+        PetitPoucet()
+        Me.Refresh()
+        Me.ContextMenu = Nothing
+    End Sub
+
+    Private Sub MnuZoneDessous_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuZoneDessous.Click
+        Géométrie.Remove(Iédit)
+        ' Inserting at position 1 moves the zone to the front of Géométrie, so Iédit is stale
+        ' afterwards.
+        Géométrie.Add(Zone1, , 1)
+        PetitPoucet()
+        Me.Refresh()
+        Me.ContextMenu = Nothing
+    End Sub
+
+    Private Sub MenuSymbole_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuSymbole.Popup
+        ' The first five items are text slots and are all hidden first. Writing I, which is
+        ' 1-based, then labels menu item I-1, so slots follow the order of Ecritures.
+        For I As Integer = 1 To 5
+            MenuSymbole.MenuItems(I - 1).Visible = False
+        Next I
+        Dim UU As Texte
+        For I As Integer = 1 To Symbole1.Ecritures.Count
+            UU = Symbole1.Ecritures(I)
+            MenuSymbole.MenuItems(I - 1).Text = UU.Tag
+            MenuSymbole.MenuItems(I - 1).Visible = True
+            SéparSymbole.Visible = True
+        Next I
+        If Symbole1.HVA = "HV" Then
+            MnuSymboleHorizontal.Visible = True
+            MnuSymboleVertical.Visible = True
+            MnuSymboleSens.Visible = False
+            ' Orientations are compared exactly, which only matches the 0 and -π/2 values set by
+            ' the handlers below.
+            If Symbole1.Orientation = 0 Then
+                MnuSymboleHorizontal.Checked = True
+            Else
+                MnuSymboleHorizontal.Checked = False
+            End If
+            If Symbole1.Orientation = -Math.PI / 2 Then
+                MnuSymboleVertical.Checked = True
+            Else
+                MnuSymboleVertical.Checked = False
+            End If
+        Else
+            MnuSymboleHorizontal.Visible = False
+            MnuSymboleVertical.Visible = False
+            MnuSymboleSens.Visible = True
+            If Symbole1.HVA = "HVA" Then
+                ' An "HVA" symbol with four main links offers no reversal.
+                If Symbole1.LienPrincipal.Count = 4 Then
+                    MnuSymboleSens.Visible = False
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub MnuSymboleHorizontal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuSymboleHorizontal.Click
+        Symbole1.Orientation = 0
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+    End Sub
+
+    Private Sub MnuSymboleVertical_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuSymboleVertical.Click
+        Symbole1.Orientation = -Math.PI / 2
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+        Me.Refresh()
+    End Sub
+
+    Private Sub MnuSymboleSens_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuSymboleSens.Click
+        ' Adding π and wrapping keeps the angle in [-π/2, 3π/2). For example, π/2 becomes 3π/2 and
+        ' wraps to -π/2, and 0 becomes π, then 2π, which wraps back to 0.
+        Symbole1.Orientation += Math.PI
+        If Symbole1.Orientation >= 3 * Math.PI / 2 Then Symbole1.Orientation -= 2 * Math.PI
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+        Me.Refresh()
+    End Sub
+
+    Private Sub MnuSymboleCouleur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSymboleCouleur.Click
+        ColorDialog1.Color = Color.Black
+        ' Color.Empty means the symbol has no colour yet, so the dialog opens on black.
+        If Symbole1.Couleur.Equals(System.Drawing.Color.Empty) = False Then ColorDialog1.Color = Symbole1.Couleur
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then Symbole1.Couleur = ColorDialog1.Color
+    End Sub
+
+    Private Sub MnuTexteChaine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexteChaine.Click
+        Chaine = InputBox("Chaine de caractères à écrire", "TEXTE", Texte1.Chaine)
+        If Majuscule Then Texte1.Chaine = UCase(Chaine) Else Texte1.Chaine = Chaine
+        ' Stored text never keeps a double quote; each one becomes two single quotes.
+        Texte1.Chaine = Texte1.Chaine.Replace("""", "''")
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Texte1)
+    End Sub
+
+    Private Sub MnuTexte1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexte1.Click
+        ' Only this slot checks for a missing collection. The other slots check the count of
+        ' writings.
+        If Symbole1.Ecritures Is Nothing Then
+            Exit Sub
+        End If
+        Dim UT As Texte = Symbole1.Ecritures(1)
+        Dim Norm As New EditeurNorme
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte1.Text, UT.Chaine)
+        If Norm.ShowDialog() = DialogResult.OK Then
+            UT.Chaine = Norm.Réponse
+        End If
+        UT.Chaine = UT.Chaine.Replace("""", "''")
+        ' Periods become commas, so decimals are always written with a comma.
+        UT.Chaine = UT.Chaine.Replace(".", ",")
+        ' The writing is removed and added again at the same index, which keeps the order of the
+        ' slots.
+        Symbole1.Ecritures.Remove(1)
+        Symbole1.Ecritures.Add(UT, , 1)
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+    End Sub
+
+    Private Sub MnuTexte2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexte2.Click
+        If Symbole1.Ecritures.Count < 2 Then
+            Exit Sub
+        End If
+        HelpProvider1.SetHelpKeyword(Me, MnuTexte2.Text)
+        Dim UT As Texte = Symbole1.Ecritures(2)
+        Dim Norm As New EditeurNorme
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte2.Text, UT.Chaine)
+        If Norm.ShowDialog() = DialogResult.OK Then
+            UT.Chaine = Norm.Réponse
+        End If
+        UT.Chaine = UT.Chaine.Replace("""", "''")
+        UT.Chaine = UT.Chaine.Replace(".", ",")
+        Symbole1.Ecritures.Remove(2)
+        Symbole1.Ecritures.Add(UT, , 2)
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+    End Sub
+
+    Private Sub MnuTexte3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexte3.Click
+        If Symbole1.Ecritures.Count < 3 Then
+            Exit Sub
+        End If
+        HelpProvider1.SetHelpKeyword(Me, MnuTexte3.Text)
+        Dim UT As Texte = Symbole1.Ecritures(3)
+        Dim Norm As New EditeurNorme
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte3.Text, UT.Chaine)
+        If Norm.ShowDialog() = DialogResult.OK Then
+            UT.Chaine = Norm.Réponse
+        End If
+        UT.Chaine = UT.Chaine.Replace("""", "''")
+        UT.Chaine = UT.Chaine.Replace(".", ",")
+        Symbole1.Ecritures.Remove(3)
+        Symbole1.Ecritures.Add(UT, , 3)
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+    End Sub
+
+    Private Sub MnuTexte4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexte4.Click
+        If Symbole1.Ecritures.Count < 4 Then
+            Exit Sub
+        End If
+        HelpProvider1.SetHelpKeyword(Me, MnuTexte4.Text)
+        Dim UT As Texte = Symbole1.Ecritures(4)
+        Dim Norm As New EditeurNorme
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte4.Text, UT.Chaine)
+        If Norm.ShowDialog() = DialogResult.OK Then
+            UT.Chaine = Norm.Réponse
+        End If
+        UT.Chaine = UT.Chaine.Replace("""", "''")
+        UT.Chaine = UT.Chaine.Replace(".", ",")
+        Symbole1.Ecritures.Remove(4)
+        Symbole1.Ecritures.Add(UT, , 4)
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Symbole1)
+    End Sub
+
+    Private Sub MnuCoteAbsolu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCoteAbsolu.Click
+        If MnuCoteAbsolu.Checked = True Then
+            MnuCoteAbsolu.Checked = False
+            ' Unchecking cuts the text at the first "absolu".
+            Cote1.Text = Microsoft.VisualBasic.Left(Cote1.Text, InStr(Cote1.Text, "absolu") - 1)
+        Else
+            MnuCoteAbsolu.Checked = True
+            ' A blank text first gets the formatted value, so the suffix is never alone.
+            If Cote1.Text = "" Then Cote1.Text = Format(Cote1.Valeur, Cote1.Format)
+            Cote1.Text += "absolu"
+        End If
+        EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        Voir(Cote1)
+    End Sub
+
+    Private Sub Planche_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+
+    End Sub
+
+    Private Sub MnuPointCentreGravité_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuPointCentreGravité.Click
+        Mode = "Centre de gravité"
+        HelpProvider1.SetHelpKeyword(Me, "Centre de gravité")
+        AfficheInfoBulle("Centre de gravité" & vbCr & "Sélectionner les éléments" & vbCr & "du contour")
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,10 @@
+Imports System.Math
+
+Partial Public Class QuatreVues
+    Inherits System.Windows.Forms.Form
+
+#Region " Code généré par le Concepteur Windows Form "
+
+#End Region
+
+End Class

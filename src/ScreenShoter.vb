@@ -1,0 +1,90 @@
+Imports System.Drawing
+
+Public Class ScreenShoter
+
+    Private Declare Function BitBlt Lib "GDI32" (ByVal hDestDC As IntPtr, _
+        ByVal X As Integer, ByVal Y As Integer, ByVal nWidth As Integer, _
+        ByVal nHeight As Integer, ByVal hSrcDC As IntPtr, ByVal SrcX As _
+        Integer, ByVal SrcY As Integer, ByVal Rop As Integer) As Integer
+
+    Private Declare Function GetForegroundWindow Lib "user32" () As IntPtr
+
+    Private Declare Function GetWindowRect Lib "user32.dll" (ByVal hWnd As IntPtr, ByRef lpRect As Rectangle) As Integer
+
+    Private Declare Function GetDesktopWindow Lib "user32" () As IntPtr
+
+    ''' <summary>
+    ''' Captures the display that contains (0,0), starting at its top-left corner. Any error is
+    ''' shown and yields a 1×1 bitmap, so callers never receive Nothing.
+    ''' </summary>
+    Public Shared Function ShotScreen() As Bitmap
+        Try
+            Dim origin As New Point(0, 0)
+            Dim size As Rectangle
+            size = Screen.GetBounds(origin)
+            Return ShotScreenPart(size.Width, size.Height)
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+            Return emptybitmap()
+        End Try
+    End Function
+
+    Public Shared Function ShotActiveWin() As Bitmap
+        Try
+            Dim location As New Rectangle
+            ' GetWindowRect writes left, top, right and bottom into the four fields of Rectangle,
+            ' so Size.Width holds the right edge. A window from left 100 to right 900 gives 900 -
+            ' 100 = 800 pixels. A nonzero return means success.
+            If GetWindowRect(GetForegroundWindow, location) > 0 Then
+                Return ShotScreenPart(location.Size.Width - location.Left, location.Size.Height - location.Top, location.Left, location.Top)
+            Else
+                'Win2000_Pro et ++ uniquement
+                Return ShotScreen()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+            Return emptybitmap()
+        End Try
+    End Function
+
+    Public Shared Function ShotScreenPart(ByVal nwidth As Integer, ByVal nheight As Integer, Optional ByVal x As Integer = 0, Optional ByVal y As Integer = 0) As Bitmap
+        ' Bitmap rejects a zero dimension, so either one being zero makes the shot 1×1.
+        If nwidth = 0 Or nheight = 0 Then nwidth = 1 : nheight = 1
+        Dim curshot As New Bitmap(nwidth, nheight, Imaging.PixelFormat.Format24bppRgb)
+        Dim sg As Graphics, dg As Graphics
+        Dim hd As IntPtr, hs As IntPtr
+        ' Copies from the desktop window's device context at (x, y) into the bitmap at its origin.
+        dg = Graphics.FromHwnd(GetDesktopWindow)
+        sg = Graphics.FromImage(curshot)
+        hd = sg.GetHdc
+        hs = dg.GetHdc
+        BitBlt(hd, 0, 0, nwidth, nheight, hs, x, y, &HCC0020)
+        ' Each GetHdc must be released before its Graphics is disposed.
+        dg.ReleaseHdc(hs)
+        sg.ReleaseHdc(hd)
+        dg.Dispose()
+        sg.Dispose()
+        ' The caller owns the returned bitmap.
+        Return curshot
+    End Function
+
+    Public Shared Function emptybitmap() As Bitmap
+        Return New Bitmap(1, 1)
+    End Function
+
+    ''' <summary>
+    ''' Draws onto the bitmap passed in and returns that same instance, not a copy. x and y place
+    ''' the top-left corner of the text, written in 16-point Arial.
+    ''' </summary>
+    Public Shared Function TagShoot(ByVal curshot As Bitmap, ByVal tag As String, ByVal x As Single, ByVal y As Single, ByVal txtcolor As Color) As Bitmap
+        Dim g As Graphics
+        Dim ille As Font
+        Dim Cultissime As SolidBrush
+        g = Graphics.FromImage(curshot)
+        ille = New Font("Arial", 16)
+        Cultissime = New SolidBrush(txtcolor)
+        g.DrawString(tag, ille, Cultissime, x, y)
+        g.Flush()
+        Return curshot
+    End Function
+End Class

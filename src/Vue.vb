@@ -1,0 +1,325 @@
+Imports Vallevo.ModuleGéométrie
+Partial Public Class Vue
+    ''' <summary>
+    ''' Model-space axis vectors after transformation by Matrice, recomputed on every paint.
+    ''' </summary>
+    Dim AxX As Coordonnées
+    Dim AxY As Coordonnées
+    Dim AxZ As Coordonnées
+    Dim PoliceXYZ As New Font("Arial", 8)
+
+    ''' <summary>
+    ''' View matrix with indices 0 to 2, passed to Déplace and Replace for every projection.
+    ''' </summary>
+    Public Matrice(2, 2) As Double
+    Public Profondeur As Double = 0
+    ''' <summary>
+    ''' Pixel position of the model origin, measured from the left edge (H0) and from the bottom
+    ''' edge (V0).
+    ''' </summary>
+    Public H0 As Double
+    Public V0 As Double
+
+    Private Bouger As Boolean 'indique si la vue est en cours de déplacement
+    Private Hdown, Vdown As Double 'coordonnées du clic initial
+
+    'Evènement : position de la sourie
+    Public Event Cliquée(ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+    Public Event Bougée(ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+    Public Event Stopée()
+    Public Event Focalisée(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)
+    Public Event Zoomée()
+
+    Public Sub New()
+        InitializeComponent()
+        AddHandler PictureBox1.MouseDown, AddressOf PictureBox1_MouseDown
+    End Sub
+
+    Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
+        Dim CrayonEffacement As New Pen(CouleurRéférentiels)
+        Dim Brosse As New SolidBrush(CouleurPapier)
+        Dim FF As SizeF = Nothing
+        Dim NbCar, NbLignes As Single
+
+
+        ' Any statement that fails is skipped and painting continues, so one failing shape does
+        ' not stop the rest from being drawn.
+        On Error Resume Next
+        e.Graphics.Clear(CouleurPapier)
+
+        AxX = ModuleGéométrie.Déplace(ModuleGéométrie.AxeX, Matrice, Nothing)
+        AxY = ModuleGéométrie.Déplace(ModuleGéométrie.AxeY, Matrice, Nothing)
+        AxZ = ModuleGéométrie.Déplace(ModuleGéométrie.AxeZ, Matrice, Nothing)
+
+        'Déssinage des axes
+        Dim Ho As Single = CSng(H0)
+        Dim Ha As Single
+        Dim Vo As Single = CSng(Me.Height - V0)
+        Dim Va As Single
+        ' Every label is one character, so the box measured for "x" is reused for "y" and "z".
+        FF = e.Graphics.MeasureString("x", PoliceXYZ, New SizeF(500, 500), New StringFormat, NbCar, NbLignes)
+
+        ' Axis ends are not multiplied by Echelle, so the axes keep the same screen length at
+        ' every zoom.
+        Ha = CSng(H0 + AxX.X)
+        ' Screen Y grows downward and model Y grows upward, hence the subtraction from the height.
+        Va = CSng(Me.Height - (V0 + AxX.Y))
+        e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
+        ' An axis seen end-on collapses onto the origin; its label is then left out.
+        If Not (Ho = Ha And Vo = Va) Then
+            ' The paper-coloured box hides the axis line behind the letter.
+            e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
+            e.Graphics.DrawString("x", PoliceXYZ, New SolidBrush(CouleurRéférentiels), Ha - FF.Width / 2, Va - FF.Height / 2)
+        End If
+
+        Ha = CSng(H0 + AxY.X)
+        Va = CSng(Me.Height - (V0 + AxY.Y))
+        e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
+        If Not (Ho = Ha And Vo = Va) Then
+            e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
+            e.Graphics.DrawString("y", PoliceXYZ, New SolidBrush(CouleurRéférentiels), Ha - FF.Width / 2, Va - FF.Height / 2)
+        End If
+
+        Ha = CSng(H0 + AxZ.X)
+        Va = CSng(Me.Height - (V0 + AxZ.Y))
+        e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
+        If Not (Ho = Ha And Vo = Va) Then
+            e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
+            e.Graphics.DrawString("z", PoliceXYZ, New SolidBrush(CouleurRéférentiels), Ha - FF.Width / 2, Va - FF.Height / 2)
+        End If
+
+        'Parcours de toutes les entités pour être dessinées
+        For Each Géo In Géométrie
+            ' Hidden shapes are drawn only when VoirEffacés is set.
+            If Géo.Visible Or VoirEffacés = True Then
+                ' Dispatch is on the full type name, so renaming a type, its module or the
+                ' namespace silently stops it being drawn.
+                Select Case Géo.GetType.ToString
+                    Case "Vallevo.ModuleGéométrie+Point3D"
+                        DessinePoint(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+Droite"
+                        DessineDroite(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+Cercle"
+                        DessineCercle(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+Bézier"
+                        DessineCourbeBézier(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+CourbeLT"
+                        dessineCourbeLT(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+SurfaceBézier"
+                        DessineSurfaceBézier(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+Surface"
+                        DessineSurface(Géo, e.Graphics, False)
+                    Case "Vallevo.ModuleGéométrie+Plan"
+                        DessinePlan(Géo, e.Graphics, False)
+                End Select
+            End If
+        Next
+
+        'Parcours de toutes les entités sélectionnées pour être redessinées rouges
+        For Each Géo In EntitésSélectionnées
+            Select Case Géo.GetType.ToString
+                Case "Vallevo.ModuleGéométrie+Rappel"
+                    ' The three lines of a Rappel are drawn unselected and keep their own colours.
+                    DessineDroite(Géo.DroiteX, e.Graphics, False)
+                    DessineDroite(Géo.DroiteY, e.Graphics, False)
+                    DessineDroite(Géo.DroiteZ, e.Graphics, False)
+
+                Case "Vallevo.ModuleGéométrie+Point3D"
+                    DessinePoint(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+Droite"
+                    DessineDroite(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+Cercle"
+                    DessineCercle(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+Bézier"
+                    DessineCourbeBézier(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+CourbeLT"
+                    dessineCourbeLT(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+SurfaceBézier"
+                    DessineSurfaceBézier(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+Surface"
+                    DessineSurface(Géo, e.Graphics, True)
+                Case "Vallevo.ModuleGéométrie+Plan"
+                    DessinePlan(Géo, e.Graphics, True)
+            End Select
+        Next
+    End Sub
+
+    Public Overrides Sub Refresh()
+        PictureBox1.Refresh()
+    End Sub
+
+    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
+        Dim dh, dv As Double
+        Dim M As Coordonnées
+
+        If Bouger = True Then
+            ' Pan step: the pixel offset since the last move is divided by Echelle. Hdown and
+            ' Vdown are reset each time so only the increment is sent.
+            dh = (e.X - Hdown) / Echelle
+            Hdown = e.X
+            dv = (e.Y - Vdown) / Echelle
+            Vdown = e.Y
+            ' Y is negated because screen Y points down.
+            M = New Coordonnées(dh, -dv, 0)
+            M = ModuleGéométrie.Replace(M, Matrice, Nothing)
+            RaiseEvent Focalisée(M.X, M.Y, M.Z)
+        Else
+            ' The cursor is taken relative to the origin with Y flipped, mapped through Matrice,
+            ' then divided by Echelle.
+            M = New Coordonnées(e.X - H0, PictureBox1.Height - (e.Y + V0), 0)
+            M = ModuleGéométrie.Replace(M, Matrice, Nothing)
+            RaiseEvent Bougée(M.X / Echelle, M.Y / Echelle, M.Z / Echelle)
+        End If
+
+
+    End Sub
+
+    Private Sub PictureBox1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseWheel
+        ' One wheel notch (Delta 120) gives 2120/2000 = 1.06, and -120 gives 0.94. Zooming in then
+        ' out leaves 1.06 × 0.94 = 0.9964 of the scale.
+        Echelle = Echelle * (2000 + e.Delta) / 2000
+        RaiseEvent Zoomée()
+    End Sub
+
+    Private Sub DessineDroite(ByVal Drt As Droite, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim Angle As Double
+        Dim t As Single, t2 As Single
+        Dim Pt0 As New Point3D, Pt1 As New Point3D
+        Dim Crayon As New Pen(CouleurDroites)
+
+        If Sélection Then
+            Crayon.Color = Color.Red
+        ElseIf Drt.Visible Then
+            Crayon.Color = CouleurDroites
+        ElseIf Drt.Couleur.Equals(CouleurLigneRappel) Then
+            Crayon.Color = CouleurLigneRappel
+        Else
+            Crayon.Color = CouleurEffacé
+        End If
+
+        Pt0.Coor = Déplace(Drt.Pt0, Matrice, Nothing)
+        Pt1.Coor = Déplace(Drt.Pt1, Matrice, Nothing)
+        ' The drawn segment runs from parameter u0 to u1 along Pt0→Pt1. With u0 = 0 and u1 = 1 it
+        ' is exactly Pt0 to Pt1.
+        Dim X0 As Single = CSng((Drt.u0 * (Pt1.X - Pt0.X) + Pt0.X) * Echelle + H0)
+        Dim X1 As Single = CSng((Drt.u1 * (Pt1.X - Pt0.X) + Pt0.X) * Echelle + H0)
+        Dim Y0 As Single = CSng(PictureBox1.Height - ((Drt.u0 * (Pt1.Y - Pt0.Y) + Pt0.Y) * Echelle + V0))
+        Dim Y1 As Single = CSng(PictureBox1.Height - ((Drt.u1 * (Pt1.Y - Pt0.Y) + Pt0.Y) * Echelle + V0))
+
+        Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+
+        If Sélection Then
+            Crayon.Width = 2
+            Crayon.DashStyle = Drawing2D.DashStyle.Solid
+            ' A 6-pixel circle marks the start of a selected line.
+            Graphique.DrawEllipse(Crayon, New RectangleF(X0 - 3, Y0 - 3, 6, 6))
+
+            ' Angle holds the segment's pixel length, used to normalise the arrowhead offsets.
+            Angle = Math.Sqrt(Math.Pow(X1 - X0, 2) + Math.Pow(Y1 - Y0, 2))
+            ' The arrowhead barbs end 3.46 × TailleDesPoints back along the line and
+            ' TailleDesPoints to either side of the end point.
+            t = CSng(X1 - (3.46 * TailleDesPoints / Angle * (X1 - X0) + TailleDesPoints / Angle * (Y1 - Y0)))
+            t2 = CSng(Y1 - 3.46 * TailleDesPoints / Angle * (Y1 - Y0) + TailleDesPoints / Angle * (X1 - X0))
+            Graphique.DrawLine(Crayon, X1, Y1, t, t2)
+
+            t = CSng(X1 - 3.46 * TailleDesPoints / Angle * (X1 - X0) + TailleDesPoints / Angle * (Y1 - Y0))
+            t2 = CSng(Y1 - (3.46 * TailleDesPoints / Angle * (Y1 - Y0) + TailleDesPoints / Angle * (X1 - X0)))
+            Graphique.DrawLine(Crayon, X1, Y1, t, t2)
+        End If
+
+        Crayon.Dispose()
+
+    End Sub
+
+    Private Sub DessinePoint(ByVal Pt As Point3D, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim Crayon As New Pen(CouleurPoints)
+        Dim P As Coordonnées = Déplace(Pt.Coor, Matrice, Nothing)
+        Dim X0, X1, Y0, Y1 As Single
+
+
+        If Sélection Then
+            Crayon.Color = Color.Red
+        ElseIf Pt.Visible Then
+            Crayon.Color = CouleurPoints
+        Else
+            Crayon.Color = CouleurEffacé
+        End If
+
+        ' The cross has arms of TailleDesPoints pixels that do not scale with zoom.
+        X0 = CSng(H0 + P.X * Echelle - TailleDesPoints)
+        Y0 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+        X1 = CSng(H0 + P.X * Echelle + TailleDesPoints)
+        Y1 = Y0
+
+        Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+
+        X0 = CSng(H0 + P.X * Echelle)
+        Y0 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle + TailleDesPoints))
+        X1 = X0
+        Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle - TailleDesPoints))
+
+        Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+
+        Crayon.Dispose()
+
+    End Sub
+
+    Private Sub DessineTangente(ByVal Drt As Droite, ByVal Couleur As System.Drawing.Color, ByVal Graphique As Graphics)
+        Dim Longueur As Single
+        Dim t, t2 As Single
+        Dim Pt0 As New Point3D, Pt1 As New Point3D
+        Dim Crayon As New Pen(Couleur)
+
+        If Drt.Style Is Nothing Then
+            Crayon.DashStyle = Drawing2D.DashStyle.Solid
+        Else
+            Crayon.DashPattern = Drt.Style
+        End If
+        Crayon.DashStyle = Drawing2D.DashStyle.Solid
+
+        Pt0.Coor = Déplace(Drt.Pt0, Matrice, Nothing)
+        Pt1.Coor = Déplace(Drt.Pt1, Matrice, Nothing)
+        Dim X0 As Single = CSng((Drt.u0 * (Pt1.X - Pt0.X) + Pt0.X) * Echelle + H0)
+        Dim X1 As Single = CSng((Drt.u1 * (Pt1.X - Pt0.X) + Pt0.X) * Echelle + H0)
+        Dim Y0 As Single = CSng(PictureBox1.Height - ((Drt.u0 * (Pt1.Y - Pt0.Y) + Pt0.Y) * Echelle + V0))
+        Dim Y1 As Single = CSng(PictureBox1.Height - ((Drt.u1 * (Pt1.Y - Pt0.Y) + Pt0.Y) * Echelle + V0))
+
+        Crayon.Width = 1
+        Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+
+        Crayon.Width = 2
+        Crayon.Color = Couleur
+        ' The barbs are 12 pixels back from the end and 4 pixels (12/3) to each side.
+        t = X0 - X1
+        t2 = Y0 - Y1
+        Longueur = Math.Sqrt(t ^ 2 + t2 ^ 2)
+        t = t * 12 / Longueur
+        t2 = t2 * 12 / Longueur
+
+        X0 = X1 + t - (t2 / 3)
+        Y0 = Y1 + t2 + (t / 3)
+        Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+
+
+        X0 = X1 + t + (t2 / 3)
+        Y0 = Y1 + t2 - (t / 3)
+        Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+
+        Crayon.Dispose()
+    End Sub
+
+    Private Sub PictureBox1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp
+        ' Releasing any button ends panning.
+        Bouger = False
+        RaiseEvent Stopée()
+    End Sub
+
+    Private Sub PictureBox1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseEnter
+        ' Focus is taken on entry because mouse wheel events go to the focused control.
+        PictureBox1.Focus()
+    End Sub
+
+    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+
+    End Sub
+End Class
