@@ -7,7 +7,6 @@ Partial Public Class QuatreVues
     ''' Holds entity numbers (Rep values), not the objects themselves, for the entities used while
     ''' building a surface.
     ''' </summary>
-    Dim Construction As Collection 'Objets temporaires de construction
 
     'MENU_CREATION  --------------  CERCLE Axe+R -------------------
     'Modification: 1.54betaD
