@@ -41,7 +41,7 @@ Public Class Dessin
 
 
     Dim Grille As New Collection
-    Public EcartementDeGrille As Double
+    Public EcartementDeGrille As Double = 10
     Public CadrillageActif As Boolean
 
     ''' <summary>
@@ -267,6 +267,51 @@ Public Class Dessin
             RaiseEvent Bougée(Blc.X, Blc.Y, Blc.Z, X1, Y1)
 
         End If
+
+    End Sub
+
+    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+
+        Dim Blc As Coordonnées, X1, Y1 As Double
+
+        'On mémorise le point de départ du mouvement (déplacement ou capture)
+        Hdown = e.X
+        Vdown = e.Y
+
+        If ModeCapture Then
+            'Le rectangle de capture part de ce point, MouseMove le trace et MouseUp l'enregistre
+            Capturer = True
+            Exit Sub
+        End If
+
+        If e.Button = Windows.Forms.MouseButtons.Middle Then
+            'Le bouton du milieu déplace le dessin dans la fenêtre, le bouton droit reste au menu contextuel
+            Bouger = True
+            Exit Sub
+        End If
+
+        If Not e.Button = Windows.Forms.MouseButtons.Left Then Exit Sub
+
+        ' The same inverse mapping and grid snap as MouseMove, so the clicked point is the one
+        ' shown while moving.
+        X1 = (e.X - (Me.H0 + dH)) / Me.RapportGlobal
+        Y1 = (Me.V0 - (e.Y + dV)) / Me.RapportGlobal
+
+        If CadrillageActif Then
+            X1 = Me.EcartementDeGrille * Round(X1 / Me.EcartementDeGrille)
+            Y1 = Me.EcartementDeGrille * Round(Y1 / Me.EcartementDeGrille)
+        End If
+
+        'Position écran du clic pour repérer la zone cliquée au prochain dessin
+        ModuleGlobal.ColonneClick = e.X
+        ModuleGlobal.LigneClick = e.Y
+
+        Blc = New ModuleGéométrie.Coordonnées(X1, Y1, Profondeur)
+
+        'coordonnées semi-globales du point cliqué
+        Blc = ModuleGéométrie.Replace(Blc, Matrice, Nothing)
+        ModuleGlobal.Pclick = Blc
+        RaiseEvent Cliqué(Blc.X, Blc.Y, Blc.Z, X1, Y1)
 
     End Sub
 
@@ -568,6 +613,477 @@ Public Class Dessin
 
     End Function
 
+
+    Private Function DessineCercle3(ByVal Crc As ModuleGéométrie.Cercle, ByVal Graphique As Graphics, ByVal _
+        Sélection As Boolean) As Boolean
+
+        Dim Pn As New Pen(Crc.Couleur), Rc As Double
+        Dim FH1, FV1, FH2, FV2, W0, W1, S(), VSp() As Single, I, N As Integer
+        Dim Blc, Nrm As ModuleGéométrie.Coordonnées, Pts() As PointF
+
+        'Un cercle sans rayon n'a pas de points à tracer
+        If Crc.Points Is Nothing Then Exit Function
+        N = Crc.Points.Count
+        If N < 2 Then Exit Function
+
+        'bloc servant à ajuster proprement la largeur de trait
+
+        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+            Pn.Width = Crc.Largeur * 0.1 * Zoom * EchEcran
+        Else
+            Pn.Width = Round(Crc.Largeur * 0.1 * Zoom * EchEcran)
+        End If
+
+        If Crc.Style Is Nothing Then
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+        Else
+            ReDim S(UBound(Crc.Style))
+
+            For I = 0 To UBound(Crc.Style)
+                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                    S(I) = Crc.Style(I) / Pn.Width
+                Else
+
+                    S(I) = EchEcran * Crc.Style(I) * Zoom
+                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
+                End If
+            Next I
+            Pn.DashPattern = S
+        End If
+
+        ' The circle lies in the sheet when its centre is at Profondeur and its normal, row 2 of
+        ' its Matrice, is seen along the depth axis: the same test as ListeEffacés.
+        Blc = ModuleGéométrie.Déplace(Crc.Centre.Coor, Matrice, Nothing)
+        Nrm = ModuleGéométrie.Déplace(New ModuleGéométrie.Coordonnées(Crc.Matrice(2, 0), Crc.Matrice(2, 1), Crc.Matrice(2, 2)), Matrice, Nothing)
+
+        If Abs(Blc.Z - Me.Profondeur) > 0.000001 Or Abs(Nrm.X) > 0.000001 Or Abs(Nrm.Y) > 0.000001 Then
+
+            DessineCercle3 = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
+                'a l'impression on ne trace rien
+                Exit Function
+            End If
+            Pn.Color = ModuleGlobal.CouleurEffacé
+            Pn.Width = Zoom
+            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
+            Pn.DashPattern = VSp
+
+        Else
+            DessineCercle3 = True
+        End If
+
+        If Not Crc.Visible Then
+
+            DessineCercle3 = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                'a l'impression on ne trace rien
+                Exit Function
+            ElseIf ModuleGlobal.VoirEffacés Then
+                Pn.Color = ModuleGlobal.CouleurEffacé
+            Else
+                Exit Function
+            End If
+
+        End If
+
+        If ModuleGlobal.Mode = "Assembler une figure" And Crc.Lien > 0 Then
+            DessineCercle3 = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Eclater une figure" And Crc.Lien = 0 Then
+            DessineCercle3 = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à Modifier" And Crc.Lien = 0 Then
+            DessineCercle3 = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Crc.Lien = ModuleGlobal.FigureCourante And Crc.Lien > 0 Then
+            DessineCercle3 = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à fusionner" And Crc.Lien = 0 Then
+            DessineCercle3 = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Fusionner figures" And (Crc.Lien = 0 Or Crc.Lien = ModuleGlobal.FigureCourante) Then
+            DessineCercle3 = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If Sélection Then Pn.Color = Color.Red
+
+        'Le cercle est tracé par ses points d'affichage ramenés dans la visée courante
+        ReDim Pts(N - 1)
+        For I = 1 To N
+            Blc = ModuleGéométrie.Déplace(Crc.Points(I), Matrice, Nothing)
+            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
+        Next I
+
+        Graphique.DrawLines(Pn, Pts)
+
+        If Sélection Then
+
+            Pn.Width = 0
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+            Graphique.DrawEllipse(Pn, New RectangleF(Pts(0).X - 3, Pts(0).Y - 3, 6, 6))
+
+            ' The arrow head at Alpha1 follows the last chord, as DessineDroite does at u1.
+            FH1 = Pts(N - 2).X
+            FV1 = Pts(N - 2).Y
+            FH2 = Pts(N - 1).X
+            FV2 = Pts(N - 1).Y
+            Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
+            W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
+            W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
+            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+            W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
+            W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
+            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+
+        End If
+
+        Pn.Dispose()
+
+    End Function
+
+    Private Function DessineCourbeBézier(ByVal Bz As ModuleGéométrie.Bézier, ByVal Graphique As Graphics, ByVal _
+        Sélection As Boolean) As Boolean
+
+        Dim Pn As New Pen(Bz.Couleur), Rc As Double
+        Dim FH1, FV1, FH2, FV2, W0, W1, S(), VSp() As Single, I, N As Integer
+        Dim Blc As ModuleGéométrie.Coordonnées, Pts() As PointF, Dedans As Boolean
+
+        'Une courbe non validée n'a pas de lieu à tracer
+        If Bz.Lieu Is Nothing Then Exit Function
+        N = Bz.Lieu.Count
+        If N < 2 Then Exit Function
+
+        'bloc servant à ajuster proprement la largeur de trait
+
+        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+            Pn.Width = Bz.Largeur * 0.1 * Zoom * EchEcran
+        Else
+            Pn.Width = Round(Bz.Largeur * 0.1 * Zoom * EchEcran)
+        End If
+
+        If Bz.Style Is Nothing Then
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+        Else
+            ReDim S(UBound(Bz.Style))
+
+            For I = 0 To UBound(Bz.Style)
+                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                    S(I) = Bz.Style(I) / Pn.Width
+                Else
+
+                    S(I) = EchEcran * Bz.Style(I) * Zoom
+                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
+                End If
+            Next I
+            Pn.DashPattern = S
+        End If
+
+        ' The curve lies in the sheet when every control point is at Profondeur, as ListeEffacés
+        ' tests it.
+        Dedans = True
+        For I = 1 To Bz.Réseau.Count
+            Blc = ModuleGéométrie.Déplace(Bz.Réseau(I), Matrice, Nothing)
+            If Abs(Blc.Z - Me.Profondeur) > 0.000001 Then Dedans = False
+        Next I
+
+        If Not Dedans Then
+
+            DessineCourbeBézier = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
+                'a l'impression on ne trace rien
+                Exit Function
+            End If
+            Pn.Color = ModuleGlobal.CouleurEffacé
+            Pn.Width = Zoom
+            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
+            Pn.DashPattern = VSp
+
+        Else
+            DessineCourbeBézier = True
+        End If
+
+        If Not Bz.Visible Then
+
+            DessineCourbeBézier = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                'a l'impression on ne trace rien
+                Exit Function
+            ElseIf ModuleGlobal.VoirEffacés Then
+                Pn.Color = ModuleGlobal.CouleurEffacé
+            Else
+                Exit Function
+            End If
+
+        End If
+
+        If ModuleGlobal.Mode = "Assembler une figure" And Bz.Lien > 0 Then
+            DessineCourbeBézier = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Eclater une figure" And Bz.Lien = 0 Then
+            DessineCourbeBézier = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à Modifier" And Bz.Lien = 0 Then
+            DessineCourbeBézier = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Bz.Lien = ModuleGlobal.FigureCourante And Bz.Lien > 0 Then
+            DessineCourbeBézier = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à fusionner" And Bz.Lien = 0 Then
+            DessineCourbeBézier = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Fusionner figures" And (Bz.Lien = 0 Or Bz.Lien = ModuleGlobal.FigureCourante) Then
+            DessineCourbeBézier = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If Sélection Then Pn.Color = Color.Red
+
+        'La courbe est tracée par les points de son lieu ramenés dans la visée courante
+        ReDim Pts(N - 1)
+        For I = 1 To N
+            Blc = ModuleGéométrie.Déplace(Bz.Lieu(I), Matrice, Nothing)
+            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
+        Next I
+
+        Graphique.DrawLines(Pn, Pts)
+
+        If Sélection Then
+
+            Pn.Width = 0
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+            Graphique.DrawEllipse(Pn, New RectangleF(Pts(0).X - 3, Pts(0).Y - 3, 6, 6))
+
+            FH1 = Pts(N - 2).X
+            FV1 = Pts(N - 2).Y
+            FH2 = Pts(N - 1).X
+            FV2 = Pts(N - 1).Y
+            Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
+            W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
+            W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
+            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+            W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
+            W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
+            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+
+            'Le polygone de contrôle (Réseau) est ajouté en trait mixte
+            ' A style array still at its zero default cannot make a dash pattern; the polygon is then
+            ' drawn solid.
+            On Error Resume Next
+            If Not Bz.StyleRéseau Is Nothing Then
+                ReDim S(UBound(Bz.StyleRéseau))
+                For I = 0 To UBound(Bz.StyleRéseau)
+                    S(I) = EchEcran * Bz.StyleRéseau(I) * Zoom
+                Next I
+                Pn.DashPattern = S
+            End If
+
+            If Bz.Réseau.Count > 1 Then
+                ReDim Pts(Bz.Réseau.Count - 1)
+                For I = 1 To Bz.Réseau.Count
+                    Blc = ModuleGéométrie.Déplace(Bz.Réseau(I), Matrice, Nothing)
+                    Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
+                    Graphique.DrawRectangle(Pn, Pts(I - 1).X - 2, Pts(I - 1).Y - 2, 4, 4)
+                Next I
+                Graphique.DrawLines(Pn, Pts)
+            End If
+
+        End If
+
+        Pn.Dispose()
+
+    End Function
+
+    Private Function dessineCourbeLT(ByVal Crb As ModuleGéométrie.CourbeLT, ByVal Graphique As Graphics, ByVal _
+        Sélection As Boolean) As Boolean
+
+        Dim Pn As New Pen(Crb.Couleur), Rc As Double
+        Dim FH1, FV1, FH2, FV2, W0, W1, S(), VSp() As Single, I, N As Integer
+        Dim Blc, T As ModuleGéométrie.Coordonnées, Pts() As PointF, Dedans As Boolean
+        Dim Tg As ModuleGéométrie.Droite
+
+        'Une courbe non validée n'a pas de points à tracer
+        If Crb.Points Is Nothing Then Exit Function
+        N = Crb.Points.Count
+        If N < 2 Then Exit Function
+
+        'bloc servant à ajuster proprement la largeur de trait
+
+        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+            Pn.Width = Crb.Largeur * 0.1 * Zoom * EchEcran
+        Else
+            Pn.Width = Round(Crb.Largeur * 0.1 * Zoom * EchEcran)
+        End If
+
+        If Crb.Style Is Nothing Then
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+        Else
+            ReDim S(UBound(Crb.Style))
+
+            For I = 0 To UBound(Crb.Style)
+                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                    S(I) = Crb.Style(I) / Pn.Width
+                Else
+
+                    S(I) = EchEcran * Crb.Style(I) * Zoom
+                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
+                End If
+            Next I
+            Pn.DashPattern = S
+        End If
+
+        ' The curve lies in the sheet when every point of its Lieu is at Profondeur, as
+        ' ListeEffacés tests it.
+        Dedans = True
+        For I = 1 To Crb.Lieu.Count
+            Blc = ModuleGéométrie.Déplace(Crb.Lieu(I), Matrice, Nothing)
+            If Abs(Blc.Z - Me.Profondeur) > 0.000001 Then Dedans = False
+        Next I
+
+        If Not Dedans Then
+
+            dessineCourbeLT = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
+                'a l'impression on ne trace rien
+                Exit Function
+            End If
+            Pn.Color = ModuleGlobal.CouleurEffacé
+            Pn.Width = Zoom
+            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
+            Pn.DashPattern = VSp
+
+        Else
+            dessineCourbeLT = True
+        End If
+
+        If Not Crb.Visible Then
+
+            dessineCourbeLT = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                'a l'impression on ne trace rien
+                Exit Function
+            ElseIf ModuleGlobal.VoirEffacés Then
+                Pn.Color = ModuleGlobal.CouleurEffacé
+            Else
+                Exit Function
+            End If
+
+        End If
+
+        If ModuleGlobal.Mode = "Assembler une figure" And Crb.Lien > 0 Then
+            dessineCourbeLT = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Eclater une figure" And Crb.Lien = 0 Then
+            dessineCourbeLT = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à Modifier" And Crb.Lien = 0 Then
+            dessineCourbeLT = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Crb.Lien = ModuleGlobal.FigureCourante And Crb.Lien > 0 Then
+            dessineCourbeLT = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à fusionner" And Crb.Lien = 0 Then
+            dessineCourbeLT = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Fusionner figures" And (Crb.Lien = 0 Or Crb.Lien = ModuleGlobal.FigureCourante) Then
+            dessineCourbeLT = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If Sélection Then Pn.Color = Color.Red
+
+        'La courbe est tracée par ses points d'affichage ramenés dans la visée courante
+        ReDim Pts(N - 1)
+        For I = 1 To N
+            Blc = ModuleGéométrie.Déplace(Crb.Points(I), Matrice, Nothing)
+            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
+        Next I
+
+        Graphique.DrawLines(Pn, Pts)
+
+        If Sélection Then
+
+            Pn.Width = 0
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+
+            FH1 = Pts(N - 2).X
+            FV1 = Pts(N - 2).Y
+            FH2 = Pts(N - 1).X
+            FV2 = Pts(N - 1).Y
+            Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
+            W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
+            W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
+            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+            W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
+            W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
+            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+
+            'Les points de passage sont marqués d'un rond
+            For I = 1 To Crb.Lieu.Count
+                Blc = ModuleGéométrie.Déplace(Crb.Lieu(I), Matrice, Nothing)
+                FH1 = Blc.X * Me.RapportGlobal + Me.H0 + Me.dH
+                FV1 = Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV)
+                Graphique.DrawEllipse(Pn, New RectangleF(FH1 - 3, FV1 - 3, 6, 6))
+            Next I
+
+            ' Each interval I shows its start tangent at Lieu(I) and its end tangent at Lieu(I + 1),
+            ' as the handles Lieu(I) + Tangentes0(I)/2 and Lieu(I + 1) − Tangentes1(I)/2 that the
+            ' curve editor drags.
+            If Not Crb.Tangentes0 Is Nothing Then
+                For I = 1 To Crb.Tangentes0.Count
+                    T = Crb.Lieu(I)
+                    Tg = New ModuleGéométrie.Droite(0, 1)
+                    Tg.Pt0 = T
+                    Tg.Pt1 = New ModuleGéométrie.Coordonnées(T.X + Crb.Tangentes0(I).X / 2, T.Y + Crb.Tangentes0(I).Y / 2, T.Z + Crb.Tangentes0(I).Z / 2)
+                    DessineTangente(Tg, ModuleGlobal.CouleurTangente, Graphique)
+                Next I
+            End If
+
+            If Not Crb.Tangentes1 Is Nothing Then
+                For I = 1 To Crb.Tangentes1.Count
+                    T = Crb.Lieu(I + 1)
+                    Tg = New ModuleGéométrie.Droite(0, 1)
+                    Tg.Pt0 = T
+                    Tg.Pt1 = New ModuleGéométrie.Coordonnées(T.X - Crb.Tangentes1(I).X / 2, T.Y - Crb.Tangentes1(I).Y / 2, T.Z - Crb.Tangentes1(I).Z / 2)
+                    DessineTangente(Tg, ModuleGlobal.CouleurTangente, Graphique)
+                Next I
+            End If
+
+        End If
+
+        Pn.Dispose()
+
+    End Function
 
     Private Sub DessineTangente(ByVal Drt As ModuleGéométrie.Droite, ByVal Couleur As Color, ByVal Graphique As Graphics)
 
@@ -1203,7 +1719,7 @@ Public Class Dessin
         W0 = Arc.Rayon * 2 * Me.RapportGlobal
         ' An arc is skipped when the pen is wider than its diameter. Angles are in radians,
         ' negated because screen Y points down, and the sweep runs from Alpha0 to Alpha1.
-        If Stylo.Width < W0 Then Graphique.DrawArc(Stylo, FH1, FV1, W0, W0, -Arc.Alpha0 * 180 / PI, -(Arc.Alpha1 - Arc.Alpha0) * 180 / PI)
+        If Stylo.Width < W0 Then Graphique.DrawArc(Stylo, FH1, FV1, W0, W0, CSng(-Arc.Alpha0 * 180 / PI), CSng(-(Arc.Alpha1 - Arc.Alpha0) * 180 / PI))
         'les angles sont inversés sur l'écran par rapport au programme
 
     End Sub
@@ -1434,6 +1950,252 @@ Public Class Dessin
 
     End Sub
 
+    Private Sub DessineCote(ByVal Cte As ModuleGéométrie.Cote, ByVal Graphique As Graphics)
+
+        Dim Stylo As Pen, Couleur As Color, Tdf As Byte, Txt, Fmt As String, Police As Font
+        Dim Ligne, Rappel As ModuleGéométrie.Droite, Arc As ModuleGéométrie.Cercle
+        Dim A, B, Pc, FA, FB As ModuleGéométrie.Coordonnées, V As ModuleGéométrie.Vecteur
+        Dim L, Dépassement, D, Nx, Ny, Alpha As Double
+
+        'Toute la cote est en coordonnées de planche, comme un texte: pas de passage par Matrice.
+
+        Couleur = Cte.Couleur
+        If Couleur.Equals(Color.Empty) Then Couleur = ModuleGlobal.CouleurParDéfaut
+        Stylo = New Pen(Couleur)
+        Stylo.Width = 0.1 * Zoom * EchEcran
+        Tdf = Cte.TailleDesFlèches
+        If Tdf = 0 Then Tdf = ModuleGlobal.TailleDesFlèches
+
+        ' The extension lines run 2 mm of sheet past the dimension line.
+        Dépassement = 2 / EchDessin
+
+        A = Cte.PointA.Coor
+        B = Cte.PointB.Coor
+        Pc = Cte.PointCote.Coor
+
+        Select Case Cte.Type
+
+            Case 3
+                'Cote sur cercle: le diamètre qui passe par le point de cote, flèches sur le cercle
+                Arc = Cte.Cercle
+                V = New ModuleGéométrie.Vecteur(Arc.Centre.Coor, Pc)
+                If V.Longueur = 0 Then V = New ModuleGéométrie.Vecteur(1, 0, 0)
+                V.Longueur = Arc.Rayon
+                Ligne = New ModuleGéométrie.Droite(0, 1)
+                Ligne.Pt0 = New ModuleGéométrie.Coordonnées(Arc.Vecteur.X - V.X, Arc.Vecteur.Y - V.Y, Arc.Vecteur.Z)
+                Ligne.Pt1 = New ModuleGéométrie.Coordonnées(Arc.Vecteur.X + V.X, Arc.Vecteur.Y + V.Y, Arc.Vecteur.Z)
+                DessineSegment(Ligne, Graphique, Stylo)
+                DessineFlèche(Ligne, Graphique, Couleur, Tdf, 2)
+
+                ' A dimension point outside the circle is joined to it by a leader.
+                If ModuleGéométrie.DistPP(Arc.Centre.Coor, Pc) > Arc.Rayon Then
+                    Rappel = New ModuleGéométrie.Droite(0, 1)
+                    Rappel.Pt0 = Ligne.Pt1
+                    Rappel.Pt1 = Pc
+                    DessineSegment(Rappel, Graphique, Stylo)
+                End If
+
+            Case 32, 33
+                'Cote d'angle: l'arc de cote entre les deux droites DroiteA et DroiteB
+                Arc = Cte.Cercle
+                If Cte.Type = 33 Then
+                    ' The complement (Valeur = 360 − Valeur) is the rest of the turn, from Alpha1
+                    ' round to Alpha0.
+                    Alpha = Arc.Alpha0
+                    Arc.Alpha0 = Arc.Alpha1
+                    If Arc.Alpha1 >= Alpha Then Arc.Alpha1 = Alpha + 2 * PI Else Arc.Alpha1 = Alpha - 2 * PI
+                End If
+                DessineSegment(Cte.DroiteA, Graphique, Stylo)
+                DessineSegment(Cte.DroiteB, Graphique, Stylo)
+                DessineArc(Arc, Graphique, Stylo)
+                DessineFlèche(Arc, Graphique, Couleur, Tdf, 2)
+
+            Case Else
+                'Cotes linéaires: 11 horizontale, 12 verticale, 1 (ou 0) oblique parallèle à AB.
+                ' FA and FB are the feet of the extension lines on the dimension line through
+                ' PointCote.
+                Select Case Cte.Type
+                    Case 11
+                        FA = New ModuleGéométrie.Coordonnées(A.X, Pc.Y, A.Z)
+                        FB = New ModuleGéométrie.Coordonnées(B.X, Pc.Y, B.Z)
+                    Case 12
+                        FA = New ModuleGéométrie.Coordonnées(Pc.X, A.Y, A.Z)
+                        FB = New ModuleGéométrie.Coordonnées(Pc.X, B.Y, B.Z)
+                    Case Else
+                        FA = A
+                        FB = B
+                        L = ModuleGéométrie.DistPP(A, B)
+                        If L > 0 Then
+                            ' (Nx, Ny) is the unit normal of AB; D is how far PointCote lies off AB.
+                            Nx = -(B.Y - A.Y) / L
+                            Ny = (B.X - A.X) / L
+                            D = (Pc.X - A.X) * Nx + (Pc.Y - A.Y) * Ny
+                            FA = New ModuleGéométrie.Coordonnées(A.X + D * Nx, A.Y + D * Ny, A.Z)
+                            FB = New ModuleGéométrie.Coordonnées(B.X + D * Nx, B.Y + D * Ny, B.Z)
+                        End If
+                End Select
+
+                'Lignes d'attache, du point coté jusqu'un peu au delà de la ligne de cote
+                L = ModuleGéométrie.DistPP(A, FA)
+                If L > 0 Then
+                    Rappel = New ModuleGéométrie.Droite(0, 1)
+                    Rappel.Pt0 = A
+                    Rappel.Pt1 = FA
+                    Rappel.u1 = 1 + Dépassement / L
+                    DessineSegment(Rappel, Graphique, Stylo)
+                End If
+                L = ModuleGéométrie.DistPP(B, FB)
+                If L > 0 Then
+                    Rappel = New ModuleGéométrie.Droite(0, 1)
+                    Rappel.Pt0 = B
+                    Rappel.Pt1 = FB
+                    Rappel.u1 = 1 + Dépassement / L
+                    DessineSegment(Rappel, Graphique, Stylo)
+                End If
+
+                'Ligne de cote et ses flèches
+                Ligne = New ModuleGéométrie.Droite(0, 1)
+                Ligne.Pt0 = FA
+                Ligne.Pt1 = FB
+                L = ModuleGéométrie.DistPP(FA, FB)
+                If L > 0 Then
+                    ' When the two arrows do not fit between the extension lines, the line runs
+                    ' on outside them and DessineFlèche turns the arrows round (u0 < 0, u1 > 1).
+                    If L * EchDessin < 3 * Tdf Then
+                        Ligne.u0 = -2 * Tdf / EchDessin / L
+                        Ligne.u1 = 1 + 2 * Tdf / EchDessin / L
+                    End If
+                    DessineSegment(Ligne, Graphique, Stylo)
+                    DessineFlèche(Ligne, Graphique, Couleur, Tdf, 2)
+                End If
+
+        End Select
+
+        'Le texte: celui imposé (sans la marque "absolu"), sinon la valeur formatée
+        Txt = Cte.Text
+        If InStr(Txt, "absolu") > 0 Then Txt = Microsoft.VisualBasic.Left(Txt, InStr(Txt, "absolu") - 1)
+        If Txt = "" Then
+            Fmt = Cte.Format
+            If Fmt = "" Then Fmt = ModuleGlobal.FormatCote
+            If Cte.Type = 32 Or Cte.Type = 33 Then
+                ' Angles are kept in degrees (MnuCoteComplément takes 360 − Valeur), so Unité does not apply.
+                Txt = Microsoft.VisualBasic.Format(Cte.Valeur, Fmt) & "°"
+            Else
+                Txt = Microsoft.VisualBasic.Format(Cte.Valeur / ModuleGlobal.Unité, Fmt)
+            End If
+        End If
+        Police = Cte.Police
+        If Police Is Nothing Then Police = ModuleGlobal.Police
+        DessineTexte(Txt, "", Cte.PointTexte.Coor, Police, Graphique, Couleur, 0, False, False)
+
+        Stylo.Dispose()
+
+    End Sub
+
+    Private Sub DessineSymbole(ByVal Smb As ModuleGéométrie.Symbole, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+
+        Dim Couleur As Color, Stylo As Pen, El, P As Object, Ech, Co, Si As Double, I As Integer
+        Dim Drt As ModuleGéométrie.Droite, Arc As ModuleGéométrie.Cercle, Zn As ModuleGéométrie.Zone
+        Dim Txt As ModuleGéométrie.Texte, Cont, Lien As Collection, Lieu As Collection, Pts() As PointF
+        Dim Blc As ModuleGéométrie.Coordonnées
+
+        If Smb.Géométrie Is Nothing Then Exit Sub
+
+        Couleur = Smb.Couleur
+        If Couleur.Equals(Color.Empty) Then Couleur = ModuleGlobal.CouleurParDéfaut
+        If Sélection Then Couleur = Color.Red
+
+        ' The symbol is drawn in sheet millimetres, like the texts it carries, so its size does not
+        ' follow the drawing scale. Each local point (x, y) is turned by Orientation and moved to
+        ' Position, in sheet coordinates.
+        Ech = 1 / EchDessin
+        Co = Cos(Smb.Orientation)
+        Si = Sin(Smb.Orientation)
+        Dim Placer As Func(Of Object, ModuleGéométrie.Coordonnées) = Function(C As Object) New ModuleGéométrie.Coordonnées( _
+            Smb.Position.X + (C.X * Co - C.Y * Si) * Ech, Smb.Position.Y + (C.X * Si + C.Y * Co) * Ech, Smb.Position.Z)
+
+        For Each El In Smb.Géométrie
+            Select Case El.GetType.ToString
+
+                Case "Vallevo.ModuleGéométrie+Droite"
+                    Drt = CType(El, ModuleGéométrie.Droite)
+                    Drt.Pt0 = Placer(Drt.Pt0)
+                    Drt.Pt1 = Placer(Drt.Pt1)
+                    Stylo = New Pen(Couleur, Drt.Largeur * 0.1 * Zoom * EchEcran)
+                    DessineSegment(Drt, Graphique, Stylo)
+                    Stylo.Dispose()
+
+                Case "Vallevo.ModuleGéométrie+Cercle"
+                    Arc = CType(El, ModuleGéométrie.Cercle)
+                    Blc = Placer(Arc.Vecteur)
+                    Arc.Vecteur = New ModuleGéométrie.Vecteur(Blc.X, Blc.Y, Blc.Z)
+                    Arc.Rayon = Arc.Rayon * Ech
+                    Arc.Alpha0 = Arc.Alpha0 + Smb.Orientation
+                    Arc.Alpha1 = Arc.Alpha1 + Smb.Orientation
+                    Stylo = New Pen(Couleur, Arc.Largeur * 0.1 * Zoom * EchEcran)
+                    DessineArc(Arc, Graphique, Stylo)
+                    Stylo.Dispose()
+
+                Case "Vallevo.ModuleGéométrie+CourbeLT", "Vallevo.ModuleGéométrie+Bézier"
+                    'Les courbes sont tracées par leurs points d'affichage
+                    If El.GetType.ToString = "Vallevo.ModuleGéométrie+Bézier" Then Lieu = El.Lieu Else Lieu = El.Points
+                    If Not Lieu Is Nothing Then
+                        If Lieu.Count > 1 Then
+                            ReDim Pts(Lieu.Count - 1)
+                            For I = 1 To Lieu.Count
+                                Blc = Placer(Lieu(I))
+                                Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
+                            Next I
+                            Stylo = New Pen(Couleur, El.Largeur * 0.1 * Zoom * EchEcran)
+                            Graphique.DrawLines(Stylo, Pts)
+                            Stylo.Dispose()
+                        End If
+                    End If
+
+                Case "Vallevo.ModuleGéométrie+Zone"
+                    Zn = CType(El, ModuleGéométrie.Zone)
+                    If Not Zn.Contour Is Nothing Then
+                        Cont = New Collection
+                        For Each P In Zn.Contour
+                            Cont.Add(Placer(P))
+                        Next P
+                        Zn.Contour = Cont
+                        ' A symbol colour (chosen, or the grey of a hidden symbol) also fills its zones.
+                        If Not Smb.Couleur.Equals(Color.Empty) Then Zn.Couleur = Smb.Couleur
+                        DessineZone2D(Zn, Graphique, 0, Sélection)
+                    End If
+
+            End Select
+        Next El
+
+        'Les écritures du symbole (nomenclature), placées avec lui
+        If Not Smb.Ecritures Is Nothing Then
+            For Each Txt In Smb.Ecritures
+                If Sélection Or Not Smb.Couleur.Equals(Color.Empty) Then Txt.Couleur = Couleur
+                If Txt.Police Is Nothing Then Txt.Police = ModuleGlobal.Police
+                DessineTexte(Txt.Chaine, "", Placer(Txt.Position), Txt.Police, Graphique, Txt.Couleur, Txt.Alignement, False, False)
+            Next Txt
+        End If
+
+        ' Links: item 1 says whether the link is set, item 3 is its line in sheet coordinates (see
+        ' Transformer). The referent link also gets the reference triangle at its start.
+        For I = 1 To 2
+            If I = 1 Then Lien = Smb.LienPrincipal Else Lien = Smb.LienRéférent
+            If Not Lien Is Nothing Then
+                If Lien.Count > 2 Then
+                    If Lien(1) Then
+                        Drt = Lien(3)
+                        Stylo = New Pen(Couleur, 0.1 * Zoom * EchEcran)
+                        DessineSegment(Drt, Graphique, Stylo)
+                        Stylo.Dispose()
+                        If I = 2 Then DessineRéférence(Drt, Graphique, Couleur, ModuleGlobal.TailleDesFlèches)
+                    End If
+                End If
+            End If
+        Next I
+
+    End Sub
+
     Public Sub Reformater(ByVal Largeur As Integer, ByVal Hauteur As Integer)
 
 
@@ -1474,6 +2236,100 @@ Public Class Dessin
         Me.CentrageV = V0 / EchEcran
 
         Encadrement()
+
+    End Sub
+
+    ''' <summary>
+    ''' Encadrement rebuilds the 13 items of Bordure in drawing units from the paper size, the
+    ''' centring and the scale: 1–4 the frame at Marge, 5–11 the title strip and the projection
+    ''' symbol, 12–13 the two circles of that symbol. It also empties Grille so the grid follows.
+    ''' </summary>
+    Public Sub Encadrement()
+
+        Dim Crc As ModuleGéométrie.Cercle, M, Lg, Ht As Double
+
+        ' A sheet point given in millimetres from the left and from the bottom edge of the paper
+        ' becomes H = (mm − CentrageH)/EchDessin and V = (CentrageV − HauteurPapier + mm)/EchDessin,
+        ' the bounds used by the line tools (Planche.11).
+        Dim Trait As Func(Of Double, Double, Double, Double, ModuleGéométrie.Droite) = _
+            Function(H1 As Double, V1 As Double, H2 As Double, V2 As Double)
+                Dim Drt As New ModuleGéométrie.Droite(0, 1)
+                Drt.Pt0 = New ModuleGéométrie.Coordonnées((H1 - CentrageH) / EchDessin, (CentrageV - HauteurPapier + V1) / EchDessin, Profondeur)
+                Drt.Pt1 = New ModuleGéométrie.Coordonnées((H2 - CentrageH) / EchDessin, (CentrageV - HauteurPapier + V2) / EchDessin, Profondeur)
+                Return Drt
+            End Function
+
+        M = ModuleGlobal.Marge
+        Lg = LargeurPapier
+        Ht = HauteurPapier
+
+        Bordure = New Collection
+        Grille = New Collection
+
+        'Le cadre
+        Bordure.Add(Trait(M, M, Lg - M, M))
+        Bordure.Add(Trait(Lg - M, M, Lg - M, Ht - M))
+        Bordure.Add(Trait(Lg - M, Ht - M, M, Ht - M))
+        Bordure.Add(Trait(M, Ht - M, M, M))
+
+        'Le cartouche: une bande de 10 mm en bas du cadre, séparée en cases pour le symbole de
+        'projection, l'échelle et le titre (les textes sont placés par DessineTout)
+        Bordure.Add(Trait(M, M + 10, Lg - M, M + 10))
+        Bordure.Add(Trait(M + 22, M, M + 22, M + 10))
+        Bordure.Add(Trait(M + 70, M, M + 70, M + 10))
+
+        'Le symbole de projection: le tronc de cône vu de face...
+        Bordure.Add(Trait(M + 3, M + 3, M + 10, M + 1.5))
+        Bordure.Add(Trait(M + 10, M + 1.5, M + 10, M + 8.5))
+        Bordure.Add(Trait(M + 10, M + 8.5, M + 3, M + 7))
+        Bordure.Add(Trait(M + 3, M + 7, M + 3, M + 3))
+
+        '...et vu de côté: deux cercles, dans le plan de la planche pour DessineArc
+        Crc = New ModuleGéométrie.Cercle(0, 2 * PI)
+        Crc.Rayon = 3.5 / EchDessin
+        Crc.Vecteur = New ModuleGéométrie.Vecteur((M + 16.5 - CentrageH) / EchDessin, (CentrageV - Ht + M + 5) / EchDessin, Profondeur)
+        Bordure.Add(Crc)
+        Crc = New ModuleGéométrie.Cercle(0, 2 * PI)
+        Crc.Rayon = 2 / EchDessin
+        Crc.Vecteur = New ModuleGéométrie.Vecteur((M + 16.5 - CentrageH) / EchDessin, (CentrageV - Ht + M + 5) / EchDessin, Profondeur)
+        Bordure.Add(Crc)
+
+    End Sub
+
+    ''' <summary>
+    ''' Grillager fills Grille with the lines at every multiple of EcartementDeGrille inside the
+    ''' frame, the same multiples the click and move snap rounds to.
+    ''' </summary>
+    Public Sub Grillager()
+
+        Dim Hmin, Hmax, Vmin, Vmax As Double, K As Long, Drt As ModuleGéométrie.Droite
+
+        ' A cancelled spacing input leaves 0, which would divide the snap by 0. The grid then goes
+        ' back to 10 mm of paper.
+        If EcartementDeGrille <= 0 Then EcartementDeGrille = 10 / EchDessin
+
+        Grille = New Collection
+
+        Hmin = (ModuleGlobal.Marge - CentrageH) / EchDessin
+        Hmax = (LargeurPapier - ModuleGlobal.Marge - CentrageH) / EchDessin
+        Vmin = (CentrageV - HauteurPapier + ModuleGlobal.Marge) / EchDessin
+        Vmax = (CentrageV - ModuleGlobal.Marge) / EchDessin
+
+        'Les verticales
+        For K = Ceiling(Hmin / EcartementDeGrille) To Floor(Hmax / EcartementDeGrille)
+            Drt = New ModuleGéométrie.Droite(0, 1)
+            Drt.Pt0 = New ModuleGéométrie.Coordonnées(K * EcartementDeGrille, Vmin, Profondeur)
+            Drt.Pt1 = New ModuleGéométrie.Coordonnées(K * EcartementDeGrille, Vmax, Profondeur)
+            Grille.Add(Drt)
+        Next K
+
+        'Les horizontales
+        For K = Ceiling(Vmin / EcartementDeGrille) To Floor(Vmax / EcartementDeGrille)
+            Drt = New ModuleGéométrie.Droite(0, 1)
+            Drt.Pt0 = New ModuleGéométrie.Coordonnées(Hmin, K * EcartementDeGrille, Profondeur)
+            Drt.Pt1 = New ModuleGéométrie.Coordonnées(Hmax, K * EcartementDeGrille, Profondeur)
+            Grille.Add(Drt)
+        Next K
 
     End Sub
 

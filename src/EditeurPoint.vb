@@ -127,6 +127,11 @@ Partial Public Class EditeurPoint
         HelpProvider1.SetHelpNavigator(Me, Windows.Forms.HelpNavigator.KeywordIndex)
     End Sub
 
+    Private Sub MnuCopier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' The point in internal units, which MnuColler pastes back as it is.
+        PointCopié = New Coordonnées(X, Y, Z)
+    End Sub
+
     Private Sub MnuColler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuColler.Click
         ValX = PointCopié.X
         valY = PointCopié.Y

@@ -470,12 +470,12 @@ Partial Public Class FeuilleMère
         NuméroPlanche = 0
         '
         Racine = "Nouveau"
-        ' Fichier is formed from DernierChemin and Racine with nothing put between them.
-        Fichier = DernierChemin & Racine & ".cao"
+        ' Fichier is formed from DernierChemin and Racine, as the save paths are.
+        Fichier = DernierChemin & "\" & Racine & ".cao"
         Me.Text = Racine
         '
-        Dim Réglages As FeuilleProjet
-        Réglages = New FeuilleProjet
+        Dim Réglages As FeuilleOptions
+        Réglages = New FeuilleOptions
         Réglages.ShowDialog()
         Réglages.Dispose()
         '
@@ -504,6 +504,215 @@ Partial Public Class FeuilleMère
         End If
         ' The dialog is released on every path, whether the save was done, refused or cancelled.
         b.Dispose()
+        '
+    End Sub
+    '
+    ''' <summary>
+    ''' Sets what the other windows read from the start: Fmère, the recent files and the automatic
+    ''' reopening kept in the settings, the last folder and a starting space.
+    ''' </summary>
+    Private Sub FeuilleMère_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' RécentsUpdate, FeuilleOptions, Planche and QuatreVues reach this window through Fmère.
+        Fmère = Me
+        HelpProvider1.HelpNamespace = ChmPath & "\Vallevo.chm"
+        HelpProvider1.SetHelpNavigator(Me, HelpNavigator.KeywordIndex)
+        Me.Text = Appli
+        '
+        ' The list is read back in the order RécentsUpdate saved it, newest first.
+        FichiersRécents = New Collection
+        Dim j As Integer
+        For j = 1 To CInt(GetSetting(Appli, "Récents", "Liste", "0"))
+            FichiersRécents.Add(GetSetting(Appli, "Récents", "Fichier" & j, ""))
+        Next j
+        ' FeuilleOptions saves this choice under the same key.
+        OptionChargementInitialAutomatique = CBool(GetSetting(Appli, "Options", "ChargementAutomatique", "False"))
+        '
+        ' The rule of Lecture: MesPlans if it exists, otherwise MesDocuments.
+        If System.IO.Directory.Exists(MesPlans) Then DernierChemin = MesPlans Else DernierChemin = MesDocuments
+        ' The space shown by default in FeuilleOptions. With every bound at 0 the 3D views would get
+        ' a scale of 0.
+        Espace = New StructureEspace(-100, 100, -100, 100, -100, 100)
+        '
+        ' Automatic reopening of the newest file, when the option is set and the file is still there.
+        If OptionChargementInitialAutomatique And FichiersRécents.Count > 0 Then
+            If System.IO.File.Exists(FichiersRécents(1)) Then Lecture(FichiersRécents(1))
+        End If
+    End Sub
+    '
+    Private Sub MnuFichierOuvrir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierOuvrir.Click
+        '
+        HelpProvider1.SetHelpKeyword(Me, "Ouvrir")
+        '
+        Dim b As OpenFileDialog
+        b = New OpenFileDialog
+        b.InitialDirectory = DernierChemin
+        b.Title = "OUVRIR"
+        ' "Tous les fichiers" lets an older micoplan3.1 file be chosen. Lecture sorts files by header.
+        b.Filter = "Fichiers de dessin (*.cao)|*.cao|Tous les fichiers (*.*)|*.*"
+        If b.ShowDialog() = DialogResult.OK Then
+            Fichier = b.FileName
+            Lecture(b.FileName)
+        End If
+        b.Dispose()
+        '
+    End Sub
+    '
+    Private Sub MnuFichierDernier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierDernier.Click
+        HelpProvider1.SetHelpKeyword(Me, "Dernier")
+        ' The newest file is the first of the recent list, so the first Récents item opens it, or
+        ' reports it when it is gone.
+        MnuFichierRécent1.PerformClick()
+    End Sub
+    '
+    ''' <summary>
+    ''' One handler for the eight Récents items. The position comes from the clicked item: while a
+    ''' window is open, the menu shown is a merged copy, and its items are not these fields.
+    ''' </summary>
+    Private Sub MnuFichierRécent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierRécent1.Click, MnuFichierRécent2.Click, MnuFichierRécent3.Click, MnuFichierRécent4.Click, MnuFichierRécent5.Click, MnuFichierRécent6.Click, MnuFichierRécent7.Click, MnuFichierRécent8.Click
+        HelpProvider1.SetHelpKeyword(Me, "Récents")
+        Dim N As Integer = CType(sender, MenuItem).Index + 1
+        If N > FichiersRécents.Count Then Exit Sub
+        ' The path is copied first: Lecture calls RécentsUpdate, which reorders the list.
+        Dim Chemin As String = FichiersRécents(N)
+        If System.IO.File.Exists(Chemin) Then
+            Fichier = Chemin
+            Lecture(Chemin)
+        Else
+            MsgBox(Chemin & vbCr & "Fichier introuvable", MsgBoxStyle.Critical, "FICHIER")
+            ' The missing file leaves the list, in memory and in the settings, as RécentsUpdate
+            ' writes them.
+            FichiersRécents.Remove(N)
+            SaveSetting(Appli, "Récents", "Liste", FichiersRécents.Count)
+            For j As Integer = 1 To FichiersRécents.Count
+                SaveSetting(Appli, "Récents", "Fichier" & j, FichiersRécents(j))
+            Next j
+        End If
+    End Sub
+    '
+    Private Sub MnuFichierRécents_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFichierRécents.Select
+        HelpProvider1.SetHelpKeyword(Me, "Récents")
+        ' One visible item per recent file, newest first. The items are those of the menu that
+        ' raised the event, which is a merged copy while a window is open.
+        Dim Récents As MenuItem = CType(sender, MenuItem)
+        Dim k As Integer
+        For k = 1 To Récents.MenuItems.Count
+            Récents.MenuItems(k - 1).Visible = k <= FichiersRécents.Count
+            If k <= FichiersRécents.Count Then Récents.MenuItems(k - 1).Text = FichiersRécents(k)
+        Next k
+    End Sub
+    '
+    Private Sub MnuFichier_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFichier.Click, MnuFichier.Select
+        HelpProvider1.SetHelpKeyword(Me, "Fichier")
+        ' The items are taken from the menu that raised the event, at the places they hold here.
+        Dim Fichiers As MenuItem = CType(sender, MenuItem)
+        Fichiers.MenuItems(MnuFichierEnregistrer.Index).Enabled = Géométrie.Count > 0 Or Me.MdiChildren.Length > 0
+        Fichiers.MenuItems(MnuFichierDernier.Index).Enabled = FichiersRécents.Count > 0
+        Fichiers.MenuItems(MnuFichierRécents.Index).Enabled = FichiersRécents.Count > 0
+    End Sub
+    '
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        ' Effacer la liste des fichiers récents, in memory and in the settings that Load reads.
+        FichiersRécents = New Collection
+        SaveSetting(Appli, "Récents", "Liste", FichiersRécents.Count)
+    End Sub
+    '
+    Private Sub MenuContextuel_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuContextuel.Popup
+        MenuItem1.Enabled = FichiersRécents.Count > 0
+    End Sub
+    '
+    Private Sub MnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOptions.Click
+        HelpProvider1.SetHelpKeyword(Me, "Options")
+        Dim Options As New FeuilleOptions
+        Options.ShowDialog()
+        Options.Dispose()
+        ' As the 3D window's own Options does, its views are framed again for the new space, and
+        ' every window is repainted with the new colours.
+        Dim f As Form
+        For Each f In Me.MdiChildren
+            If f.GetType.ToString = "Vallevo.QuatreVues" Then Vues4.Cadrage()
+            f.Refresh()
+        Next
+    End Sub
+    '
+    Private Sub MnuFenêtres_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFenêtres.Select
+        HelpProvider1.SetHelpKeyword(Me, "Fenêtres")
+        ' Espace 3D opens at most one 3D window, so it is offered only while none is open.
+        Dim TrouvéVues4 As Boolean = False
+        Dim c As Form
+        For Each c In Me.MdiChildren
+            If c.GetType.ToString = "Vallevo.QuatreVues" Then TrouvéVues4 = True
+        Next
+        CType(sender, MenuItem).MenuItems(MnuFenêtreEspace3D.Index).Enabled = Not TrouvéVues4
+    End Sub
+    '
+    Private Sub MnuGuide_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuGuide.Click
+        '
+        System.Windows.Forms.Help.ShowHelp(Me, ChmPath & "\Vallevo.chm", HelpNavigator.TableOfContents)
+        '
+    End Sub
+    '
+    Private Sub MnuNorme_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuNorme.Click
+        ' The norms file that EditeurNorme opens.
+        System.Windows.Forms.Help.ShowHelp(Me, ChmPath & "\Normalisation.chm")
+        '
+    End Sub
+    '
+    Private Sub FeuilleMère_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        ' KeyPreview also brings here the keys typed in the windows. Ctrl+O, Ctrl+S and Ctrl+N open,
+        ' save and start a project as the Fichier menu does.
+        If e.Control Then
+            Select Case e.KeyCode
+                Case Keys.O : MnuFichierOuvrir.PerformClick() : e.Handled = True
+                Case Keys.S : MnuFichierEnregistrer.PerformClick() : e.Handled = True
+                Case Keys.N : MnuFichierNouveau.PerformClick() : e.Handled = True
+            End Select
+        End If
+    End Sub
+    '
+    ''' <summary>
+    ''' True while a close started by WM_CLOSE goes on, once the save question has been answered.
+    ''' </summary>
+    Private SauvegardeProposée As Boolean = False
+    '
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        ' WM_CLOSE (&H10) comes before every Closing event, and WinForms raises the sheets' Closing
+        ' before this window's own. The save question is therefore asked here first, and Cancel
+        ' stops the close before any sheet asks about its elements.
+        If m.Msg = &H10 Then
+            Dim Fermeture As New System.ComponentModel.CancelEventArgs
+            FeuilleMère_Closing(Me, Fermeture)
+            If Fermeture.Cancel Then Exit Sub
+            SauvegardeProposée = True
+            MyBase.WndProc(m)
+            ' A sheet may still refuse to close. The next close then asks again.
+            SauvegardeProposée = False
+            Exit Sub
+        End If
+        MyBase.WndProc(m)
+    End Sub
+    '
+    Private Sub FeuilleMère_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        '
+        HelpProvider1.SetHelpKeyword(Me, "Quitter")
+        ' Already asked by WndProc for this close.
+        If SauvegardeProposée Then Exit Sub
+        '
+        If Me.ActiveMdiChild Is Nothing Then
+        Else
+            ' The question of Nouveau. Yes saves first, No quits without saving, and Cancel keeps
+            ' the project open.
+            Dim msg As MsgBoxResult = MsgBox("Enregistrer le projet en cours", _
+                MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, _
+                "Quitter")
+            If msg = MsgBoxResult.Yes Then
+                If Racine = "Nouveau" Then
+                    MnuFichierEnregistrer.PerformClick()
+                Else
+                    Sauvegarde(DernierChemin & "\" & Racine & ".cao")
+                End If
+            End If
+            If msg = MsgBoxResult.Cancel Then e.Cancel = True
+        End If
         '
     End Sub
     '

@@ -194,6 +194,47 @@ Partial Public Class FeuilleMère
 
     End Sub
 
+    ''' <summary>
+    ''' Reads a micoplan3.1 file, an older format that no code here writes. After its header it
+    ''' holds only the geometry stream of the current format: a count, then for each element its
+    ''' full type name and its fields in the order of the Lire routines. No space, options, windows
+    ''' or links follow. Lines, circles and curves get the current styles and widths through
+    ''' ConvertisseurTrait.
+    ''' </summary>
+    Private Sub LireMiCôPlan3(ByVal FF As Integer)
+
+        Dim N, Nombre As Integer
+        Dim T As String = ""
+        Dim Elément As Object
+
+        Input(FF, Nombre)
+        Géométrie = New Collection
+        For N = 1 To Nombre
+            Input(FF, T)
+            Elément = Nothing
+            Select Case T
+                Case "Vallevo.ModuleGéométrie+Point3D" : Elément = LirePoint(FF)
+                Case "Vallevo.ModuleGéométrie+Droite" : Elément = LireDroite(FF) : ConvertisseurTrait(Elément)
+                Case "Vallevo.ModuleGéométrie+Cercle" : Elément = LireCercle(FF) : ConvertisseurTrait(Elément)
+                Case "Vallevo.ModuleGéométrie+Bézier" : Elément = LireBézier(FF) : ConvertisseurTrait(Elément)
+                Case "Vallevo.ModuleGéométrie+CourbeLT" : Elément = LireCourbeLT(FF) : ConvertisseurTrait(Elément)
+                Case "Vallevo.ModuleGéométrie+SurfaceBézier" : Elément = LireCarreau(FF)
+                Case "Vallevo.ModuleGéométrie+Surface" : Elément = LireSurface(FF)
+                Case "Vallevo.ModuleGéométrie+Plan" : Elément = LirePlan(FF)
+                Case "Vallevo.ModuleGéométrie+Cote" : Elément = LireCote(FF)
+                Case "Vallevo.ModuleGéométrie+Texte" : Elément = LireTexte(FF)
+                Case "Vallevo.ModuleGéométrie+Zone" : Elément = LireZone(FF)
+                Case "Vallevo.ModuleGéométrie+Symbole" : Elément = LireSymbole(FF)
+            End Select
+            ' As in Lecture, an unknown tag reads nothing and adds nothing.
+            If Elément IsNot Nothing Then Géométrie.Add(Elément)
+        Next
+
+        Traçabilité = New Collection
+        PetitPoucet()
+
+    End Sub
+
 
     Private Sub EcrirePoint(ByVal FF As Integer, ByVal Pt As ModuleGéométrie.Point3D)
 

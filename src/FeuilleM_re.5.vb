@@ -175,6 +175,46 @@ Partial Public Class FeuilleMère
         Write(FF, Car.Largeur)
         Write(FF, Car.Visible)
     End Sub
+    ''' <summary>
+    ''' Mirrors EcrireCarreau: the networks, the Trame by its upper bounds, three colours, two styles,
+    ''' the width and the visibility. Visible must be read, as the constructor leaves it False.
+    ''' </summary>
+    Private Function LireCarreau(ByVal FF As Integer) As SurfaceBézier
+        Dim Rx As Collection
+        Dim i As Integer, j As Integer, k As Integer, N As Integer, M As Integer, Couleur As Integer
+        Dim x As Double, y As Double, Z As Double
+        Dim Résx As New Collection
+        Input(FF, N)
+        For i = 1 To N
+            Rx = New Collection
+            Input(FF, M)
+            For j = 1 To M
+                Input(FF, x) : Input(FF, y) : Input(FF, Z)
+                Rx.Add(New Coordonnées(x, y, Z))
+            Next j
+            Résx.Add(Rx)
+        Next i
+        Dim Car As New SurfaceBézier(Résx)
+        Input(FF, N) : Input(FF, M)
+        ReDim Car.Trame(N, M)
+        For j = 0 To N
+            For k = 0 To M
+                Input(FF, x) : Input(FF, y) : Input(FF, Z)
+                Car.Trame(j, k) = New Coordonnées(x, y, Z)
+            Next
+        Next
+        Input(FF, Couleur) : Car.CouleurContours = Color.FromArgb(Couleur)
+        If Couleur = -16777216 Then Car.CouleurContours = Color.Black
+        Input(FF, Couleur) : Car.CouleurRéseaux = Color.FromArgb(Couleur)
+        If Couleur = -16777216 Then Car.CouleurRéseaux = Color.Black
+        Input(FF, Couleur) : Car.CouleurIsos = Color.FromArgb(Couleur)
+        If Couleur = -16777216 Then Car.CouleurIsos = Color.Black
+        Car.StyleContours = StyleContinu : LireStyle(FF, Car.StyleContours)
+        Car.StyleIsos = StyleContinu : LireStyle(FF, Car.StyleIsos)
+        Input(FF, Car.Largeur)
+        Input(FF, Car.Visible)
+        Return Car
+    End Function
     Private Sub EcrireSurface(ByVal FF As Integer, ByVal Surf As Surface)
         Dim Classe As Object
         Dim i As Integer, j As Integer
@@ -209,6 +249,43 @@ Partial Public Class FeuilleMère
         Write(FF, Surf.Largeur)
         Write(FF, Surf.Visible)
     End Sub
+    ''' <summary>
+    ''' Mirrors EcrireSurface. A generator tag without data after it is dropped.
+    ''' </summary>
+    Private Function LireSurface(ByVal FF As Integer) As Surface
+        Dim Classe As String = ""
+        Dim i As Integer, j As Integer, N As Integer, M As Integer, Couleur As Integer
+        Dim x As Double, y As Double, Z As Double
+        Dim Géné As New Collection
+        Input(FF, N)
+        For i = 1 To N
+            Input(FF, Classe)
+            Select Case Classe
+                Case "Vallevo.ModuleGéométrie+Droite" : Géné.Add(LireDroite(FF))
+                Case "Vallevo.ModuleGéométrie+Cercle" : Géné.Add(LireCercle(FF))
+                Case "Vallevo.ModuleGéométrie+Bézier" : Géné.Add(LireBézier(FF))
+                Case "Vallevo.ModuleGéométrie+CourbeLT" : Géné.Add(LireCourbeLT(FF))
+            End Select
+        Next i
+        Dim Surf As New Surface(Géné)
+        Input(FF, N) : Input(FF, M)
+        ReDim Surf.Trame(N, M)
+        For i = 0 To N
+            For j = 0 To M
+                Input(FF, x) : Input(FF, y) : Input(FF, Z)
+                Surf.Trame(i, j) = New Coordonnées(x, y, Z)
+            Next
+        Next
+        Input(FF, Couleur) : Surf.CouleurContours = Color.FromArgb(Couleur)
+        If Couleur = -16777216 Then Surf.CouleurContours = Color.Black
+        Input(FF, Couleur) : Surf.CouleurIsos = Color.FromArgb(Couleur)
+        If Couleur = -16777216 Then Surf.CouleurIsos = Color.Black
+        Surf.StyleContours = StyleContinu : LireStyle(FF, Surf.StyleContours)
+        Surf.StyleIsos = StyleContinu : LireStyle(FF, Surf.StyleIsos)
+        Input(FF, Surf.Largeur)
+        Input(FF, Surf.Visible)
+        Return Surf
+    End Function
     Private Sub EcrirePlan(ByVal FF As Integer, ByVal Pln As Plan)
         EcrireMatrice(FF, Pln.Matrice)
         Write(FF, Pln.Décalage.X)
@@ -243,10 +320,10 @@ Partial Public Class FeuilleMère
         ' file.
         If Cte.Text Is Nothing Then Write(FF, "") Else Write(FF, Cte.Text)
         Write(FF, Cte.Valeur)
-        Write(FF, Cte.Format)
+        If Cte.Format Is Nothing Then Write(FF, "") Else Write(FF, Cte.Format)
         Write(FF, Cte.Couleur.ToArgb)
         Write(FF, Cte.Visible)
-        Write(FF, Cte.Tag)
+        If Cte.Tag Is Nothing Then Write(FF, "") Else Write(FF, Cte.Tag)
         Write(FF, Cte.TailleDesFlèches)
         EcrirePolice(FF, Cte.Police)
     End Sub

@@ -365,15 +365,46 @@ Public Class FeuilleOptions
         CarréCouleurCourbeBézier.BackColor = Color.FromArgb(215, 128, 0)
         CarréCouleurContour.BackColor = Color.FromArgb(215, 128, 0)
         CarréCouleurSurface.BackColor = Color.FromArgb(255, 220, 185)
-        CouleurCourbeLT = Color.FromArgb(128, 128, 255)
+        CarréCouleurCourbeLT.BackColor = Color.FromArgb(128, 128, 255)
         CouleurTangente = Color.Red
-        CouleurIsoSurfaceLT = Color.FromArgb(204, 230, 255)
+        CarréCouleurSurfaceLT.BackColor = Color.FromArgb(204, 230, 255)
         CarréCouleurContourSurfaceLT.BackColor = Color.FromArgb(128, 128, 192)
         CarréCouleurCercle.BackColor = Color.FromArgb(255, 0, 255)
         CarréCouleurPlan.BackColor = Color.FromArgb(255, 215, 0)
         CarréCouleurEffacé.BackColor = Color.FromArgb(200, 200, 200)
         CouleurParDéfaut = Color.Black
         Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the working copies back: the space, the unit, the colours of the squares and the
+    ''' automatic reopening, also kept in the settings that FeuilleMère reads at start.
+    ''' </summary>
+    Private Sub BoutonValider_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        'Onglet ESPACE, the constructor puts each smaller bound in the mini field.
+        Espace = New StructureEspace(OptionXmini, OptionXmaxi, OptionYmini, OptionYmaxi, OptionZmini, OptionZmaxi)
+        'Onglet UNITE
+        Unité = OptionUnité
+        'Onglet COULEURS, the reverse of Load.
+        CouleurCourbeBézier = CarréCouleurCourbeBézier.BackColor
+        CouleurPapier = CarréCouleurFond.BackColor
+        CouleurLigneRappel = CarréCouleurLignesRappel.BackColor
+        CouleurPoints = CarréCouleurPoint.BackColor
+        CouleurRéférentiels = CarréCouleurRéférentiel.BackColor
+        CouleurContourCarreau = CarréCouleurContour.BackColor
+        CouleurIsoCarreau = CarréCouleurSurface.BackColor
+        CouleurCourbeLT = CarréCouleurCourbeLT.BackColor
+        CouleurIsoSurfaceLT = CarréCouleurSurfaceLT.BackColor
+        CouleurContourLT = CarréCouleurContourSurfaceLT.BackColor
+        CouleurDroites = CarréCouleurDroite.BackColor
+        CouleurCercle = CarréCouleurCercle.BackColor
+        CouleurPlan = CarréCouleurPlan.BackColor
+        CouleurEffacé = CarréCouleurEffacé.BackColor
+        'Onglet Automatique
+        OptionChargementInitialAutomatique = Automatique.Checked
+        SaveSetting(Appli, "Options", "ChargementAutomatique", OptionChargementInitialAutomatique)
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
     End Sub
 
 End Class

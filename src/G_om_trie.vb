@@ -143,6 +143,18 @@ Partial Module ModuleGéométrie
         End Property
 
 
+        Public ReadOnly Property Coor(ByVal U As Double) As Coordonnées
+            Get
+                Return PointU(U)
+            End Get
+        End Property
+
+        Public ReadOnly Property Item(ByVal U As Double) As Coordonnées
+            Get
+                Return PointU(U)
+            End Get
+        End Property
+
         Default Public ReadOnly Property PointU(ByVal U As Double) As Coordonnées
             'calcule et renvoie un point du "Lieu" en fonction du paramètre de Cubique de Lagrange U de la courbe
             Get

@@ -98,6 +98,7 @@ Partial Module ModuleGéométrie
                     Case "Vallevo.ModuleGéométrie+Bézier"
                         Dim Bz1 As Bézier
                         Bz1 = DirectCast(Elément2, Bézier)
+                        I = IntersectCourbeLTBézier(Bz.MiCô, Bz1, Où)
                 End Select
         End Select
         ' The depth is set before Replace, so the returned point carries the drawing's Profondeur

@@ -38,10 +38,10 @@ Partial Public Class FeuilleMère
         Write(FF, Txt.Position.X)
         Write(FF, Txt.Position.Y)
         Write(FF, Txt.Position.Z)
-        Write(FF, Txt.Chaine)
+        If Txt.Chaine Is Nothing Then Write(FF, "") Else Write(FF, Txt.Chaine)
         Write(FF, Txt.Couleur.ToArgb)
         Write(FF, Txt.Visible)
-        Write(FF, Txt.Tag)
+        If Txt.Tag Is Nothing Then Write(FF, "") Else Write(FF, Txt.Tag)
         EcrirePolice(FF, Txt.Police)
         Write(FF, Txt.Alignement)
     End Sub
@@ -61,7 +61,7 @@ Partial Public Class FeuilleMère
             Next
         End If
         Write(FF, Zon.Couleur.ToArgb)
-        Write(FF, Zon.Tag)
+        If Zon.Tag Is Nothing Then Write(FF, "") Else Write(FF, Zon.Tag)
         Write(FF, Zon.Visible)
         Write(FF, Zon.Transparence)
     End Sub
@@ -71,8 +71,8 @@ Partial Public Class FeuilleMère
         '--------------------
         Dim Txt As Texte
         '--------------------------
-        Write(FF, Smb.Nom)
-        Write(FF, Smb.Tag)
+        If Smb.Nom Is Nothing Then Write(FF, "") Else Write(FF, Smb.Nom)
+        If Smb.Tag Is Nothing Then Write(FF, "") Else Write(FF, Smb.Tag)
         Write(FF, Smb.Géométrie.Count)
         For Each P In Smb.Géométrie
             ' The full type name, such as "Vallevo.ModuleGéométrie+Droite", tags each item so it
@@ -93,7 +93,7 @@ Partial Public Class FeuilleMère
         For Each Txt In Smb.Ecritures
             EcrireTexte(FF, Txt)
         Next
-        Write(FF, Smb.HVA)
+        If Smb.HVA Is Nothing Then Write(FF, "") Else Write(FF, Smb.HVA)
         Write(FF, Smb.Orientation)
         Write(FF, Smb.Position.X)
         Write(FF, Smb.Position.Y)
@@ -106,6 +106,10 @@ Partial Public Class FeuilleMère
         Write(FF, Smb.Visible)
         ' The linked items carry mixed types, so each one is written as its type name followed by
         ' its data.
+        ' A symbol made from a model without links has no lists. They are written as empty, as
+        ' EcrireZone does for a missing contour.
+        If Smb.LienPrincipal Is Nothing Then Smb.LienPrincipal = New Collection
+        If Smb.LienRéférent Is Nothing Then Smb.LienRéférent = New Collection
         Write(FF, Smb.LienPrincipal.Count)
         For Each O In Smb.LienPrincipal
             Write(FF, O.GetType.ToString)
@@ -138,6 +142,88 @@ Partial Public Class FeuilleMère
             End Select
         Next
     End Sub
+
+    ''' <summary>
+    ''' Mirrors EcrireSymbole field for field. An item whose tag carries no data is dropped, and the
+    ''' four collections are always created, even when empty.
+    ''' </summary>
+    Private Function LireSymbole(ByVal FF As Integer) As Symbole
+        '----------
+        Dim I, Q, Coul As Integer
+        Dim X, Y, Z As Double
+        Dim B As Boolean
+        Dim T As String = ""
+        Dim S As Symbole
+        '-------------------------------------------
+        S.Nom = "" : Input(FF, S.Nom)
+        S.Tag = "" : Input(FF, S.Tag)
+        S.Géométrie = New Collection
+        Input(FF, Q)
+        For I = 1 To Q
+            Input(FF, T)
+            Select Case T
+                Case "Vallevo.ModuleGéométrie+Droite" : S.Géométrie.Add(LireDroite(FF))
+                Case "Vallevo.ModuleGéométrie+Cercle" : S.Géométrie.Add(LireCercle(FF))
+                Case "Vallevo.ModuleGéométrie+Bézier" : S.Géométrie.Add(LireBézier(FF))
+                Case "Vallevo.ModuleGéométrie+CourbeLT" : S.Géométrie.Add(LireCourbeLT(FF))
+                Case "Vallevo.ModuleGéométrie+Zone" : S.Géométrie.Add(LireZone(FF))
+            End Select
+        Next I
+        S.Ecritures = New Collection
+        Input(FF, Q)
+        For I = 1 To Q
+            S.Ecritures.Add(LireTexte(FF))
+        Next I
+        S.HVA = "" : Input(FF, S.HVA)
+        Input(FF, S.Orientation)
+        Input(FF, S.Position.X)
+        Input(FF, S.Position.Y)
+        Input(FF, S.Position.Z)
+        Input(FF, S.Xmin)
+        Input(FF, S.Xmax)
+        Input(FF, S.Ymin)
+        Input(FF, S.Ymax)
+        Input(FF, Coul)
+        S.Couleur = Color.FromArgb(Coul)
+        If Coul = -16777216 Then S.Couleur = Color.Black
+        Input(FF, S.Visible)
+        ' Each linked item is its type name, then its data.
+        S.LienPrincipal = New Collection
+        Input(FF, Q)
+        For I = 1 To Q
+            Input(FF, T)
+            Select Case T
+                Case "System.Boolean" : Input(FF, B) : S.LienPrincipal.Add(B)
+                Case "Vallevo.ModuleGéométrie+Coordonnées"
+                    Input(FF, X) : Input(FF, Y) : Input(FF, Z)
+                    S.LienPrincipal.Add(New Coordonnées(X, Y, Z))
+                Case "Vallevo.ModuleGéométrie+Point3D" : S.LienPrincipal.Add(LirePoint(FF))
+                Case "Vallevo.ModuleGéométrie+Droite" : S.LienPrincipal.Add(LireDroite(FF))
+                Case "Vallevo.ModuleGéométrie+Cercle" : S.LienPrincipal.Add(LireCercle(FF))
+                Case "Vallevo.ModuleGéométrie+Bézier" : S.LienPrincipal.Add(LireBézier(FF))
+                Case "Vallevo.ModuleGéométrie+CourbeLT" : S.LienPrincipal.Add(LireCourbeLT(FF))
+                Case "Vallevo.ModuleGéométrie+Zone" : S.LienPrincipal.Add(LireZone(FF))
+            End Select
+        Next I
+        S.LienRéférent = New Collection
+        Input(FF, Q)
+        For I = 1 To Q
+            Input(FF, T)
+            Select Case T
+                Case "System.Boolean" : Input(FF, B) : S.LienRéférent.Add(B)
+                Case "Vallevo.ModuleGéométrie+Coordonnées"
+                    Input(FF, X) : Input(FF, Y) : Input(FF, Z)
+                    S.LienRéférent.Add(New Coordonnées(X, Y, Z))
+                Case "Vallevo.ModuleGéométrie+Point3D" : S.LienRéférent.Add(LirePoint(FF))
+                Case "Vallevo.ModuleGéométrie+Droite" : S.LienRéférent.Add(LireDroite(FF))
+                Case "Vallevo.ModuleGéométrie+Cercle" : S.LienRéférent.Add(LireCercle(FF))
+                Case "Vallevo.ModuleGéométrie+Bézier" : S.LienRéférent.Add(LireBézier(FF))
+                Case "Vallevo.ModuleGéométrie+CourbeLT" : S.LienRéférent.Add(LireCourbeLT(FF))
+                Case "Vallevo.ModuleGéométrie+Zone" : S.LienRéférent.Add(LireZone(FF))
+            End Select
+        Next I
+        Return S
+    End Function
 
     ''' <summary>
     ''' Mirrors EcrireTexte field for field, with the font before the alignment.
@@ -289,6 +375,49 @@ Partial Public Class FeuilleMère
         LireMatrice(FF, LireQuatreVues3D.VueG.Matrice) : Input(FF, LireQuatreVues3D.VueG.Profondeur)
         LireMatrice(FF, LireQuatreVues3D.VueD.Matrice) : Input(FF, LireQuatreVues3D.VueD.Profondeur)
         LireMatrice(FF, LireQuatreVues3D.VueP.Matrice) : Input(FF, LireQuatreVues3D.VueP.Profondeur)
+        ' QuatreVues_Load puts the default matrices back when the window is first shown. The read
+        ' ones are kept aside and set again after it, and the views are framed for them.
+        Dim Page3D As QuatreVues = LireQuatreVues3D
+        Dim MF(,) As Double = Page3D.VueF.Matrice.Clone, MG(,) As Double = Page3D.VueG.Matrice.Clone
+        Dim MD(,) As Double = Page3D.VueD.Matrice.Clone, MP(,) As Double = Page3D.VueP.Matrice.Clone
+        AddHandler Page3D.Load, Sub()
+                                    Page3D.VueF.Matrice = MF : Page3D.VueG.Matrice = MG
+                                    Page3D.VueD.Matrice = MD : Page3D.VueP.Matrice = MP
+                                    Page3D.Cadrage()
+                                End Sub
+    End Function
+
+    ''' <summary>
+    ''' A sheet is written as its number (Tag), its title, its matrix and depth, its paper size, then
+    ''' its scale, centring and origin. LirePlanche reads them back in the same order.
+    ''' </summary>
+    Private Sub EcrirePlanche(ByVal FF As Integer, ByVal Feuille As Planche)
+        ' Dimensions, texts, zones and symbols show only on the sheet whose Tag they carry.
+        Write(FF, Feuille.Tag)
+        If Feuille.Dessin1.Titre Is Nothing Then Write(FF, "") Else Write(FF, Feuille.Dessin1.Titre)
+        EcrireMatrice(FF, Feuille.Dessin1.Matrice) : Write(FF, Feuille.Dessin1.Profondeur)
+        Write(FF, Feuille.Dessin1.LargeurPapier) : Write(FF, Feuille.Dessin1.HauteurPapier)
+        Write(FF, Feuille.Dessin1.EchDessin)
+        Write(FF, Feuille.Dessin1.CentrageH) : Write(FF, Feuille.Dessin1.CentrageV)
+        Write(FF, Feuille.Dessin1.H0) : Write(FF, Feuille.Dessin1.V0)
+    End Sub
+
+    ''' <summary>
+    ''' No Formatage here: it would take a new sheet number and frame the sheet again. NuméroPlanche
+    ''' comes from the file header.
+    ''' </summary>
+    Private Function LirePlanche(ByVal FF As Integer) As Planche
+        Dim Numéro As Short
+        Dim Titre As String = ""
+        LirePlanche = New Planche
+        Input(FF, Numéro) : LirePlanche.Tag = Numéro
+        Input(FF, Titre)
+        LirePlanche.Text = Titre : LirePlanche.Dessin1.Titre = Titre
+        LireMatrice(FF, LirePlanche.Dessin1.Matrice) : Input(FF, LirePlanche.Dessin1.Profondeur)
+        Input(FF, LirePlanche.Dessin1.LargeurPapier) : Input(FF, LirePlanche.Dessin1.HauteurPapier)
+        Input(FF, LirePlanche.Dessin1.EchDessin)
+        Input(FF, LirePlanche.Dessin1.CentrageH) : Input(FF, LirePlanche.Dessin1.CentrageV)
+        Input(FF, LirePlanche.Dessin1.H0) : Input(FF, LirePlanche.Dessin1.V0)
     End Function
 
 End Class

@@ -127,10 +127,10 @@ Partial Friend Module ModuleGéométrie
             ' The helper axis must not be parallel to the normal. A parallel one gives a zero
             ' cross product, which the Longueur setter leaves at zero, and rows 0 and 1 of Matrice
             ' become zero.
-            If Vct1.X > Vct1.Y And Vct1.X > Vct1.Z Then
+            If Abs(Vct1.X) > Abs(Vct1.Y) And Abs(Vct1.X) > Abs(Vct1.Z) Then
                 Vct2 = New Vecteur(0, 1, 0)
             Else
-                If Vct1.Y > Vct1.X And Vct1.Y > Vct1.Z Then
+                If Abs(Vct1.Y) > Abs(Vct1.X) And Abs(Vct1.Y) > Abs(Vct1.Z) Then
                     Vct2 = New Vecteur(0, 0, 1)
                 Else
                     Vct2 = New Vecteur(1, 0, 0)
@@ -246,6 +246,27 @@ Partial Friend Module ModuleGéométrie
         Public Largeur As Single
         Public Visible As Boolean
         Public Lien As Long
+
+        Public Sub New(ByVal Ori As Double, ByVal Ext As Double)
+            u0 = Ori
+            u1 = Ext
+            Visible = True
+            Couleur = CouleurParDéfaut
+            Style = StyleContinu
+            Largeur = 1
+        End Sub
+
+        Public ReadOnly Property Pt(ByVal u As Double) As Coordonnées
+            Get
+                Return PointU(u)
+            End Get
+        End Property
+
+        Public ReadOnly Property Coor(ByVal u As Double) As Coordonnées
+            Get
+                Return PointU(u)
+            End Get
+        End Property
 
         ''' <summary>
         ''' A bounded line is always drawn as a single interval.
@@ -427,7 +448,7 @@ Partial Friend Module ModuleGéométrie
                 'Création du vecteur module direction
                 Dim Vm As Vecteur = New Vecteur(Pt0.X, Pt0.Y, Pt0.Z)
                 'Calcul du produit scala entre vm et vbn
-                Dim PS As Double = ProdScal(Vm, Vbn) - Pln.D
+                Dim PS As Double = Pln.D - ProdScal(Vm, Vbn)
                 'Calcul de Udroite en normalisant par rapport à l'axe direction
                 Return PS / ProdScal(Vb1, Vbn)
 
@@ -639,6 +660,12 @@ Partial Friend Module ModuleGéométrie
                 ' is returned.
                 If Indice < 1 Or Indice > Lieu.Count Then Exit Property
                 Return Lieu(Indice)
+            End Get
+        End Property
+
+        Public ReadOnly Property Item(ByVal Indice As Integer) As Coordonnées
+            Get
+                Return Points(Indice)
             End Get
         End Property
 

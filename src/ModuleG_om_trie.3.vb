@@ -229,10 +229,10 @@ Erreur:
             ' read by Plan.
             Dx = New Vecteur(Drt.Pt0, Drt.Pt1)
             Dx.Longueur = 1.0#
-            If Dx.X > Dx.Y And Dx.X > Dx.Z Then
+            If Abs(Dx.X) > Abs(Dx.Y) And Abs(Dx.X) > Abs(Dx.Z) Then
                 VecPer1 = New Vecteur(0, 1, 0)
             Else
-                If Dx.Y > Dx.X And Dx.Y > Dx.Z Then
+                If Abs(Dx.Y) > Abs(Dx.X) And Abs(Dx.Y) > Abs(Dx.Z) Then
                     VecPer1 = New Vecteur(0, 0, 1)
                 Else
                     VecPer1 = New Vecteur(1, 0, 0)
@@ -274,6 +274,19 @@ Erreur:
             Largeur = 1
             Style = StyleContinu
 
+        End Sub
+
+        Sub New(A0 As Double, A1 As Double)
+            '
+            '	Cercle vide d'angles A0 à A1, de matrice identité; le rayon reste à 0
+            '
+            Alpha0 = A0
+            Alpha1 = A1
+            Matrice = New Double(2, 2) {{1, 0, 0}, {0, 1, 0}, {0, 0, 1}}
+            Visible = True
+            Couleur = CouleurParDéfaut
+            Largeur = 1
+            Style = StyleContinu
         End Sub
 
         Sub New(Pt1 As Point3D, Pt2 As Point3D, Pt3 As Point3D)
@@ -443,6 +456,22 @@ Erreur:
                 AlphaPoint = Al
             End Get
         End Property
+
+        ReadOnly Property Alpha(ByVal Pt As Coordonnées) As Double
+            Get
+                Return AlphaPoint(Pt)
+            End Get
+        End Property
+
+        ReadOnly Property Angle(ByVal Pt As Coordonnées) As Double
+            Get
+                Return AlphaPoint(Pt)
+            End Get
+        End Property
+
+        Function MontageRapide(M As Double(,), V As Vecteur) As Cercle
+            Return CType(Monter(Me, M, V), Cercle)
+        End Function
 
         ReadOnly Property PointAlpha(ByVal Alpha As Double) As Coordonnées
             Get

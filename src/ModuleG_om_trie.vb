@@ -402,4 +402,244 @@ Partial Module ModuleGéométrie
 
 #End Region '************************************************************
 
+#Region "Calcul vectoriel et changements de repère"
+
+    Public Const Deux_Pi As Double = 2 * Math.PI
+    'Repères des axes dessinés dans les vues, en pixels (non multipliés par l'échelle)
+    Public ReadOnly AxeX As New Coordonnées(40, 0, 0)
+    Public ReadOnly AxeY As New Coordonnées(0, 40, 0)
+    Public ReadOnly AxeZ As New Coordonnées(0, 0, 40)
+
+    Public Function Fact(ByVal n As Short) As Double ' Factorielle n! (Double : 21 points de contrôle dépassent un Long)
+        Fact = 1
+        For i As Short = 2 To n
+            Fact *= i
+        Next
+    End Function
+
+    Public Function ProdScal(ByVal A As Vecteur, ByVal B As Vecteur) As Double ' Produit scalaire
+        Return A.X * B.X + A.Y * B.Y + A.Z * B.Z
+    End Function
+
+    Public Function ProdVect(ByVal A As Vecteur, ByVal B As Vecteur) As Vecteur ' Produit vectoriel A x B
+        Return New Vecteur(A.Y * B.Z - A.Z * B.Y, A.Z * B.X - A.X * B.Z, A.X * B.Y - A.Y * B.X)
+    End Function
+
+    Public Sub ProdMat(ByRef R(,) As Double, ByVal A(,) As Double, ByVal B(,) As Double) ' R = A.B, dans une nouvelle matrice
+        Dim P(2, 2) As Double
+        For i As Integer = 0 To 2
+            For j As Integer = 0 To 2
+                For k As Integer = 0 To 2
+                    P(i, j) += A(i, k) * B(k, j)
+                Next
+            Next
+        Next
+        R = P
+    End Sub
+
+    Public Sub Inverse(ByVal A(,) As Double, ByRef N(,) As Double) ' N = A^-1 (comatrice transposée sur le déterminant)
+        Dim Dt As Double = Déterminant(A)
+        Dim P(2, 2) As Double
+        For i As Integer = 0 To 2
+            For j As Integer = 0 To 2
+                P(j, i) = (A((i + 1) Mod 3, (j + 1) Mod 3) * A((i + 2) Mod 3, (j + 2) Mod 3) _
+                         - A((i + 1) Mod 3, (j + 2) Mod 3) * A((i + 2) Mod 3, (j + 1) Mod 3)) / Dt
+            Next
+        Next
+        N = P
+    End Sub
+
+    Public Function DistPP(ByVal A As Coordonnées, ByVal B As Coordonnées) As Double ' Distance de deux points
+        Return Math.Sqrt((B.X - A.X) ^ 2 + (B.Y - A.Y) ^ 2 + (B.Z - A.Z) ^ 2)
+    End Function
+
+    Public Function DistPD(ByVal P As Coordonnées, ByVal D As Droite) As Double ' Distance d'un point à la droite infinie
+        Dim Vd As New Vecteur(D.Pt0, D.Pt1)
+        If Vd.Longueur = 0 Then Return DistPP(P, D.Pt0)
+        Return ProdVect(New Vecteur(D.Pt0, P), Vd).Longueur / Vd.Longueur
+    End Function
+
+    ''' <summary>
+    ''' Longueur de la perpendiculaire commune, I en reçoit le pied sur D1. 1000000 si les droites
+    ''' sont parallèles ou, Infinies à False, si un pied tombe hors des segments.
+    ''' </summary>
+    Public Function DistDD(ByVal D1 As Droite, ByVal D2 As Droite, ByVal Infinies As Boolean, ByRef I As Coordonnées) As Double
+        Dim U1 As Double = D1.Udroite(D2)
+        Dim U2 As Double = D2.Udroite(D1)
+        If U1 = 1000000 Or U2 = 1000000 Then Return 1000000
+        If Not Infinies And (U1 < 0 Or U1 > 1 Or U2 < 0 Or U2 > 1) Then Return 1000000
+        I = D1.PointU(U1)
+        Return DistPP(I, D2.PointU(U2))
+    End Function
+
+    Public Function DistPtElément(ByVal P As Coordonnées, ByVal E As Object) As Double ' Distance d'un point à un élément
+        If TypeOf E Is Point3D Then Return DistPP(P, E.Coor)
+        If TypeOf E Is Coordonnées Then Return DistPP(P, E)
+        Return DistPP(P, E.ProjPoint(P))
+    End Function
+
+    ''' <summary>
+    ''' Changement de repère d'un point, pris en vecteur ligne : C.M + V.
+    ''' </summary>
+    Public Function Déplace(ByVal C As Coordonnées, ByVal M(,) As Double, Optional ByVal V As Vecteur = Nothing) As Coordonnées
+        Dim R As Coordonnées
+        If M Is Nothing Then
+            R = C
+        Else
+            R.X = C.X * M(0, 0) + C.Y * M(1, 0) + C.Z * M(2, 0)
+            R.Y = C.X * M(0, 1) + C.Y * M(1, 1) + C.Z * M(2, 1)
+            R.Z = C.X * M(0, 2) + C.Y * M(1, 2) + C.Z * M(2, 2)
+        End If
+        R.X += V.X
+        R.Y += V.Y
+        R.Z += V.Z
+        Return R
+    End Function
+
+    ''' <summary>
+    ''' Changement de repère inverse de Déplace : (C - V).M^-1.
+    ''' </summary>
+    Public Function Replace(ByVal C As Coordonnées, ByVal M(,) As Double, Optional ByVal V As Vecteur = Nothing) As Coordonnées
+        Dim N(,) As Double = Nothing
+        C.X -= V.X
+        C.Y -= V.Y
+        C.Z -= V.Z
+        If M Is Nothing Then Return C
+        Inverse(M, N)
+        Return Déplace(C, N)
+    End Function
+
+    Private Function MonterCollection(ByVal Col As Collection, ByVal M(,) As Double, ByVal V As Vecteur, Optional ByVal Vecteurs As Boolean = False) As Collection
+        ' Des vecteurs (tangentes) ne prennent pas la translation V.
+        If Col Is Nothing Then Return Nothing
+        Dim R As New Collection
+        For Each E As Object In Col
+            If Vecteurs Then R.Add(Déplace(E, M)) Else R.Add(Monter(E, M, V))
+        Next
+        Return R
+    End Function
+
+    Private Function MonterTrame(ByVal T(,) As Coordonnées, ByVal M(,) As Double, ByVal V As Vecteur) As Coordonnées(,)
+        If T Is Nothing Then Return Nothing
+        Dim R(UBound(T, 1), UBound(T, 2)) As Coordonnées
+        For i As Integer = 0 To UBound(T, 1)
+            For j As Integer = 0 To UBound(T, 2)
+                R(i, j) = Déplace(T(i, j), M, V)
+            Next
+        Next
+        Return R
+    End Function
+
+    ''' <summary>
+    ''' Copie d'un élément dont tous les points passent par Déplace(.., M, V). Les collections et
+    ''' tableaux sont neufs : l'élément d'origine n'est pas touché. Un autre type est rendu tel quel.
+    ''' </summary>
+    Public Function Monter(ByVal E As Object, ByVal M(,) As Double, Optional ByVal V As Vecteur = Nothing) As Object
+        Dim Mt(,) As Double = Nothing
+        If TypeOf E Is Coordonnées Then
+            Return Déplace(E, M, V)
+        ElseIf TypeOf E Is Point3D Then
+            Dim Pt As Point3D = E
+            Pt.Coor = Déplace(Pt.Coor, M, V)
+            Return Pt
+        ElseIf TypeOf E Is Droite Then
+            Dim Drt As Droite = E
+            Drt.Pt0 = Déplace(Drt.Pt0, M, V)
+            Drt.Pt1 = Déplace(Drt.Pt1, M, V)
+            Return Drt
+        ElseIf TypeOf E Is Cercle Then
+            Dim Crc As Cercle = E
+            Dim Ctr As Coordonnées = Déplace(New Coordonnées(Crc.Vecteur.X, Crc.Vecteur.Y, Crc.Vecteur.Z), M, V)
+            Crc.Vecteur = New Vecteur(Ctr.X, Ctr.Y, Ctr.Z)
+            If Crc.Matrice Is Nothing Then
+                Crc.Matrice = M
+            ElseIf Not M Is Nothing Then
+                ProdMat(Mt, Crc.Matrice, M)
+                Crc.Matrice = Mt
+            End If
+            Crc.Points = MonterCollection(Crc.Points, M, V)
+            Crc.Valider()
+            Return Crc
+        ElseIf TypeOf E Is Bézier Then
+            Dim Bzr As Bézier = E
+            Bzr.Réseau = MonterCollection(Bzr.Réseau, M, V)
+            Bzr.Lieu = MonterCollection(Bzr.Lieu, M, V)
+            Return Bzr
+        ElseIf TypeOf E Is CourbeLT Then
+            Dim Crb As CourbeLT = E
+            Crb.Lieu = MonterCollection(Crb.Lieu, M, V)
+            Crb.Points = MonterCollection(Crb.Points, M, V)
+            Crb.Tangentes0 = MonterCollection(Crb.Tangentes0, M, V, True)
+            Crb.Tangentes1 = MonterCollection(Crb.Tangentes1, M, V, True)
+            Return Crb
+        ElseIf TypeOf E Is Plan Then
+            Dim Pln As Plan = E
+            Dim Dc As Coordonnées = Déplace(New Coordonnées(Pln.Décalage.X, Pln.Décalage.Y, Pln.Décalage.Z), M, V)
+            Pln.Décalage = New Vecteur(Dc.X, Dc.Y, Dc.Z)
+            If Not Pln.Matrice Is Nothing And Not M Is Nothing Then
+                ProdMat(Mt, Pln.Matrice, M)
+                Pln.Matrice = Mt
+            End If
+            Return Pln
+        ElseIf TypeOf E Is Surface Then
+            Dim Srf As Surface = E
+            Srf.Génératrices = MonterCollection(Srf.Génératrices, M, V)
+            Srf.Trame = MonterTrame(Srf.Trame, M, V)
+            Return Srf
+        ElseIf TypeOf E Is SurfaceBézier Then
+            Dim SrfB As SurfaceBézier = E
+            SrfB.Réseaux = MonterCollection(SrfB.Réseaux, M, V)
+            SrfB.Trame = MonterTrame(SrfB.Trame, M, V)
+            Return SrfB
+        ElseIf TypeOf E Is Collection Then
+            Return MonterCollection(E, M, V)
+        ElseIf TypeOf E Is Texte Then
+            Dim Txt As Texte = E
+            Txt.Position = Déplace(Txt.Position, M, V)
+            Return Txt
+        ElseIf TypeOf E Is Cote Then
+            Dim Ct As Cote = E
+            Ct.PointA = Monter(Ct.PointA, M, V)
+            Ct.PointB = Monter(Ct.PointB, M, V)
+            Ct.PointCote = Monter(Ct.PointCote, M, V)
+            Ct.PointTexte = Monter(Ct.PointTexte, M, V)
+            Ct.DroiteA = Monter(Ct.DroiteA, M, V)
+            Ct.DroiteB = Monter(Ct.DroiteB, M, V)
+            If Ct.Cercle.Rayon <> 0 Then Ct.Cercle = Monter(Ct.Cercle, M, V)
+            Return Ct
+        End If
+        Return E
+    End Function
+
+    ''' <summary>
+    ''' L'inverse de Monter : Monter par M^-1 et -V.M^-1.
+    ''' </summary>
+    Public Function Démonter(ByVal E As Object, ByVal M(,) As Double, Optional ByVal V As Vecteur = Nothing) As Object
+        Dim N(,) As Double = Nothing
+        If Not M Is Nothing Then Inverse(M, N)
+        Dim W As Coordonnées = Déplace(New Coordonnées(-V.X, -V.Y, -V.Z), N)
+        Return Monter(E, N, New Vecteur(W.X, W.Y, W.Z))
+    End Function
+
+    Public Function IntDrtPln(ByVal D As Droite, ByVal P As Plan) As Coordonnées ' Intersection d'une droite et d'un plan
+        Return D.PointU(D.Uplan(P))
+    End Function
+
+    ''' <summary>
+    ''' L'inverse du déplacement courant Déplacement1 est ajouté aux déplacements et devient courant.
+    ''' </summary>
+    Public Sub DéplacementInverse()
+        Dim Inv As Déplacement
+        Dim W As Coordonnées
+        Inverse(Déplacement1.Matrice, Inv.Matrice)
+        W = Déplace(New Coordonnées(-Déplacement1.Vecteur.X, -Déplacement1.Vecteur.Y, -Déplacement1.Vecteur.Z), Inv.Matrice)
+        Inv.Vecteur = New Vecteur(W.X, W.Y, W.Z)
+        Inv.Typ = Déplacement1.Typ
+        Inv.Nom = "Inverse de " & Déplacement1.Nom
+        Déplacements.Add(Inv)
+        Déplacement1 = Inv
+    End Sub
+
+#End Region '************************************************************
+
 End Module

@@ -134,8 +134,8 @@ Module ModuleGlobal
     ''' <summary>
     ''' VB array sizes give the upper index, so these arrays hold 2 and 4 entries.
     ''' </summary>
-    Public StylePointillé() As Single = New Single(1) {}
-    Public StyleMixte() As Single = New Single(3) {}
+    Public StylePointillé() As Single = New Single(1) {3, 1.5}
+    Public StyleMixte() As Single = New Single(3) {10, 1.5, 1.5, 1.5}
     'Epaisseurs des traits par défaut.
     Public EpaisseurTraitFort As Single = 6
     Public EpaisseurTraitMoyen As Single = 3

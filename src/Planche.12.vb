@@ -169,6 +169,60 @@ Partial Public Class Planche
         HelpProvider1.SetHelpKeyword(Me, "Bouton POINT (2D)")
     End Sub
 
+    ''' <summary>
+    ''' Each toolbar button starts the first tool of its kind and attaches that kind's menu as the
+    ''' sheet's context menu, where the other tools of the kind are offered. The button is told by
+    ''' its Tag, so the order of the buttons does not matter.
+    ''' </summary>
+    Private Sub BarreOutils_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles BarreOutils.ButtonClick
+        MenuInitialise()
+        Select Case CStr(e.Button.Tag)
+            Case "POINT"
+                Mode = "Point: Pointage"
+                AfficheInfoBulle("Pointer dans la vue" & vbCr & "SHIFT = numérique")
+                Me.ContextMenu = MenuPoint
+                HelpProvider1.SetHelpKeyword(Me, "Bouton POINT (2D)")
+            Case "DROITE"
+                Mode = "Droite: 2 points"
+                AfficheInfoBulle("Droite: 2 Points")
+                Me.ContextMenu = MenuDroite
+                HelpProvider1.SetHelpKeyword(Me, "Bouton DROITE (2D)")
+            Case "CERCLE"
+                Mode = "Cercle Centre+Point"
+                AfficheInfoBulle("Création de cercle:" & vbCr & "Centre et point")
+                Me.ContextMenu = MenuCercle
+                HelpProvider1.SetHelpKeyword(Me, "Bouton CERCLE (2D)")
+            Case "COURBE"
+                Mode = "Courbe JaltaRio"
+                AfficheInfoBulle("Courbe : Lieu des points de passage" & vbCr & "<Return> ou <Entrée> pour valider")
+                Me.ContextMenu = MenuCourbe
+                HelpProvider1.SetHelpKeyword(Me, "Bouton COURBE (2D)")
+            Case "COTE"
+                Mode = "Cote"
+                AfficheInfoBulle("Cotation :" & vbCr & "Sélectionner les éléments à coter")
+                Me.ContextMenu = MenuCotes
+                HelpProvider1.SetHelpKeyword(Me, "Bouton COTE (2D)")
+            Case "TEXTE"
+                Mode = "Texte"
+                AfficheInfoBulle("Texte :" & vbCr & "Pointer la position du texte")
+                Me.ContextMenu = MenuTexte
+                HelpProvider1.SetHelpKeyword(Me, "Bouton TEXTE (2D)")
+            Case "ZONE"
+                Mode = "Zone"
+                ' A new zone starts from an empty outline and takes the default colour until one
+                ' is chosen in its menu.
+                CouleurImposée = Color.Empty
+                AfficheInfoBulle("Zone : Sélectionner les éléments du contour" & vbCr & "<Return> ou <Entrée> pour valider")
+                Me.ContextMenu = MenuZone
+                HelpProvider1.SetHelpKeyword(Me, "Bouton ZONE (2D)")
+            Case "SYMBOLE"
+                Mode = "Symbole"
+                AfficheInfoBulle("Symbole :" & vbCr & "Pointer la position du symbole")
+                Me.ContextMenu = MenuSymbole
+                HelpProvider1.SetHelpKeyword(Me, "Bouton SYMBOLE (2D)")
+        End Select
+    End Sub
+
 
     'Création de cercle, centre + point
     Private Sub MnuCercleCentrePoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCercleCentrePoint.Click

@@ -282,6 +282,88 @@ Partial Public Class Planche
     End Sub
 
     ''' <summary>
+    ''' Picks the element to edit among the kinds in Entités (a click inside a zone falls back on the
+    ''' zone clicked, as Effacer does), remembers its place in Iédit, copies it into Droite1,
+    ''' Cercle1, CourbeLT1, Bézier1, Cote1, Texte1, Zone1 or Symbole1 for the edit, shows it, and
+    ''' attaches its modification menu. The mode becomes the one the next click and the drag carry
+    ''' on with: "Editer Droite", "Editer Cercle", "Editer Courbe JaltaRio", "Editer Courbe Bézier",
+    ''' "Editer cote", "Editer texte" or "Symbole"; a zone keeps "Editer", which its menu tests. A
+    ''' point has no modification menu and is only shown.
+    ''' </summary>
+    Private Sub Editer()
+        Dim Nature As String = Entités
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        If Nature = "Rien" Then
+            If IZoneCliquée = 0 Then Exit Sub
+            If InStr(Entités, "Zone") > 0 And Géométrie(IZoneCliquée).Visible = True Then
+                Nature = "Zone"
+                Rep = IZoneCliquée
+            Else
+                Exit Sub
+            End If
+        End If
+        Iédit = Rep
+        EntitésSélectionnées = New Collection
+        Select Case Nature
+            Case "Point"
+                Point1 = Géométrie(Rep)
+                Voir(Point1)
+            Case "Droite"
+                Droite1 = Géométrie(Rep)
+                Voir(Droite1)
+                Mode = "Editer Droite"
+                Me.ContextMenu = MenuModifDroite
+                AfficheInfoBulle("Sélectionner un élément de la droite à modifier" & vbCr & "Shift = valeurs numériques")
+            Case "Cercle"
+                Cercle1 = Géométrie(Rep)
+                Voir(Cercle1)
+                Mode = "Editer Cercle"
+                Me.ContextMenu = MenuModifCercle
+                AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & vbCr & "Shift = valeurs numériques")
+            Case "Courbe JaltaRio"
+                CourbeLT1 = Géométrie(Rep)
+                Voir(CourbeLT1)
+                Mode = "Editer Courbe JaltaRio"
+                Me.ContextMenu = MenuModifCourbeJaltaRio
+                AfficheInfoBulle("Modifier la courbe MiCôSystème" & vbCr & "Shift = valeurs numériques")
+            Case "Courbe de Bézier"
+                Bézier1 = Géométrie(Rep)
+                Voir(Bézier1)
+                Mode = "Editer Courbe Bézier"
+                Me.ContextMenu = MenuModifCourbeBézier
+                AfficheInfoBulle("Modifier la courbe de Bézier" & vbCr & "Shift = valeurs numériques")
+            Case "Cote"
+                Cote1 = Géométrie(Rep)
+                OrientationCote = Cote1.Type
+                Voir(Cote1)
+                Mode = "Editer cote"
+                Me.ContextMenu = MenuCotes
+                AfficheInfoBulle("Editer une cote")
+            Case "Texte"
+                Texte1 = Géométrie(Rep)
+                ' The menu rebuilds the text from Chaine and checks the alignment from Alignement.
+                Chaine = Texte1.Chaine
+                Alignement = Texte1.Alignement
+                Voir(Texte1)
+                Mode = "Editer texte"
+                Me.ContextMenu = MenuTexte
+                AfficheInfoBulle("Editer un texte")
+            Case "Zone"
+                Zone1 = Géométrie(Rep)
+                Voir(Zone1)
+                Me.ContextMenu = MenuZone
+                AfficheInfoBulle("Modifier la zone")
+            Case "Symbole"
+                Symbole1 = Géométrie(Rep)
+                Voir(Symbole1)
+                Mode = "Symbole"
+                Me.ContextMenu = MenuSymbole
+                AfficheInfoBulle("Modifier le symbole")
+        End Select
+        Me.HelpProvider1.SetHelpKeyword(Me, Mode)
+    End Sub
+
+    ''' <summary>
     ''' When Dessin1 signals a stop, each press or drag mode goes back to its resting editing mode.
     ''' Other modes are left unchanged.
     ''' </summary>
@@ -310,6 +392,131 @@ Partial Public Class Planche
             Case "Ajuster un texte"
                 Mode = "Texte"
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Shows the pointer's sheet coordinates, in the drawing unit, in the HV label. In the drag
+    ''' modes the edited element follows the pointer and is written back at its place Iédit in
+    ''' Géométrie: a line's origin (TypEdit 0), end (1) or the whole line (otherwise); a circle's
+    ''' centre (TypEdit 0) or its radius (otherwise); a CourbeLT's point or tangent handle (TypEdit
+    ''' and IdEdit, as RepèreDansCourbeLt sets them); a Bézier control point (IdEdit); a dimension
+    ''' (its text and the point its line passes through), a text, a symbol's position, or the end of
+    ''' a symbol's main or referent link, all in sheet coordinates.
+    ''' </summary>
+    Private Sub Dessin1_Bougée(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double) Handles Dessin1.Bougée
+        Dim Edité As Object = Nothing
+        Dim Curseur As New Coordonnées(X, Y, Z)
+        HV.Text = Format(H / Unité, FormatCote) & vbCrLf & Format(V / Unité, FormatCote)
+        Select Case Mode
+            Case "Editer Droite Down"
+                ' The drawn part becomes the whole segment first, so moving one end leaves the
+                ' other where it is.
+                Droite1.Pt0 = Droite1.Origine.Coor
+                Droite1.Pt1 = Droite1.Extrémité.Coor
+                Droite1.u0 = 0
+                Droite1.u1 = 1
+                If TypEdit = 0 Then
+                    Droite1.Pt0 = Curseur
+                ElseIf TypEdit = 1 Then
+                    Droite1.Pt1 = Curseur
+                Else
+                    Dim Vd As New Vecteur(Droite1.Pt0, Droite1.Pt1)
+                    Droite1.Pt0 = New Coordonnées(X - Vd.X / 2, Y - Vd.Y / 2, Z - Vd.Z / 2)
+                    Droite1.Pt1 = New Coordonnées(X + Vd.X / 2, Y + Vd.Y / 2, Z + Vd.Z / 2)
+                End If
+                Edité = Droite1
+            Case "Editer Cercle Down"
+                If TypEdit = 0 Then
+                    Cercle1.Vecteur = New Vecteur(X, Y, Z)
+                Else
+                    Cercle1.Rayon = DistPP(Cercle1.Centre.Coor, Curseur)
+                End If
+                Cercle1.Valider(36)
+                Edité = Cercle1
+            Case "Editer Courbe LT Down"
+                Dim T0, T1 As Coordonnées
+                Dim A, B As Double
+                If TypEdit = 0 Then
+                    If CourbeLT1.Tangentes0.Count < IdEdit Then Exit Sub
+                    If IdEdit - 1 > 0 Then T1 = CourbeLT1.Tangentes1.Item(IdEdit - 1)
+                    T0 = New Coordonnées(2 * (X - CourbeLT1.Lieu(IdEdit).X), 2 * (Y - CourbeLT1.Lieu(IdEdit).Y), 2 * (Z - CourbeLT1.Lieu(IdEdit).Z))
+                    ' The previous interval's end tangent keeps its length and takes the new
+                    ' direction, so the curve stays smooth through the point.
+                    CourbeLT1.Tangentes0.Remove(IdEdit)
+                    CourbeLT1.Tangentes0.Add(T0, , IdEdit)
+                    If IdEdit - 1 > 0 Then
+                        A = Math.Sqrt(T0.X ^ 2 + T0.Y ^ 2 + T0.Z ^ 2)
+                        B = Math.Sqrt(T1.X ^ 2 + T1.Y ^ 2 + T1.Z ^ 2)
+                        If A > 0 Then T1 = New Coordonnées(T0.X * B / A, T0.Y * B / A, T0.Z * B / A)
+                        CourbeLT1.Tangentes1.Remove(IdEdit - 1)
+                        CourbeLT1.Tangentes1.Add(T1, , IdEdit - 1)
+                    End If
+                ElseIf TypEdit = 1 Then
+                    If CourbeLT1.Tangentes1.Count < IdEdit Then Exit Sub
+                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count Then T0 = CourbeLT1.Tangentes0.Item(IdEdit + 1)
+                    T1 = New Coordonnées(-2 * (X - CourbeLT1.Lieu(IdEdit + 1).X), -2 * (Y - CourbeLT1.Lieu(IdEdit + 1).Y), -2 * (Z - CourbeLT1.Lieu(IdEdit + 1).Z))
+                    CourbeLT1.Tangentes1.Remove(IdEdit)
+                    CourbeLT1.Tangentes1.Add(T1, , IdEdit)
+                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count Then
+                        A = Math.Sqrt(T0.X ^ 2 + T0.Y ^ 2 + T0.Z ^ 2)
+                        B = Math.Sqrt(T1.X ^ 2 + T1.Y ^ 2 + T1.Z ^ 2)
+                        If B > 0 Then T0 = New Coordonnées(T1.X * A / B, T1.Y * A / B, T1.Z * A / B)
+                        CourbeLT1.Tangentes0.Remove(IdEdit + 1)
+                        CourbeLT1.Tangentes0.Add(T0, , IdEdit + 1)
+                    End If
+                Else
+                    If CourbeLT1.Lieu.Count < IdEdit Then Exit Sub
+                    CourbeLT1.Lieu.Remove(IdEdit)
+                    If IdEdit > CourbeLT1.Lieu.Count Then CourbeLT1.Lieu.Add(Curseur) Else CourbeLT1.Lieu.Add(Curseur, , IdEdit)
+                End If
+                CourbeLT1.ValiderRapide()
+                Edité = CourbeLT1
+            Case "Editer Bézier Down"
+                If Bézier1.Réseau.Count < IdEdit Then Exit Sub
+                Bézier1.Réseau.Remove(IdEdit)
+                If IdEdit > Bézier1.Réseau.Count Then Bézier1.Réseau.Add(Curseur) Else Bézier1.Réseau.Add(Curseur, , IdEdit)
+                Bézier1.Valider()
+                Edité = Bézier1
+            Case "Glisser/déposer une cote", "Ajuster une cote"
+                Cote1.PointCote = New Point3D(H, V, 0)
+                Cote1.PointTexte = New Point3D(H, V, 0)
+                Edité = Cote1
+            Case "Glisser/déposer un texte", "Ajuster un texte"
+                Texte1.Position = New Coordonnées(H, V, 0)
+                Edité = Texte1
+            Case "Edit position symbole"
+                Symbole1.Position = New Vecteur(H, V, 0)
+                Edité = Symbole1
+            Case "Edit lien principal", "Edit lien référent"
+                ' A link holds its line at item 3 and its end point at item 4 (see Transformer).
+                Dim Lien As Collection
+                If Mode = "Edit lien principal" Then Lien = Symbole1.LienPrincipal Else Lien = Symbole1.LienRéférent
+                If Lien Is Nothing Then Exit Sub
+                If Lien.Count < 4 Then Exit Sub
+                Dim C As New Collection
+                For Each P As Object In Lien
+                    C.Add(P)
+                Next P
+                Dim Ligne As Droite = C(3)
+                Ligne.Pt1 = New Coordonnées(H, V, 0)
+                C.Remove(3)
+                C.Add(Ligne, , 3)
+                C.Remove(4)
+                If C.Count < 4 Then C.Add(New Coordonnées(H, V, 0)) Else C.Add(New Coordonnées(H, V, 0), , 4)
+                If Mode = "Edit lien principal" Then Symbole1.LienPrincipal = C Else Symbole1.LienRéférent = C
+                Edité = Symbole1
+        End Select
+        If Edité Is Nothing Then Exit Sub
+        ' Iédit is the place the edit or the creation tool gave the element; one of another kind
+        ' there is left alone.
+        If Iédit > 0 And Iédit <= Géométrie.Count Then
+            If Géométrie(Iédit).GetType Is Edité.GetType Then
+                Géométrie.Remove(Iédit)
+                If Iédit > Géométrie.Count Then Géométrie.Add(Edité) Else Géométrie.Add(Edité, , Iédit)
+            End If
+        End If
+        EntitésSélectionnées = New Collection
+        Voir(Edité)
     End Sub
 
 End Class

@@ -485,6 +485,71 @@ Partial Public Class Planche
 
     End Sub
 
+    Private Sub Planche_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+        ' Shift holds only while the key is down: the click made meanwhile opens the numeric entry.
+        Shift = e.Shift
+    End Sub
+
+    ''' <summary>
+    ''' Shift asks the next click for numeric entry (Defpoint and the editors read it). Enter ends
+    ''' the work in progress of the current mode and keeps it: the curve being drawn is added, the
+    ''' outline collected by Contourer is hatched, made a zone or gives its centre of gravity, and
+    ''' the next curve or outline starts empty. Escape drops the work in progress. The mode stays,
+    ''' so the next work can start at once.
+    ''' </summary>
+    Private Sub Planche_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        Shift = e.Shift
+        Select Case e.KeyCode
+            Case Keys.Enter
+                Select Case Mode
+                    Case "Courbe JaltaRio"
+                        ' CourbeMiCôLieu has already given the curve its tangents and points.
+                        If CourbeLT1.Lieu.Count > 1 Then
+                            CourbeLT1.Visible = True
+                            Géométrie.Add(CourbeLT1)
+                            PetitPoucet()
+                        End If
+                        MenuInitialise()
+                    Case "Courbe de Bézier"
+                        If Bézier1.Réseau.Count > 1 Then
+                            Bézier1.Valider()
+                            Bézier1.Visible = True
+                            Géométrie.Add(Bézier1)
+                            PetitPoucet()
+                        End If
+                        MenuInitialise()
+                    Case "Hachures"
+                        Hachurer()
+                        PetitPoucet()
+                        MenuInitialise()
+                    Case "Centre de gravité"
+                        If Contour.Count > 0 Then
+                            CentreDeGravité()
+                            PetitPoucet()
+                        End If
+                        MenuInitialise()
+                    Case "Zone"
+                        If Contour.Count > 0 Then
+                            Dim Points As Collection = ContourZone(Contour, Dessin1)
+                            ' ContourZone leaves in Contour the elements it could not join; the
+                            ' zone is made only from a closed outline. An empty CouleurImposée
+                            ' draws in the default colour.
+                            If Contour.Count = 0 Then
+                                Géométrie.Add(New Zone(Points, CouleurImposée, True, CByte(Opacité), CStr(Me.Tag)))
+                                PetitPoucet()
+                            End If
+                        End If
+                        MenuInitialise()
+                    Case "Assembler une figure", "Ajouter/Supprimer", "Fusionner figures"
+                        ' Figure work is done in GéométrieNouvelle; its end, copying it back into
+                        ' Géométrie, belongs to the figure tools (issue "2D sheet: transforms, edits,
+                        ' figures…").
+                End Select
+            Case Keys.Escape
+                MenuInitialise()
+        End Select
+    End Sub
+
     Private Sub MnuPointCentreGravité_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuPointCentreGravité.Click
         Mode = "Centre de gravité"
         HelpProvider1.SetHelpKeyword(Me, "Centre de gravité")

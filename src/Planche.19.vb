@@ -251,6 +251,49 @@ Partial Public Class Planche
             Next i
         Loop Until libre
     End Function
+    ''' <summary>
+    ''' The figure an element belongs to: the Lien of a Point3D, Droite, Cercle, Bézier or CourbeLT,
+    ''' 0 when it belongs to none. Dimensions, texts, zones and symbols have no Lien and give 0.
+    ''' </summary>
+    Private Function LienFigure(ByVal Elément As Object) As Long
+        Select Case Elément.GetType.ToString
+            Case "Vallevo.ModuleGéométrie+Point3D"
+                Return CType(Elément, Point3D).Lien
+            Case "Vallevo.ModuleGéométrie+Droite"
+                Return CType(Elément, Droite).Lien
+            Case "Vallevo.ModuleGéométrie+Cercle"
+                Return CType(Elément, Cercle).Lien
+            Case "Vallevo.ModuleGéométrie+Bézier"
+                Return CType(Elément, Bézier).Lien
+            Case "Vallevo.ModuleGéométrie+CourbeLT"
+                Return CType(Elément, CourbeLT).Lien
+        End Select
+        Return 0
+    End Function
+    ''' <summary>
+    ''' The number of distinct figures among the elements drawn on this sheet (Dessin1.Dans).
+    ''' </summary>
+    Private Function NombreFigures() As Integer
+        Dim Figures As New Collection
+        Dim Lien As Long
+        For Each i As Object In Dessin1.Dans
+            Lien = LienFigure(Géométrie(i))
+            If Lien > 0 Then
+                If Not Figures.Contains(CStr(Lien)) Then Figures.Add(Lien, CStr(Lien))
+            End If
+        Next
+        Return Figures.Count
+    End Function
+    ''' <summary>
+    ''' Adds to the selection every element of Eléments that belongs to Figure, then redraws. The
+    ''' selection is not emptied first, so two figures can be shown together.
+    ''' </summary>
+    Private Sub VoirFigure(ByVal Figure As Long, ByVal Eléments As Collection)
+        For Each E As Object In Eléments
+            If LienFigure(E) = Figure Then EntitésSélectionnées.Add(E)
+        Next
+        Me.Refresh()
+    End Sub
     Private Sub MnuEditer_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuEditer.Select
         MenuInitialise()
         ContextMenu = Nothing
@@ -268,7 +311,7 @@ Partial Public Class Planche
     End Sub
 
     Private Sub Dessin1_Zoomée(ByVal Rapport As Double) Handles Dessin1.Zoomée
-
+        Près = PréciRep / Dessin1.RapportGlobal
     End Sub
 
     Private Sub MnuEditer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuEditer.Click

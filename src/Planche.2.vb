@@ -57,7 +57,7 @@ Partial Public Class Planche
     ''' </summary>
     Public Entités As String = _
         "Point Droite Courbe de Bézier Courbe MiCô Cercle Cote Texte Zone Symbole"
-    Public Alignement As Integer = 0
+    Public Alignement As Byte = 0
 #End Region
 
 #Region "Apparence Planche"

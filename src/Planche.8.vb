@@ -58,7 +58,7 @@ Partial Public Class Planche
 				If Constructions = "Courbe de Bézier" Then Message = "Position du point"
 				If Constructions = "Courbe JaltaRio" Then Message = "Position du point"
 				Q = New Point3D(Où)
-				P = Repère(Choix, C, Près, Sauf, Dans)
+				P = Repère(Choix, Où, Près, Sauf, Dans)
 				Sauf = New Collection
 				If Choix <> "Rien" Then
 					Q = New Point3D(Intersection(Géométrie(Rep), Géométrie(P), Dessin1, Où))

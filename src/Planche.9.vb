@@ -170,6 +170,15 @@ Partial Public Class Planche
         End If
     End Sub
 
+    ''' <summary>
+    ''' Adds the element to the selection, which Dessin draws in red, and redraws. The selection is
+    ''' not emptied first: callers that want only this element shown reset EntitésSélectionnées.
+    ''' </summary>
+    Sub Voir(ByVal Entité As Object)
+        EntitésSélectionnées.Add(Entité)
+        Me.Refresh()
+    End Sub
+
     Private Sub Origine(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
         ' Nothing moves unless Defpoint returns True.
         If Defpoint(X, Y, Z, H, V) Then
@@ -198,6 +207,31 @@ Partial Public Class Planche
         HelpProvider1.SetHelpKeyword(Me, "Point coordonnées numériques (2D)")
         PointCoordonnées(0, 0, 0, 0, 0)
         AfficheInfoBulle("Pointer dans la vue")
+    End Sub
+
+    ''' <summary>
+    ''' A point typed in sheet coordinates, the EditeurHV opening on H and V (the clicked place, or
+    ''' 0, 0 from the menu), as Defpoint does with Shift. OK adds the point at the sheet's depth;
+    ''' Cancel adds nothing.
+    ''' </summary>
+    Private Sub PointCoordonnées(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Ef As New EditeurHV
+        Dim K As Coordonnées
+        Ef.Aide("Coordonnées horizontale et verticale")
+        Ef.Text = "Position du point"
+        Ef.PositionHorizontale = H
+        Ef.PositionVerticale = V
+        Ef.Echelle = Dessin1.EchDessin
+        Ef.Matrice = Dessin1.Matrice
+        Ef.Profondeur = Dessin1.Profondeur
+        If Ef.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            K = New Coordonnées(Ef.PositionHorizontale, Ef.PositionVerticale, Dessin1.Profondeur)
+            K = Replace(K, Dessin1.Matrice, New Vecteur)
+            Géométrie.Add(New Point3D(K))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+        Ef.Dispose()
     End Sub
 
     Private Sub MnuPointMilieu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuPointMilieu.Click
@@ -395,6 +429,97 @@ Partial Public Class Planche
         PetitPoucet()
     End Sub
 
+    ''' <summary>
+    ''' Adds to Géométrie the orthogonal projection of a 3D element onto the sheet's plane, linked to
+    ''' Figure (0 for none) and visible. The element is taken into the view frame (Monter by
+    ''' Dessin1.Matrice), its points are put at the sheet's depth Profondeur (a tangent, being a
+    ''' direction, loses its depth component), and it is taken back (Démonter). A circle whose plane
+    ''' is not the sheet's is seen as an ellipse, so it becomes a CourbeLT through its projected
+    ''' points. Other kinds are not projected.
+    ''' </summary>
+    Private Sub Projeter(ByVal Elément As Object, ByVal Figure As Long)
+        Dim M(,) As Double = Dessin1.Matrice
+        Dim Prof As Double = Dessin1.Profondeur
+        Dim P As Coordonnées
+        Select Case Elément.GetType.ToString
+            Case "Vallevo.ModuleGéométrie+Point3D"
+                Dim Pt As Point3D = Monter(Elément, M)
+                Pt.Z = Prof
+                Pt = Démonter(Pt, M)
+                Pt.Lien = Figure
+                Pt.Visible = True
+                Géométrie.Add(Pt)
+            Case "Vallevo.ModuleGéométrie+Droite"
+                Dim Drt As Droite = Monter(Elément, M)
+                Drt.Pt0.Z = Prof
+                Drt.Pt1.Z = Prof
+                Drt = Démonter(Drt, M)
+                Drt.Lien = Figure
+                Drt.Visible = True
+                Géométrie.Add(Drt)
+            Case "Vallevo.ModuleGéométrie+Cercle"
+                Dim Crc As Cercle = Monter(Elément, M)
+                ' Row 2 of the circle's matrix in the view frame is its normal; along the depth
+                ' axis the circle is parallel to the sheet and stays a circle.
+                If Math.Abs(Math.Abs(Crc.Matrice(2, 2)) - 1) <= 0.000001 Then
+                    Crc.Vecteur.Z = Prof
+                    Crc = Démonter(Crc, M)
+                    Crc.Lien = Figure
+                    Crc.Visible = True
+                    Géométrie.Add(Crc)
+                Else
+                    Dim Lieu As New Collection
+                    For Each P In Crc.Points
+                        P.Z = Prof
+                        Lieu.Add(Replace(P, M))
+                    Next
+                    Dim Ovale As New CourbeLT(Lieu)
+                    Ovale.Couleur = Crc.Couleur
+                    Ovale.Style = Crc.Style
+                    Ovale.Largeur = Crc.Largeur
+                    Ovale.Lien = Figure
+                    Ovale.Visible = True
+                    Géométrie.Add(Ovale)
+                End If
+            Case "Vallevo.ModuleGéométrie+CourbeLT"
+                Dim Crb As CourbeLT = Monter(Elément, M)
+                Dim Lieu, Tg0, Tg1 As New Collection
+                For Each P In Crb.Lieu
+                    P.Z = Prof
+                    Lieu.Add(P)
+                Next
+                For Each P In Crb.Tangentes0
+                    P.Z = 0
+                    Tg0.Add(P)
+                Next
+                For Each P In Crb.Tangentes1
+                    P.Z = 0
+                    Tg1.Add(P)
+                Next
+                Crb.Lieu = Lieu
+                Crb.Tangentes0 = Tg0
+                Crb.Tangentes1 = Tg1
+                Crb = Démonter(Crb, M)
+                Crb.Valider()
+                Crb.Lien = Figure
+                Crb.Visible = True
+                Géométrie.Add(Crb)
+            Case "Vallevo.ModuleGéométrie+Bézier"
+                Dim Bzr As Bézier = Monter(Elément, M)
+                Dim Réseau As New Collection
+                For Each P In Bzr.Réseau
+                    P.Z = Prof
+                    Réseau.Add(P)
+                Next
+                Bzr.Réseau = Réseau
+                Bzr = Démonter(Bzr, M)
+                Bzr.Valider()
+                Bzr.Lien = Figure
+                Bzr.Visible = True
+                Géométrie.Add(Bzr)
+        End Select
+    End Sub
+
 #End Region
 
 #Region ":  Affichage"
@@ -449,6 +574,30 @@ Partial Public Class Planche
         Else
             MnuAffichageCadrillage.Checked = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Resets the tool state before a new tool starts: the picks kept between clicks (Sauf, Point1
+    ''' to Point3, Droite1, Cercle1, D1 to D3), the outline being collected (Contour), the selection,
+    ''' and the curves, which start empty for the curve tools. Work still in progress is dropped;
+    ''' Enter (Planche_KeyDown) is the way to keep it. A reset element has Visible = False, which
+    ''' the multi-click tools can read as "not picked yet".
+    ''' </summary>
+    Private Sub MenuInitialise()
+        EntitésSélectionnées = New Collection
+        Sauf = New Collection
+        Contour = New Collection
+        Point1 = New Point3D
+        Point2 = New Point3D
+        Point3 = New Point3D
+        Droite1 = New Droite
+        Cercle1 = New Cercle
+        D1 = New Droite
+        D2 = New Droite
+        D3 = New Droite
+        Bézier1 = New Bézier(0, 1)
+        CourbeLT1 = New CourbeLT(New Collection)
+        Me.Refresh()
     End Sub
 
     Private Sub MnuAffichageEffacer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuAffichageEffacer.Click

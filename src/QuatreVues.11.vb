@@ -234,6 +234,40 @@ Partial Public Class QuatreVues
         AfficheInfoBulle("Contour: " & Chr(13) & "Sélectionner une surface")
         HelpProvider1.SetHelpKeyword(Me, "Contours (3D)")
     End Sub
+
+    Private Sub ContourSurface()
+        ' The four edges: the iso curves at u = 0 and u = 1, and the first and last generatrices
+        ' (the curves of the first and last nets of a Bézier patch). Génératrices shows the manner.
+        Dim Entités As String = "Surface JaltaRio Surface Bézier"
+        Dim Tmp As Object
+        Rep = Repère(Entités, Où, Près, Nothing, Dans)
+        If Entités = "Surface JaltaRio" Then
+            Surface1 = Géométrie(Rep)
+            Géométrie.Add(Surface1.IsoU(0))
+            Géométrie.Add(Surface1.IsoU(1))
+            Tmp = Surface1.Génératrices(1)
+            Tmp.Visible = True
+            Géométrie.Add(Tmp)
+            Tmp = Surface1.Génératrices(Surface1.Génératrices.Count)
+            Tmp.Visible = True
+            Géométrie.Add(Tmp)
+            PetitPoucet()
+            Me.Refresh()
+        End If
+        If Entités = "Surface Bézier" Then
+            SurfaceBézier1 = Géométrie(Rep)
+            Géométrie.Add(SurfaceBézier1.IsoU(0))
+            Géométrie.Add(SurfaceBézier1.IsoU(1))
+            Tmp = New Bézier(SurfaceBézier1.Réseaux(1))
+            Tmp.Visible = True
+            Géométrie.Add(Tmp)
+            Tmp = New Bézier(SurfaceBézier1.Réseaux(SurfaceBézier1.Réseaux.Count))
+            Tmp.Visible = True
+            Géométrie.Add(Tmp)
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
 #End Region
 #Region "Générarices (MnuCourbesGénératrices)"
     Private Sub MnuCourbesGénératrices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCourbesGénératrices.Click
@@ -299,6 +333,14 @@ Partial Public Class QuatreVues
         Next i
     End Sub
 #Region "Commande | Avancé (MnuCommande)"
+    Private Sub MnuCommande_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCommande.Click
+        MenuInitialise()
+        Mode = "Commande"
+        AfficheInfoBulle("Commande avancée :" & Chr(13) & "Sélectionner un carreau de Bézier")
+        HelpProvider1.SetHelpKeyword(Me, "Avancé")
+        Me.ContextMenu = Nothing
+    End Sub
+
     Private Sub Commande()
         Dim Résultat As String
         Dim Choix As String = "Point Droite Courbe de Bézier Courbe JaltaRio Surface Bézier Surface JaltaRio Cercle Plan"

@@ -36,6 +36,35 @@ Partial Public Class QuatreVues
 		MenuInitialise()
 	End Sub
 
+    ''' <summary>
+    ''' Resets the tool state before a new tool starts. A point, curve or surface still being built
+    ''' is dropped; Enter (QuatreVues_KeyDown) is the way to keep one. A reset entity has Visible =
+    ''' False, which the multi-click tools read as "not picked yet".
+    ''' </summary>
+    Private Sub MenuInitialise()
+        EntitésSélectionnées = New Collection
+        Sauf = New Collection
+        Construction = New Collection
+        Point1 = New Point3D
+        Point2 = New Point3D
+        Point3 = New Point3D
+        Droite1 = New Droite
+        Cercle1 = New Cercle
+        Plan1 = New Plan
+        Bézier1 = New Bézier(0, 1)
+        CourbeLT1 = New CourbeLT(New Collection)
+        Surface1 = New Surface(New Collection)
+        SurfaceBézier1 = New SurfaceBézier(New Collection)
+        Elément1 = Nothing
+        Elément2 = Nothing
+        ' A point placed from two views starts again with no axis entered.
+        ValidX = False
+        ValidY = False
+        ValidZ = False
+        LignRapL = Nothing
+        Me.Refresh()
+    End Sub
+
 	Private Sub MnuPointPointage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPointPointage.Click
 		Mode = "Point pointage"
 		' All three axes are cleared, so a new pick starts with none marked valid.
@@ -44,6 +73,20 @@ Partial Public Class QuatreVues
 		ValidZ = False
 		HelpProvider1.SetHelpKeyword(Me, "Point pointage (3D)")
 	End Sub
+
+    Private Sub MnuCréationPointCoordonnées_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCréationPointCoordonnées.Click
+        Dim ÉditeurDePoint As New EditeurPoint
+        HelpProvider1.SetHelpKeyword(Me, "Point coordonnées (3D)")
+        ÉditeurDePoint.Text = "Point coordonnées"
+        ÉditeurDePoint.Aide("Point coordonnées (3D)")
+        ' The point is added at once; Cancel adds nothing.
+        If ÉditeurDePoint.ShowDialog = DialogResult.OK Then
+            Géométrie.Add(New Point3D(ÉditeurDePoint.ValX, ÉditeurDePoint.valY, ÉditeurDePoint.valZ))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+        ÉditeurDePoint.Dispose()
+    End Sub
 
 	Private Sub MnuPointMilieu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPointMilieu.Click
 		Mode = "Point Milieu"
@@ -111,6 +154,135 @@ Partial Public Class QuatreVues
         HelpProvider1.SetHelpKeyword(Me, "Droite intersection")
     End Sub
 
+    'MENU_CREATION  --------------DROITE 2 POINTS -------------------
+    Private Sub Droite2Points(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Drt As Droite
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' The first point waits in Point2 for the second.
+        If Not Point2.Visible Then
+            Point2 = Point1
+            Voir(Point2)
+            Exit Sub
+        End If
+        ' Two equal points make no line.
+        If DistPP(Point2.Coor, Point1.Coor) > 0 Then
+            Drt = New Droite(0, 1)
+            Drt.Pt0 = Point2.Coor
+            Drt.Pt1 = Point1.Coor
+            Géométrie.Add(Drt)
+            PetitPoucet()
+        End If
+        Point2 = New Point3D
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------DROITE PARALLELE -------------------
+    Private Sub DroiteParallèle(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Msg As String = "Droite"
+        ' The line comes first and waits in Droite1, then the point the parallel passes through.
+        If Not Droite1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' The parallel has the same length, with its middle on the point.
+        Géométrie.Add(DroitePara(Droite1, Point1))
+        Droite1 = New Droite
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------DROITE PERPENDICULAIRE -------------------
+    Private Sub DroitePerpendiculaire(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Msg As String = "Droite Plan"
+        Dim Pied As Coordonnées
+        Dim Drt As Droite
+        ' The line or plane comes first and waits in Droite1 or Plan1, then the point the
+        ' perpendicular starts from.
+        If Not (Droite1.Visible Or Plan1.Visible) Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            ElseIf Msg = "Plan" Then
+                Plan1 = CType(Géométrie(Rep), Plan)
+                Voir(Plan1)
+            End If
+            Exit Sub
+        End If
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' The perpendicular runs from the point to its foot on the line or the plane, so a point
+        ' lying on them gives none.
+        If Droite1.Visible Then
+            Pied = ProjectPtDrt(Point1.Coor, Droite1)
+        Else
+            Pied = ProjectPtPln(Point1.Coor, Plan1)
+        End If
+        If DistPP(Point1.Coor, Pied) > 0 Then
+            Drt = New Droite(0, 1)
+            Drt.Pt0 = Point1.Coor
+            Drt.Pt1 = Pied
+            Géométrie.Add(Drt)
+            PetitPoucet()
+        End If
+        Droite1 = New Droite
+        Plan1 = New Plan
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------DROITE TANGENTE -------------------
+    Private Sub DroiteTangente()
+        Dim Msg As String = "Cercle Courbe de Bézier Courbe JaltaRio"
+        Dim Elément As Object
+        Dim T As Vecteur
+        Dim Drt As Droite
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Rien" Then Exit Sub
+        Elément = Géométrie(Rep)
+        ' Repère leaves Où on the element, under the click: the tangent touches it there, and runs
+        ' a quarter of the element's length on each side, so its middle is the point of contact.
+        T = Tangente(Elément, Où)
+        If T.Longueur = 0 Then Exit Sub
+        T.Longueur = Elément.Longueur / 4
+        Drt = New Droite(0, 1)
+        Drt.Pt0 = New Coordonnées(Où.X - T.X, Où.Y - T.Y, Où.Z - T.Z)
+        Drt.Pt1 = New Coordonnées(Où.X + T.X, Où.Y + T.Y, Où.Z + T.Z)
+        Géométrie.Add(Drt)
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------DROITE INTERSECTION DE 2 PLANS -------------------
+    Private Sub DroiteIntersection()
+        Dim Msg As String = "Plan"
+        Dim Drt As Droite
+        Rep = Repère(Msg, Où, Près, Sauf, Dans)
+        If Msg <> "Plan" Then Exit Sub
+        ' The first plane waits in Plan1 and is kept out of the second pick.
+        If Not Plan1.Visible Then
+            Plan1 = CType(Géométrie(Rep), Plan)
+            Sauf.Add(Rep)
+            Voir(Plan1)
+            Exit Sub
+        End If
+        ' Parallel planes give a hidden line, which is not kept.
+        Drt = Int2Pln(Plan1, CType(Géométrie(Rep), Plan))
+        If Drt.Visible Then
+            Géométrie.Add(Drt)
+            PetitPoucet()
+        End If
+        Plan1 = New Plan
+        Sauf = New Collection
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
     Private Sub MnuCourbeBézier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCourbeBézier.Click
         Mode = "Courbe de Bézier"
         AfficheInfoBulle("Points du réseau définissant une courbe de Bézier" & vbCr & "<Return> ou <Entrée> pour valider")
@@ -118,7 +290,7 @@ Partial Public Class QuatreVues
     End Sub
 
     Private Sub MnuCourbeLieu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCourbeLieu.Click
-        Mode = "Courbe MiCô"
+        Mode = "Courbe JaltaRio"
         AfficheInfoBulle("Lieu de points définissant une courbe")
         HelpProvider1.SetHelpKeyword(Me, "Courbe MiCôSystème (3D)")
     End Sub
@@ -152,7 +324,7 @@ Partial Public Class QuatreVues
     End Sub
 
     Private Sub MnuSurfaceLieux_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSurfaceLieux.Click
-        Mode = "Surface MiCô"
+        Mode = "Surface JaltaRio"
         AfficheInfoBulle("Sélectionner les courbes définissant une surface")
         HelpProvider1.SetHelpKeyword(Me, "Surface MiCôsurf")
     End Sub
@@ -411,6 +583,55 @@ Partial Public Class QuatreVues
         ' Read on key release, so Shift is true only while the key is still held together with
         ' another key.
         Shift = e.Shift
+    End Sub
+
+    ''' <summary>
+    ''' Shift is set while the key is held, for the typed input of the tools and the Shift-drag
+    ''' rotation of the views. Enter stores the curve or surface being built under the current Mode;
+    ''' Escape drops it. Either way the tool state is then reset.
+    ''' </summary>
+    Private Sub QuatreVues_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        Shift = e.Shift
+        Select Case e.KeyCode
+            Case Keys.Enter
+                Select Case Mode
+                    Case "Courbe de Bézier"
+                        ' A Bézier curve needs at least two points in its net.
+                        If Bézier1.Réseau.Count > 1 Then
+                            Bézier1.Valider()
+                            Bézier1.Visible = True
+                            Géométrie.Add(Bézier1)
+                            PetitPoucet()
+                        End If
+                    Case "Courbe JaltaRio"
+                        If CourbeLT1.Lieu.Count > 1 Then
+                            CourbeLT1.Tangenter()
+                            CourbeLT1.Valider()
+                            CourbeLT1.Visible = True
+                            Géométrie.Add(CourbeLT1)
+                            PetitPoucet()
+                        End If
+                    Case "Carreau de Bézier"
+                        ' Valider is False with fewer than two curves; nothing is stored then.
+                        If SurfaceBézier1.Valider() Then
+                            SurfaceBézier1.Visible = True
+                            Géométrie.Add(SurfaceBézier1)
+                            ' The curves the surface was built from are hidden, not removed.
+                            EffacerConstruction()
+                            PetitPoucet()
+                        End If
+                    Case "Surface JaltaRio"
+                        If Surface1.Valider() Then
+                            Surface1.Visible = True
+                            Géométrie.Add(Surface1)
+                            EffacerConstruction()
+                            PetitPoucet()
+                        End If
+                End Select
+                MenuInitialise()
+            Case Keys.Escape
+                MenuInitialise()
+        End Select
     End Sub
 
     Private Sub MnuEffacerTousTypes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEffacerTousTypes.Click

@@ -70,6 +70,98 @@ Partial Public Class QuatreVues
         HelpProvider1.SetHelpKeyword(Me, "Plan perpendiculaire")
     End Sub
 
+    'MENU_CREATION -------- Plan par un point / droite----------------
+    Private Sub PlanPointDroite(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Msg As String = "Droite"
+        ' The line comes first and waits in Droite1: it gives the normal. The point then fixes
+        ' the plane.
+        If Not Droite1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        Géométrie.Add(New Plan(Point1.Coor, New Vecteur(Droite1.Pt0, Droite1.Pt1)))
+        Droite1 = New Droite
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Plan 3 points
+    Private Sub Plan3Points(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Pln As Plan
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' The first two points wait in Point2 and Point3.
+        If Not Point2.Visible Then
+            Point2 = Point1
+            Voir(Point2)
+            Exit Sub
+        End If
+        If Not Point3.Visible Then
+            Point3 = Point1
+            Voir(Point3)
+            Exit Sub
+        End If
+        ' Aligned or repeated points make a hidden plane, which is not kept.
+        Pln = New Plan(Point2.Coor, Point3.Coor, Point1.Coor)
+        If Pln.Visible Then
+            Géométrie.Add(Pln)
+            PetitPoucet()
+        End If
+        Point2 = New Point3D
+        Point3 = New Point3D
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'PLAN PAR UN CERCLE
+    Private Sub PlanCercle()
+        Dim Msg As String = "Cercle"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Cercle" Then
+            Géométrie.Add(CType(Géométrie(Rep), Cercle).Plan)
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
+
+    'Plan parallèle
+    Private Sub PlanParallèle(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Msg As String = "Plan"
+        ' The plane comes first and waits in Plan1, then the point the parallel passes through.
+        If Not Plan1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Plan" Then
+                Plan1 = CType(Géométrie(Rep), Plan)
+                Voir(Plan1)
+            End If
+            Exit Sub
+        End If
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        Géométrie.Add(New Plan(Point1.Coor, New Vecteur(Plan1.a, Plan1.b, Plan1.c)))
+        Plan1 = New Plan
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Plan perpendiculaire à une droite, un cercle ou une courbe
+    Private Sub PlanPerpendiculaire()
+        Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Dim Normale As Vecteur
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Rien" Then Exit Sub
+        ' Repère leaves Où on the element, under the click: the plane passes there, normal to the
+        ' element.
+        Normale = Tangente(Géométrie(Rep), Où)
+        If Normale.Longueur = 0 Then Exit Sub
+        Géométrie.Add(New Plan(Où, Normale))
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
     'MENU_OUTILS -------------- OPTIONS ---------------------------
     'Modification: 1.54betaD
     Private Sub MnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOptions.Click
@@ -206,6 +298,75 @@ Partial Public Class QuatreVues
         Voir(Cercle1)
     End Sub
 
+    'Pointage d'un point dans les vues (jumeau 3D de Planche.Defpoint), résultat dans Point1
+    ''' <summary>
+    ''' True once Point1 holds a whole point: an existing point, end or centre near the click, a
+    ''' point typed with Shift, or one placed from two views. A click fills the axes the clicked view
+    ''' shows (the test of VueBougée); while one is missing, reference lines (Rappel) through the
+    ''' partial point show where to click in another view, and the result is False.
+    ''' </summary>
+    Private Function PointageOK(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double) As Boolean
+        Dim Constructions As String = "Point Origine Extrémité Centre"
+        Dim ÉditeurDePoint As EditeurPoint
+
+        If Shift Then
+            Shift = False
+            ÉditeurDePoint = New EditeurPoint
+            ÉditeurDePoint.Text = "Position du point"
+            ÉditeurDePoint.Aide("Point coordonnées (3D)")
+            ' An axis already given by a first view is offered as it is.
+            If ValidX Then ÉditeurDePoint.ValX = Point1.X Else ÉditeurDePoint.ValX = X
+            If ValidY Then ÉditeurDePoint.valY = Point1.Y Else ÉditeurDePoint.valY = Y
+            If ValidZ Then ÉditeurDePoint.valZ = Point1.Z Else ÉditeurDePoint.valZ = Z
+            If ÉditeurDePoint.ShowDialog = DialogResult.OK Then
+                Point1 = New Point3D(ÉditeurDePoint.ValX, ÉditeurDePoint.valY, ÉditeurDePoint.valZ)
+                ÉditeurDePoint.Dispose()
+            Else
+                ÉditeurDePoint.Dispose()
+                Return False
+            End If
+        Else
+            ' Repère replaces Constructions with the kind found, and moves Où onto the end or
+            ' centre it snapped to.
+            Rep = Repère(Constructions, Où, Près, Sauf, Dans)
+            Select Case Constructions
+                Case "Point"
+                    Point1 = CType(Géométrie(Rep), Point3D)
+                Case "Origine", "Extrémité", "Centre"
+                    Point1 = New Point3D(Où)
+                Case Else
+                    ' A new point starts from the click, so its unset axes are already defined.
+                    If Not (ValidX Or ValidY Or ValidZ) Then Point1 = New Point3D(X, Y, Z)
+                    If Vue.Matrice(0, 0) <> 0 Or Vue.Matrice(0, 1) <> 0 Then
+                        Point1.X = X
+                        ValidX = True
+                    End If
+                    If Vue.Matrice(1, 0) <> 0 Or Vue.Matrice(1, 1) <> 0 Then
+                        Point1.Y = Y
+                        ValidY = True
+                    End If
+                    If Vue.Matrice(2, 0) <> 0 Or Vue.Matrice(2, 1) <> 0 Then
+                        Point1.Z = Z
+                        ValidZ = True
+                    End If
+                    If Not (ValidX And ValidY And ValidZ) Then
+                        EffaceRappel()
+                        LignRapL = New Rappel(Vue.Matrice, Point1.Coor)
+                        Voir(LignRapL)
+                        Return False
+                    End If
+            End Select
+        End If
+
+        ' The point is whole: the next pick starts with no axis entered.
+        ValidX = False
+        ValidY = False
+        ValidZ = False
+        EffaceRappel()
+        Me.Refresh()
+        Return True
+    End Function
+
     'Ajoute un point à la géométrie
     Private Sub PointPointage(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
         Dim I As Integer
@@ -231,6 +392,337 @@ Partial Public Class QuatreVues
         Sauf = New Collection
     End Sub
 
+    ''' <summary>
+    ''' Direction of a line, circle or curve at its point P (Où as Repère leaves it, on the
+    ''' element): the line itself; on a circle the chord of its arc just around P; on a curve the
+    ''' chord from the vertex before to the vertex after the vertex of its polyline (Points, or Lieu
+    ''' for a Bézier curve) nearest P.
+    ''' </summary>
+    Private Function Tangente(ByVal Elément As Object, ByVal P As Coordonnées) As Vecteur
+        Dim Polyligne As Collection
+        Dim I, Proche As Integer
+        Dim Distance, D As Double
+
+        If TypeOf Elément Is Droite Then
+            Dim Drt As Droite = Elément
+            Return New Vecteur(Drt.Pt0, Drt.Pt1)
+        End If
+        If TypeOf Elément Is Cercle Then
+            Dim Crcl As Cercle = Elément
+            Dim Alpha As Double = Crcl.AlphaPoint(P)
+            Return New Vecteur(Crcl.PointAlpha(Alpha - 0.001), Crcl.PointAlpha(Alpha + 0.001))
+        End If
+        If TypeOf Elément Is Bézier Then
+            Polyligne = Elément.Lieu
+        Else
+            Polyligne = Elément.Points
+        End If
+        Proche = 1
+        Distance = DistPP(P, Polyligne(1))
+        For I = 2 To Polyligne.Count
+            D = DistPP(P, Polyligne(I))
+            If D < Distance Then
+                Distance = D
+                Proche = I
+            End If
+        Next
+        Dim Avant As Coordonnées = Polyligne(Math.Max(Proche - 1, 1))
+        Dim Après As Coordonnées = Polyligne(Math.Min(Proche + 1, Polyligne.Count))
+        Return New Vecteur(Avant, Après)
+    End Function
+
+    ''' <summary>
+    ''' Sight line of the click: through Où, along the depth of the clicked view (column 2 of
+    ''' MatriceVisée), so that it holds every point drawn under the click.
+    ''' </summary>
+    Private Function LigneDeVisée() As Droite
+        LigneDeVisée = New Droite(0, 1)
+        LigneDeVisée.Pt0 = Où
+        LigneDeVisée.Pt1 = New Coordonnées(Où.X + MatriceVisée(0, 2), Où.Y + MatriceVisée(1, 2), Où.Z + MatriceVisée(2, 2))
+    End Function
+
+    'MENU_CREATION  --------------POINT MILIEU -------------------
+    Private Sub PointMilieu()
+        Dim Msg As String = "Droite"
+        Dim Drt As Droite
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Droite" Then
+            Drt = CType(Géométrie(Rep), Droite)
+            ' Milieu is the middle of the drawn part, between u0 and u1.
+            Géométrie.Add(New Point3D(Drt.Milieu))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
+
+    'MENU_CREATION  --------------POINT CENTRE -------------------
+    Private Sub PointCentre()
+        Dim Msg As String = "Cercle"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Cercle" Then
+            Géométrie.Add(CType(Géométrie(Rep), Cercle).Centre)
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
+
+    'MENU_CREATION  --------------POINT EXTREMITE -------------------
+    Private Sub PointExtrémité()
+        Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Dim Origine, Extrémité As Coordonnées
+        Rep = Repère(Msg, Où, Près, , Dans)
+        Select Case Msg
+            Case "Droite"
+                Dim Drt As Droite = CType(Géométrie(Rep), Droite)
+                Origine = Drt.Origine.Coor
+                Extrémité = Drt.Extrémité.Coor
+            Case "Cercle"
+                Dim Crcl As Cercle = CType(Géométrie(Rep), Cercle)
+                Origine = Crcl.PointU(0)
+                Extrémité = Crcl.PointU(1)
+            Case "Courbe de Bézier", "Courbe JaltaRio"
+                ' The first and last points of the locus are those of the net for a Bézier curve.
+                Dim Lieu As Collection = Géométrie(Rep).Lieu
+                Origine = Lieu(1)
+                Extrémité = Lieu(Lieu.Count)
+            Case Else
+                Exit Sub
+        End Select
+        ' Repère leaves Où on the element, under the click: the end nearer to it is kept.
+        If DistPP(Origine, Où) <= DistPP(Extrémité, Où) Then
+            Géométrie.Add(New Point3D(Origine))
+        Else
+            Géométrie.Add(New Point3D(Extrémité))
+        End If
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------POINT PROJETE -------------------
+    Private Sub ProjectionElément()
+        Dim Msg As String
+        Dim P As Coordonnées
+        ' The point comes first and waits in Point1, then the element it is projected on.
+        If Not Point1.Visible Then
+            Msg = "Point"
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Point" Then
+                Point1 = CType(Géométrie(Rep), Point3D)
+                Voir(Point1)
+            End If
+            Exit Sub
+        End If
+        Msg = "Droite Plan Cercle Courbe de Bézier Courbe JaltaRio"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        Select Case Msg
+            Case "Droite"
+                P = ProjectPtDrt(Point1.Coor, CType(Géométrie(Rep), Droite))
+            Case "Plan"
+                P = ProjectPtPln(Point1.Coor, CType(Géométrie(Rep), Plan))
+            Case "Rien"
+                Exit Sub
+            Case Else
+                ' A circle, a Bézier curve or a CourbeLT: the nearest point on the element.
+                P = Géométrie(Rep).ProjPoint(Point1.Coor)
+        End Select
+        Géométrie.Add(New Point3D(P))
+        Point1 = New Point3D
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------POINT INTERSECTION -------------------
+    Private Sub PointIntersection()
+        Dim Msg As String = "Droite Plan Courbe de Bézier Courbe JaltaRio"
+        Dim Pln As Plan
+        Dim Autre As Object = Nothing
+        Dim Points As New Collection
+        Dim P, Proche As Coordonnées
+        Dim Distance As Double
+
+        ' The first element waits in Elément1 and is kept out of the second pick.
+        Rep = Repère(Msg, Où, Près, Sauf, Dans)
+        If Msg = "Rien" Then Exit Sub
+        If Elément1 Is Nothing Then
+            Elément1 = Géométrie(Rep)
+            Sauf.Add(Rep)
+            Voir(Elément1)
+            Exit Sub
+        End If
+        Elément2 = Géométrie(Rep)
+
+        ' A plane with a line or a curve, in either order, or two lines. Any other pair gives no
+        ' point.
+        If TypeOf Elément1 Is Plan And Not TypeOf Elément2 Is Plan Then
+            Pln = Elément1
+            Autre = Elément2
+        ElseIf TypeOf Elément2 Is Plan And Not TypeOf Elément1 Is Plan Then
+            Pln = Elément2
+            Autre = Elément1
+        End If
+        If TypeOf Autre Is Droite Then
+            Dim Drt As Droite = Autre
+            ' A line parallel to the plane does not meet it.
+            If ProdScal(New Vecteur(Pln.a, Pln.b, Pln.c), New Vecteur(Drt.Pt0, Drt.Pt1)) <> 0 Then
+                Points.Add(Drt(Drt.Uplan(Pln)))
+            End If
+        ElseIf TypeOf Autre Is CourbeLT Then
+            Points = IntCrbPln(Autre, Pln)
+        ElseIf TypeOf Autre Is Bézier Then
+            Points = IntBzrPln(Autre, Pln)
+        ElseIf TypeOf Elément1 Is Droite And TypeOf Elément2 Is Droite Then
+            ' Two lines that do not meet give the middle of their common perpendicular.
+            Dim Perp As Droite = PerpendiculaireCommune(Elément1, Elément2)
+            If Perp.Visible Then Points.Add(Milieu(Perp.Pt0, Perp.Pt1))
+        End If
+
+        ' A curve may cross the plane more than once: the crossing drawn nearest the click in the
+        ' clicked view is kept (Visée drops the depth).
+        If Points.Count > 0 Then
+            Proche = Points(1)
+            Distance = DistPP(Visée(Proche), Visée(Où))
+            For Each P In Points
+                If DistPP(Visée(P), Visée(Où)) < Distance Then
+                    Distance = DistPP(Visée(P), Visée(Où))
+                    Proche = P
+                End If
+            Next
+            Géométrie.Add(New Point3D(Proche))
+            PetitPoucet()
+        End If
+        Elément1 = Nothing
+        Elément2 = Nothing
+        Sauf = New Collection
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------POINT DANS UN PLAN -------------------
+    Private Sub PointSurPlan()
+        Dim Msg As String = "Plan"
+        ' The plane comes first and waits in Plan1.
+        If Not Plan1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Plan" Then
+                Plan1 = CType(Géométrie(Rep), Plan)
+                Voir(Plan1)
+            End If
+            Exit Sub
+        End If
+        ' The next click gives the point of the plane under it in the clicked view, where the
+        ' sight line meets the plane. A plane seen edge on gives none.
+        Dim Ligne As Droite = LigneDeVisée()
+        If ProdScal(New Vecteur(Plan1.a, Plan1.b, Plan1.c), New Vecteur(Ligne.Pt0, Ligne.Pt1)) = 0 Then Exit Sub
+        Géométrie.Add(New Point3D(Ligne(Ligne.Uplan(Plan1))))
+        Plan1 = New Plan
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------POINT SUR UN ELEMENT -------------------
+    Private Sub SurElément()
+        Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio Plan"
+        Dim P As Coordonnées
+        Rep = Repère(Msg, Où, Près, , Dans)
+        Select Case Msg
+            Case "Rien"
+                Exit Sub
+            Case "Plan"
+                ' Where the sight line of the click meets the plane, unless it is seen edge on.
+                Dim Pln As Plan = CType(Géométrie(Rep), Plan)
+                Dim Ligne As Droite = LigneDeVisée()
+                If ProdScal(New Vecteur(Pln.a, Pln.b, Pln.c), New Vecteur(Ligne.Pt0, Ligne.Pt1)) = 0 Then Exit Sub
+                P = Ligne(Ligne.Uplan(Pln))
+            Case Else
+                ' Repère leaves Où on the line, circle or curve, under the click.
+                P = Où
+        End Select
+        Géométrie.Add(New Point3D(P))
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+
+    'MENU_CREATION  --------------COURBE DE BEZIER -------------------
+    Private Sub CourbeBézier(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' Each point joins the net; Enter (QuatreVues_KeyDown) stores the curve.
+        Bézier1.Réseau.Add(Point1.Coor)
+        ' A Bézier net needs at least two points before the curve is drawn.
+        If Bézier1.Réseau.Count > 1 Then
+            EntitésSélectionnées = New Collection
+            Bézier1.Valider()
+            Voir(Bézier1)
+        Else
+            Voir(Point1)
+        End If
+    End Sub
+
+    'MENU_CREATION  --------------COURBE MICOSURF (LIEU DE POINTS) -------------------
+    Private Sub CourbeDalrator(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' Each point joins the locus; Enter (QuatreVues_KeyDown) stores the curve.
+        CourbeLT1.Lieu.Add(Point1.Coor)
+        CourbeLT1.Tangenter()
+        CourbeLT1.Valider()
+        ' The curve is shown only from three points on; before that only the new point is.
+        If CourbeLT1.Lieu.Count > 2 Then
+            EntitésSélectionnées = New Collection
+            Voir(CourbeLT1)
+        Else
+            Voir(Point1)
+        End If
+    End Sub
+
+    'MENU_CREATION  --------------COURBE HELICE -------------------
+    Private Sub CourbeHélice(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Msg As String = "Droite"
+        Dim LungEd As EditeurLongueur
+        Dim EdVal As EditeurValeur
+        Dim Pas As Double
+        Dim Spires As Double
+        Dim Hélice As CourbeLT
+
+        ' The axis comes first and waits in Droite1, then the point the helix starts from.
+        If Not Droite1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        Voir(Point1)
+
+        ' The pitch is the advance along the axis for one turn; it starts at the axis length.
+        LungEd = New EditeurLongueur
+        LungEd.Text = "PAS"
+        LungEd.Aide("Hélice")
+        LungEd.Nombre = Droite1.Longueur
+        If LungEd.ShowDialog = DialogResult.OK Then
+            Pas = LungEd.Nombre
+            EdVal = New EditeurValeur
+            EdVal.Text = "NOMBRE DE SPIRES"
+            EdVal.Aide("Hélice")
+            EdVal.Nombre = 1
+            If EdVal.ShowDialog = DialogResult.OK Then
+                Spires = EdVal.Nombre
+                ' The helix advances by twelfths of a turn; less than one twelfth gives no curve.
+                Hélice = New CourbeLT(Droite1, Point1.Coor, Pas, Spires)
+                If Hélice.Lieu.Count > 1 Then
+                    Hélice.Visible = True
+                    Géométrie.Add(Hélice)
+                    PetitPoucet()
+                End If
+            End If
+            EdVal.Dispose()
+        End If
+        LungEd.Dispose()
+        Droite1 = New Droite
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
 
     'MENU_CREATION  --------------COURBES PAR INTERSECTION -------------------
     'Modification: 1.54betaD
@@ -279,6 +771,59 @@ Partial Public Class QuatreVues
                 Plan1 = New Plan
             End If
         End If
+    End Sub
+
+    'MENU_CREATION  --------------CERCLE AXE + POINT -------------------
+    Private Sub CercleAxePoint(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        Dim Msg As String = "Droite"
+        ' The axis comes first and waits in Droite1, then a point of the circle.
+        If Not Droite1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' The centre is the foot of the point on the axis and the radius its distance to the axis,
+        ' so a point on the axis gives no circle.
+        Cercle1 = New Cercle(Droite1, Point1)
+        If Cercle1.Rayon > 0 Then
+            Géométrie.Add(Cercle1)
+            PetitPoucet()
+        End If
+        Droite1 = New Droite
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'MENU_CREATION  --------------CERCLE 3 POINTS -------------------
+    Private Sub Cercle3Points(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        ' The first two points wait in Point2 and Point3.
+        If Not Point2.Visible Then
+            Point2 = Point1
+            Voir(Point2)
+            Exit Sub
+        End If
+        If Not Point3.Visible Then
+            Point3 = Point1
+            Voir(Point3)
+            Exit Sub
+        End If
+        ' This constructor leaves the circle hidden, and its radius at 0 when the points are not
+        ' distinct or are aligned, which it tells the user.
+        Cercle1 = New Cercle(Point2, Point3, Point1)
+        If Cercle1.Rayon > 0 Then
+            Cercle1.Visible = True
+            Géométrie.Add(Cercle1)
+            PetitPoucet()
+        End If
+        Point2 = New Point3D
+        Point3 = New Point3D
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
     End Sub
 
     'MENU_CREATION  --------------CERCLE CONCENTRIQUE -------------------
@@ -350,7 +895,7 @@ Partial Public Class QuatreVues
             Voir(Surface1)
             EdVal.Text = "0 <= u <= 1"
             EdVal.Nombre = 0.5
-            If EdVal.ShowDialog = DialogResult.Yes Then
+            If EdVal.ShowDialog = DialogResult.OK Then
                 vu = EdVal.Nombre
                 ' Values outside 0 to 1 are clamped rather than rejected. For example, 1.3 becomes
                 ' 1 and -0.2 becomes 0.
@@ -461,6 +1006,165 @@ Partial Public Class QuatreVues
         ' Construction.
         Surface1.Génératrices.Add(Géométrie(Rep))
         Construction.Add(Rep)
+    End Sub
+
+    ''' <summary>
+    ''' Points along a path for the generatrices of a pipe or a moulding: the two ends of a line,
+    ''' the points of a circle, the locus of a Bézier curve or of a CourbeLT.
+    ''' </summary>
+    Private Function Parcours(ByVal Chemin As Object) As Collection
+        If TypeOf Chemin Is Droite Then
+            Dim Drt As Droite = Chemin
+            Parcours = New Collection
+            Parcours.Add(Drt.Origine.Coor)
+            Parcours.Add(Drt.Extrémité.Coor)
+        ElseIf TypeOf Chemin Is Cercle Then
+            Parcours = Chemin.Points
+        Else
+            Parcours = Chemin.Lieu
+        End If
+    End Function
+
+    'MENU_GEOMETRIE -------- TUYAU --------------------
+    Private Sub Tuyau()
+        Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Dim LungEd As EditeurLongueur
+        Dim Diamètre As Double
+        Dim Chemin As Collection
+        Dim Génératrices As New Collection
+        Dim Section, Précédente As Cercle
+        Dim Axe As Droite
+        Dim P As Coordonnées
+        Dim T As Vecteur
+        Dim I As Integer
+
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Rien" Then Exit Sub
+        Voir(Géométrie(Rep))
+        LungEd = New EditeurLongueur
+        LungEd.Text = "DIAMETRE"
+        LungEd.Aide("Tuyau")
+        If LungEd.ShowDialog = DialogResult.OK Then Diamètre = LungEd.Nombre
+        LungEd.Dispose()
+        If Diamètre <= 0 Then
+            EntitésSélectionnées = New Collection
+            Me.Refresh()
+            Exit Sub
+        End If
+
+        ' One circle of the diameter at each point of the path, square to the path there (the
+        ' chord from the point before to the point after).
+        Chemin = Parcours(Géométrie(Rep))
+        For I = 1 To Chemin.Count
+            P = Chemin(I)
+            T = New Vecteur(CType(Chemin(Math.Max(I - 1, 1)), Coordonnées), CType(Chemin(Math.Min(I + 1, Chemin.Count)), Coordonnées))
+            If T.Longueur > 0 Then
+                Axe = New Droite(0, 1)
+                Axe.Pt0 = P
+                Axe.Pt1 = New Coordonnées(P.X + T.X, P.Y + T.Y, P.Z + T.Z)
+                Section = New Cercle(Axe, New Point3D(P), Diamètre / 2)
+                ' Each circle starts facing the start of the one before, so the surface does not
+                ' twist where the circles' own frames turn.
+                If Génératrices.Count > 0 Then
+                    Section.Alpha0 = Section.AlphaPoint(Précédente.PointU(0))
+                    Section.Alpha1 = Section.Alpha0 + Deux_Pi
+                    Section.Valider()
+                End If
+                Génératrices.Add(Section)
+                Précédente = Section
+            End If
+        Next
+        Surface1 = New Surface(Génératrices)
+        If Surface1.Valider() Then
+            Surface1.Visible = True
+            Géométrie.Add(Surface1)
+            PetitPoucet()
+        End If
+        Surface1 = New Surface(New Collection)
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'MENU_GEOMETRIE -------- REVOLUTION --------------------
+    Private Sub Révolution()
+        Dim Msg As String
+        Dim Génératrices As New Collection
+        Dim Rotation As Déplacement
+        Dim K As Integer
+
+        ' The axis comes first and waits in Droite1, kept out of the pick of the curve turned
+        ' about it.
+        If Not Droite1.Visible Then
+            Msg = "Droite"
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Sauf.Add(Rep)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+        Msg = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Rep = Repère(Msg, Où, Près, Sauf, Dans)
+        If Msg = "Rien" Then Exit Sub
+        ' Thirteen copies turned by steps of 30°: the last one, a whole turn, closes the surface on
+        ' the first.
+        For K = 0 To 12
+            Rotation = New Déplacement(Droite1, K * Math.PI / 6)
+            Génératrices.Add(Monter(Géométrie(Rep), Rotation.Matrice, Rotation.Vecteur))
+        Next
+        Surface1 = New Surface(Génératrices)
+        If Surface1.Valider() Then
+            Surface1.Visible = True
+            Géométrie.Add(Surface1)
+            PetitPoucet()
+        End If
+        Surface1 = New Surface(New Collection)
+        Droite1 = New Droite
+        Sauf = New Collection
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'MENU_GEOMETRIE -------- MOULURE --------------------
+    Private Sub Moulure()
+        Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Dim Chemin As Collection
+        Dim Génératrices As New Collection
+        Dim Départ, P As Coordonnées
+        Dim Translation(2, 2) As Double
+        Dim I As Integer
+
+        Rep = Repère(Msg, Où, Près, Sauf, Dans)
+        If Msg = "Rien" Then Exit Sub
+        ' The path comes first and waits in Elément1, then the profile.
+        If Elément1 Is Nothing Then
+            Elément1 = Géométrie(Rep)
+            Sauf.Add(Rep)
+            Voir(Elément1)
+            Exit Sub
+        End If
+        ' The profile is carried, without turning, from the start of the path to each of its
+        ' points.
+        For I = 0 To 2
+            Translation(I, I) = 1
+        Next
+        Chemin = Parcours(Elément1)
+        Départ = Chemin(1)
+        For Each P In Chemin
+            Génératrices.Add(Monter(Géométrie(Rep), Translation, New Vecteur(Départ, P)))
+        Next
+        Surface1 = New Surface(Génératrices)
+        If Surface1.Valider() Then
+            Surface1.Visible = True
+            Géométrie.Add(Surface1)
+            PetitPoucet()
+        End If
+        Surface1 = New Surface(New Collection)
+        Elément1 = Nothing
+        Sauf = New Collection
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
     End Sub
 
 End Class

@@ -106,6 +106,7 @@ Partial Public Class QuatreVues
         Me.SéparateurCopie = New System.Windows.Forms.MenuItem()
         Me.MnuDepCopie = New System.Windows.Forms.MenuItem()
         Me.MnuEditer = New System.Windows.Forms.MenuItem()
+        Me.MnuCommande = New System.Windows.Forms.MenuItem()
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider()
         Me.MenuModifDroite = New System.Windows.Forms.ContextMenu()
         Me.MnuModifDroiteOrigine = New System.Windows.Forms.MenuItem()
@@ -501,7 +502,7 @@ Partial Public Class QuatreVues
         '
         'MenuPrincipal
         '
-        Me.MenuPrincipal.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuFichier, Me.MenuEdit, Me.MnuOptions, Me.MnuAffichage, Me.MnuDep, Me.MnuEditer})
+        Me.MenuPrincipal.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuFichier, Me.MenuEdit, Me.MnuOptions, Me.MnuAffichage, Me.MnuDep, Me.MnuEditer, Me.MnuCommande})
         '
         'MnuFichier
         '
@@ -647,6 +648,11 @@ Partial Public Class QuatreVues
         '
         Me.MnuEditer.Index = 5
         resources.ApplyResources(Me.MnuEditer, "MnuEditer")
+        '
+        'MnuCommande
+        '
+        Me.MnuCommande.Index = 6
+        Me.MnuCommande.Text = "Avancé"
         '
         'MenuModifDroite
         '

@@ -159,6 +159,7 @@ Partial Public Class QuatreVues
     Friend WithEvents MnuDepCopie As System.Windows.Forms.MenuItem
     Friend WithEvents MnuDepInverse As System.Windows.Forms.MenuItem
     Friend WithEvents MnuEditer As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCommande As System.Windows.Forms.MenuItem
     Friend WithEvents MnuFichier As System.Windows.Forms.MenuItem
     Friend WithEvents MnuCopier As System.Windows.Forms.MenuItem
     Friend WithEvents MnuColler As System.Windows.Forms.MenuItem
@@ -197,6 +198,11 @@ Partial Public Class QuatreVues
     ''' LignRapL starts as Nothing, so any use before assignment must test for it.
     ''' </summary>
     Dim LignRapL As Rappel = Nothing
+    ''' <summary>
+    ''' Plane pictogram: a closed 60 by 60 square at z = 0 in the plane's own frame, filled in Load.
+    ''' Vue.DessinePlan and Repère build the same square from their own corners.
+    ''' </summary>
+    Public Picto As Collection
 
 #End Region
 

@@ -21,6 +21,14 @@ Public Class Symbolisation
         InitializeComponent()
         AddHandler PictureBox1.MouseDown, AddressOf PictureBox1_MouseDown
     End Sub
+
+    ''' <summary>
+    ''' Builds the preview of one symbol of the library, as the symbol picker shows it.
+    ''' </summary>
+    Friend Sub New(ByVal S As Symbole)
+        Me.New()
+        Smb = S
+    End Sub
 #End Region
 
 #Region "Propriétés"
@@ -68,6 +76,20 @@ Public Class Symbolisation
         y0 = CSng(V0 - (Drt.u0 * (Drt.Pt1.Y - Drt.Pt0.Y) + Drt.Pt0.Y) * RapportGlobal)
         y1 = CSng(V0 - (Drt.u1 * (Drt.Pt1.Y - Drt.Pt0.Y) + Drt.Pt0.Y) * RapportGlobal)
         Graphique.DrawLine(Stylo, x0, y0, x1, y1)
+    End Sub
+
+    Private Sub dessineCourbeLT2D(ByVal Crb As CourbeLT, ByVal Graphique As Graphics)
+        ' Drawn as a polyline through the display points, with the same black pen of a third of
+        ' Largeur as the segments.
+        Dim Stylo As New System.Drawing.Pen(System.Drawing.Color.Black)
+        Stylo.Width = CSng(Crb.Largeur / 3)
+        If Crb.Points Is Nothing Then Exit Sub
+        If Crb.Points.Count < 2 Then Exit Sub
+        Dim Pts(Crb.Points.Count - 1) As System.Drawing.PointF
+        For i As Integer = 1 To Crb.Points.Count
+            Pts(i - 1) = New System.Drawing.PointF(CSng(H0 + Crb.Points(i).X * RapportGlobal), CSng(V0 - Crb.Points(i).Y * RapportGlobal))
+        Next
+        Graphique.DrawLines(Stylo, Pts)
     End Sub
 
     Private Sub DessineArc2D(ByVal Arc As Cercle, ByVal Graphique As Graphics, ByVal Stylo As Pen)
@@ -222,6 +244,15 @@ Public Class Symbolisation
 #End Region
 
 #Region "Gestionnaire des évènements"
+
+    ''' <summary>
+    ''' A click on the preview picks this symbol: a copy of it becomes Symbole1, the symbol in hand
+    ''' for the sheet.
+    ''' </summary>
+    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Smb.Géométrie Is Nothing Then Exit Sub
+        Symbole1 = CType(Symbol, Symbole)
+    End Sub
 
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         Dessiner(Smb, e.Graphics)

@@ -174,6 +174,25 @@ Partial Public Class Vue
 
     End Sub
 
+    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim M As Coordonnées
+
+        'La touche Shift tenue au clic est transmise à la fenêtre 3D : rotation des vues en déplacement, valeurs numériques en édition
+        If TypeOf Me.ParentForm Is QuatreVues Then CType(Me.ParentForm, QuatreVues).Shift = ((Control.ModifierKeys And Keys.Shift) = Keys.Shift)
+
+        If e.Button = MouseButtons.Left Then
+            'Point cliqué ramené dans l'espace, comme dans MouseMove
+            M = New Coordonnées(e.X - H0, PictureBox1.Height - (e.Y + V0), 0)
+            M = ModuleGéométrie.Replace(M, Matrice, Nothing)
+            RaiseEvent Cliquée(M.X / Echelle, M.Y / Echelle, M.Z / Echelle)
+        ElseIf e.Button = MouseButtons.Middle Then
+            'Début du déplacement de la vue, poursuivi par MouseMove et arrêté par MouseUp
+            Bouger = True
+            Hdown = e.X
+            Vdown = e.Y
+        End If
+    End Sub
+
     Private Sub PictureBox1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseWheel
         ' One wheel notch (Delta 120) gives 2120/2000 = 1.06, and -120 gives 0.94. Zooming in then
         ' out leaves 1.06 × 0.94 = 0.9964 of the scale.
@@ -306,6 +325,274 @@ Partial Public Class Vue
         Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
 
         Crayon.Dispose()
+    End Sub
+
+    Private Sub DessineCercle(ByVal Crcl As Cercle, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim Crayon As New Pen(CouleurCercle)
+        Dim P As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i As Integer
+
+        If Sélection Then
+            Crayon.Color = Color.Red
+        ElseIf Crcl.Visible Then
+            Crayon.Color = CouleurCercle
+        Else
+            Crayon.Color = CouleurEffacé
+        End If
+
+        'Le cercle est tracé par la polyligne de ses points d'affichage (calculés par Valider)
+        For i = 1 To Crcl.Points.Count
+            P = Déplace(Crcl.Points(i), Matrice, Nothing)
+            X1 = CSng(H0 + P.X * Echelle)
+            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+            X0 = X1
+            Y0 = Y1
+        Next
+
+        Crayon.Dispose()
+
+    End Sub
+
+    Private Sub DessineCourbeBézier(ByVal Bzr As Bézier, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim Crayon As New Pen(CouleurCourbeBézier)
+        Dim P As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i As Integer
+
+        If Sélection Then
+            Crayon.Color = Color.Red
+        ElseIf Bzr.Visible Then
+            Crayon.Color = CouleurCourbeBézier
+        Else
+            Crayon.Color = CouleurEffacé
+        End If
+
+        'Polyligne du lieu de la courbe
+        For i = 1 To Bzr.Lieu.Count
+            P = Déplace(Bzr.Lieu(i), Matrice, Nothing)
+            X1 = CSng(H0 + P.X * Echelle)
+            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+            X0 = X1
+            Y0 = Y1
+        Next
+
+        'Sélectionnée, la courbe montre aussi son réseau de contrôle en tirets
+        If Sélection Then
+            Crayon.DashStyle = Drawing2D.DashStyle.Dash
+            For i = 1 To Bzr.Réseau.Count
+                P = Déplace(Bzr.Réseau(i), Matrice, Nothing)
+                X1 = CSng(H0 + P.X * Echelle)
+                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+                If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+                X0 = X1
+                Y0 = Y1
+            Next
+        End If
+
+        Crayon.Dispose()
+
+    End Sub
+
+    Private Sub dessineCourbeLT(ByVal Crb As CourbeLT, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim Crayon As New Pen(CouleurCourbeLT)
+        Dim P, T As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i As Integer
+        Dim Drt As New Droite(0, 1)
+
+        If Sélection Then
+            Crayon.Color = Color.Red
+        ElseIf Crb.Visible Then
+            Crayon.Color = CouleurCourbeLT
+        Else
+            Crayon.Color = CouleurEffacé
+        End If
+
+        'Polyligne des points de la courbe (calculés par Valider)
+        For i = 1 To Crb.Points.Count
+            P = Déplace(Crb.Points(i), Matrice, Nothing)
+            X1 = CSng(H0 + P.X * Echelle)
+            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+            X0 = X1
+            Y0 = Y1
+        Next
+
+        'Sélectionnée, la courbe montre ses poignées de tangentes : Lieu(i) + T0(i)/2 et Lieu(i+1) - T1(i)/2
+        If Sélection Then
+            For i = 1 To Crb.Tangentes0.Count
+                P = Crb.Lieu(i)
+                T = Crb.Tangentes0(i)
+                Drt.Pt0 = P
+                Drt.Pt1 = New Coordonnées(P.X + T.X / 2, P.Y + T.Y / 2, P.Z + T.Z / 2)
+                DessineTangente(Drt, CouleurTangente, Graphique)
+
+                P = Crb.Lieu(i + 1)
+                T = Crb.Tangentes1(i)
+                Drt.Pt0 = P
+                Drt.Pt1 = New Coordonnées(P.X - T.X / 2, P.Y - T.Y / 2, P.Z - T.Z / 2)
+                DessineTangente(Drt, CouleurTangente, Graphique)
+            Next
+        End If
+
+        Crayon.Dispose()
+
+    End Sub
+
+    Private Sub DessinePlan(ByVal Pln As Plan, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim Crayon As New Pen(CouleurPlan)
+        Dim P As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i As Integer
+        'Pictogramme du plan : carré de 60 de côté autour de son point d'origine, dans ses deux axes
+        Dim Coins() As Coordonnées = {New Coordonnées(-30, 30, 0), New Coordonnées(30, 30, 0), _
+            New Coordonnées(30, -30, 0), New Coordonnées(-30, -30, 0), New Coordonnées(-30, 30, 0)}
+
+        If Sélection Then
+            Crayon.Color = Color.Red
+        ElseIf Pln.Visible Then
+            Crayon.Color = CouleurPlan
+        Else
+            Crayon.Color = CouleurEffacé
+        End If
+
+        For i = 0 To UBound(Coins)
+            P = Déplace(Coins(i), Pln.Matrice, Pln.Décalage)
+            P = Déplace(P, Matrice, Nothing)
+            X1 = CSng(H0 + P.X * Echelle)
+            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+            If i > 0 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+            X0 = X1
+            Y0 = Y1
+        Next
+
+        Crayon.Dispose()
+
+    End Sub
+
+    Private Sub DessineSurface(ByVal Srf As Surface, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim CrayonIso As New Pen(CouleurIsoSurfaceLT)
+        Dim CrayonContour As New Pen(CouleurContourLT)
+        Dim P As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i, j, Nu, Nv As Integer
+
+        If Sélection Then
+            CrayonIso.Color = Color.Red
+            CrayonContour.Color = Color.Red
+        ElseIf Srf.Visible Then
+            CrayonIso.Color = CouleurIsoSurfaceLT
+            CrayonContour.Color = CouleurContourLT
+        Else
+            CrayonIso.Color = CouleurEffacé
+            CrayonContour.Color = CouleurEffacé
+        End If
+
+        'La surface est tracée par sa trame : une ligne par indice u (isos U), une colonne par indice v (isos V)
+        Nu = UBound(Srf.Trame, 1)
+        Nv = UBound(Srf.Trame, 2)
+
+        For i = 0 To Nu
+            For j = 0 To Nv
+                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
+                X1 = CSng(H0 + P.X * Echelle)
+                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+                If j > 0 Then
+                    If (i = 0 Or i = Nu) And TracerContour Then
+                        Graphique.DrawLine(CrayonContour, X0, Y0, X1, Y1)
+                    ElseIf TracerIsoU Then
+                        Graphique.DrawLine(CrayonIso, X0, Y0, X1, Y1)
+                    End If
+                End If
+                X0 = X1
+                Y0 = Y1
+            Next
+        Next
+
+        For j = 0 To Nv
+            For i = 0 To Nu
+                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
+                X1 = CSng(H0 + P.X * Echelle)
+                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+                If i > 0 Then
+                    If (j = 0 Or j = Nv) And TracerContour Then
+                        Graphique.DrawLine(CrayonContour, X0, Y0, X1, Y1)
+                    ElseIf TracerIsoV Then
+                        Graphique.DrawLine(CrayonIso, X0, Y0, X1, Y1)
+                    End If
+                End If
+                X0 = X1
+                Y0 = Y1
+            Next
+        Next
+
+        CrayonIso.Dispose()
+        CrayonContour.Dispose()
+
+    End Sub
+
+    Private Sub DessineSurfaceBézier(ByVal Srf As SurfaceBézier, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
+        Dim CrayonIso As New Pen(CouleurIsoCarreau)
+        Dim CrayonContour As New Pen(CouleurContourCarreau)
+        Dim P As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i, j, Nu, Nv As Integer
+
+        If Sélection Then
+            CrayonIso.Color = Color.Red
+            CrayonContour.Color = Color.Red
+        ElseIf Srf.Visible Then
+            CrayonIso.Color = CouleurIsoCarreau
+            CrayonContour.Color = CouleurContourCarreau
+        Else
+            CrayonIso.Color = CouleurEffacé
+            CrayonContour.Color = CouleurEffacé
+        End If
+
+        'Le carreau est tracé par sa trame, comme une surface
+        Nu = UBound(Srf.Trame, 1)
+        Nv = UBound(Srf.Trame, 2)
+
+        For i = 0 To Nu
+            For j = 0 To Nv
+                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
+                X1 = CSng(H0 + P.X * Echelle)
+                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+                If j > 0 Then
+                    If (i = 0 Or i = Nu) And TracerContour Then
+                        Graphique.DrawLine(CrayonContour, X0, Y0, X1, Y1)
+                    ElseIf TracerIsoU Then
+                        Graphique.DrawLine(CrayonIso, X0, Y0, X1, Y1)
+                    End If
+                End If
+                X0 = X1
+                Y0 = Y1
+            Next
+        Next
+
+        For j = 0 To Nv
+            For i = 0 To Nu
+                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
+                X1 = CSng(H0 + P.X * Echelle)
+                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+                If i > 0 Then
+                    If (j = 0 Or j = Nv) And TracerContour Then
+                        Graphique.DrawLine(CrayonContour, X0, Y0, X1, Y1)
+                    ElseIf TracerIsoV Then
+                        Graphique.DrawLine(CrayonIso, X0, Y0, X1, Y1)
+                    End If
+                End If
+                X0 = X1
+                Y0 = Y1
+            Next
+        Next
+
+        CrayonIso.Dispose()
+        CrayonContour.Dispose()
+
     End Sub
 
     Private Sub PictureBox1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp

@@ -64,6 +64,116 @@ Partial Module ModuleGéométrie
 
     End Function
 
+    ''' <summary>
+    ''' Section of a Surface or a SurfaceBézier by a plane, as visible CourbeLT, one per separate
+    ''' piece. The surface's Trame (filled by Valider) is read as a grid: every grid edge whose
+    ''' ends lie on both sides of the plane gives a crossing, each grid cell joins the crossings on
+    ''' its sides, and the joined pieces are chained into curves. A surface with no Trame, or that
+    ''' the plane misses, gives an empty collection.
+    ''' </summary>
+    Function IntSurfPln(ByVal Srf As Object, ByVal Pln As Plan) As Microsoft.VisualBasic.Collection
+
+        Dim Courbes As New Microsoft.VisualBasic.Collection
+        Dim Trame(,) As Coordonnées = Srf.Trame
+        If Trame Is Nothing Then Return Courbes
+        Dim Nu As Integer = UBound(Trame, 1)
+        Dim Nv As Integer = UBound(Trame, 2)
+        Dim F(Nu, Nv) As Double
+        ' Points de coupure, indexés par leur arête ("H" ou "V", puis les indices de son premier noeud)
+        Dim Coupures As New Microsoft.VisualBasic.Collection
+        ' Segments de section, un par cellule traversée (deux pour une cellule en selle)
+        Dim Segments As New Microsoft.VisualBasic.Collection
+        Dim Arêtes As Microsoft.VisualBasic.Collection
+        Dim Clé As String
+        Dim I, J, K As Integer
+
+        ' Signed distance of each node to the plane, read as a·x + b·y + c·z = D.
+        For I = 0 To Nu
+            For J = 0 To Nv
+                F(I, J) = Pln.a * Trame(I, J).X + Pln.b * Trame(I, J).Y + Pln.c * Trame(I, J).Z - Pln.D
+            Next
+        Next
+
+        For I = 0 To Nu - 1
+            For J = 0 To Nv - 1
+                ' The four sides are taken in turn around the cell, so pairing consecutive
+                ' crossings never makes two pieces cross, even in a saddle cell.
+                Arêtes = New Microsoft.VisualBasic.Collection
+                If (F(I, J) < 0) <> (F(I, J + 1) < 0) Then Arêtes.Add("H" & I & " " & J)
+                If (F(I, J + 1) < 0) <> (F(I + 1, J + 1) < 0) Then Arêtes.Add("V" & I & " " & J + 1)
+                If (F(I + 1, J + 1) < 0) <> (F(I + 1, J) < 0) Then Arêtes.Add("H" & I + 1 & " " & J)
+                If (F(I + 1, J) < 0) <> (F(I, J) < 0) Then Arêtes.Add("V" & I & " " & J)
+                For K = 1 To Arêtes.Count - 1 Step 2
+                    Segments.Add(New String() {Arêtes(K), Arêtes(K + 1)})
+                Next
+                For Each Clé In Arêtes
+                    If Not Coupures.Contains(Clé) Then Coupures.Add(PointCoupure(Trame, F, Clé), Clé)
+                Next
+            Next
+        Next
+
+        ' Each piece is grown at both ends with the pieces that share its end crossings.
+        Dim Chaîne As Microsoft.VisualBasic.Collection
+        Dim Seg() As String
+        Dim Trouvé As Boolean
+        Do While Segments.Count > 0
+            Seg = Segments(1)
+            Segments.Remove(1)
+            Chaîne = New Microsoft.VisualBasic.Collection
+            Chaîne.Add(Seg(0))
+            Chaîne.Add(Seg(1))
+            Do
+                Trouvé = False
+                For K = 1 To Segments.Count
+                    Seg = Segments(K)
+                    If Seg(0) = Chaîne(Chaîne.Count) Or Seg(1) = Chaîne(Chaîne.Count) Then
+                        If Seg(0) = Chaîne(Chaîne.Count) Then Chaîne.Add(Seg(1)) Else Chaîne.Add(Seg(0))
+                        Segments.Remove(K)
+                        Trouvé = True
+                        Exit For
+                    ElseIf Seg(0) = Chaîne(1) Or Seg(1) = Chaîne(1) Then
+                        If Seg(0) = Chaîne(1) Then Chaîne.Add(Seg(1), , 1) Else Chaîne.Add(Seg(0), , 1)
+                        Segments.Remove(K)
+                        Trouvé = True
+                        Exit For
+                    End If
+                Next
+            Loop While Trouvé
+
+            Dim Lieu As New Microsoft.VisualBasic.Collection
+            For Each Clé In Chaîne
+                Lieu.Add(Coupures(Clé))
+            Next
+            Dim Crb As New CourbeLT(Lieu)
+            Crb.Visible = True
+            Courbes.Add(Crb)
+        Loop
+
+        Return Courbes
+
+    End Function
+
+    ''' <summary>
+    ''' Crossing of the plane on one edge of the grid, interpolated between its two nodes from their
+    ''' signed distances F. The key is "H" for an edge from (I, J) to (I, J + 1), "V" for one from
+    ''' (I, J) to (I + 1, J), followed by I and J.
+    ''' </summary>
+    Private Function PointCoupure(ByVal Trame(,) As Coordonnées, ByVal F(,) As Double, ByVal Clé As String) As Coordonnées
+
+        Dim Indices() As String = Clé.Substring(1).Split(" "c)
+        Dim I0 As Integer = CInt(Indices(0))
+        Dim J0 As Integer = CInt(Indices(1))
+        Dim I1 As Integer = I0
+        Dim J1 As Integer = J0
+        If Clé.StartsWith("H") Then J1 += 1 Else I1 += 1
+        ' The ends have opposite signs, so T lies between 0 and 1.
+        Dim T As Double = F(I0, J0) / (F(I0, J0) - F(I1, J1))
+        Dim A As Coordonnées = Trame(I0, J0)
+        Dim B As Coordonnées = Trame(I1, J1)
+        Return New Coordonnées(A.X + T * (B.X - A.X), A.Y + T * (B.Y - A.Y), A.Z + T * (B.Z - A.Z))
+
+    End Function
+
 
     ' =========================================================================================
     ' =                                                                                       =
