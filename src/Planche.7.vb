@@ -13,6 +13,8 @@ Partial Public Class Planche
         ' current values rather than those from an earlier click.
         Dans = Dessin1.Dans
         Hors = Dessin1.Hors
+        ' The clicked point, for the picks (Repère) of every tool, seen through this sheet.
+        Où = New Coordonnées(X, Y, Z) : Pclick = Où : MatriceVisée = Dessin1.Matrice
         ' The wait cursor is set before dispatch and restored at the end, so tools that return
         ' early still get the default cursor back.
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor

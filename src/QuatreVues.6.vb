@@ -10,12 +10,12 @@ Partial Public Class QuatreVues
 	''' Indices, starting at 1, of the Géométrie items that were visible when the lists were last
 	''' built.
 	''' </summary>
-	Private Dans As Collection
+	Private Dans As New Collection
 	''' <summary>
 	''' Indices, starting at 1, of the Géométrie items that were hidden when the lists were last
 	''' built.
 	''' </summary>
-	Private Effacés As Collection
+	Private Effacés As New Collection
 #End Region
 	
 #Region "Traitement des évènements de la VueCourante."
@@ -43,6 +43,8 @@ Partial Public Class QuatreVues
         ' Mode must equal one of these strings exactly, including case and accents; any other
         ' value runs no command but still rebuilds the lists. Only the modes passed Vue and X, Y,
         ' Z get the clicked point.
+        ' The clicked point, for the picks (Repère) of every tool, seen through the clicked view.
+        Où = New Coordonnées(X, Y, Z) : Pclick = Où : MatriceVisée = Vue.Matrice
         Select Case Mode
             Case "Point pointage"
                 PointPointage(Vue, X, Y, Z)
@@ -158,6 +160,10 @@ Partial Public Class QuatreVues
                 Copier()
             Case "Commande"
                 Commande()
+            Case "Iso U"
+                CourbeIsoU()
+            Case "Iso V"
+                CourbeIsoV()
         End Select		
 		' Rebuilt after the command so the lists follow Géométrie as the command left it, since
 		' items or their visibility may have changed.

@@ -189,7 +189,7 @@ Partial Public Class QuatreVues
     ''' These are VB Collection objects. Their indexes start at 1, string keys ignore case, and
     ''' adding a key that is already present throws.
     ''' </summary>
-    Dim Sauf As New Collection, Dans As New Collection, Effacés As New Collection, Construction As New Collection
+    Dim Sauf As New Collection, Construction As New Collection
     ''' <summary>
     ''' Shift is public and can be set from outside the form. It starts as False.
     ''' </summary>
