@@ -55,6 +55,24 @@ Friend Module Outils
         AddHandler Application.Idle, H
     End Sub
 
+    'Un clic de souris sur un contrôle, comme Windows Forms le lui transmet.
+    Sub Cliquer(ByVal C As Control, ByVal H As Integer, ByVal V As Integer, Optional ByVal Bouton As MouseButtons = MouseButtons.Left)
+        Dim Méthode = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Méthode.Invoke(C, New Object() {New MouseEventArgs(Bouton, 1, H, V, 0)})
+    End Sub
+
+    'Le nombre de pixels d'un contrôle qui ne sont pas de la couleur du fond.
+    Function PixelsTracés(ByVal C As Control, ByVal Fond As Color) As Integer
+        Using B As New Bitmap(C.Width, C.Height)
+            C.DrawToBitmap(B, New Rectangle(0, 0, B.Width, B.Height))
+            For I As Integer = 0 To B.Width - 1
+                For J As Integer = 0 To B.Height - 1
+                    If B.GetPixel(I, J).ToArgb <> Fond.ToArgb Then PixelsTracés += 1
+                Next
+            Next
+        End Using
+    End Function
+
     'Une réponse qui ferme le dialogue avec ce résultat.
     Function Fermer(ByVal Résultat As DialogResult) As Action(Of Form)
         Return Sub(F As Form) F.DialogResult = Résultat
