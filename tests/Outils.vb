@@ -55,10 +55,19 @@ Friend Module Outils
         AddHandler Application.Idle, H
     End Sub
 
-    'Un clic de souris sur un contrôle, comme Windows Forms le lui transmet.
+    'Appelle la méthode protégée par laquelle Windows Forms transmet un évènement (OnMouseDown, OnKeyDown...).
+    Sub Déclencher(ByVal C As Object, ByVal Méthode As String, ByVal Args As EventArgs)
+        C.GetType.GetMethod(Méthode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, New Object() {Args})
+    End Sub
+
+    'Un clic de souris sur un contrôle.
     Sub Cliquer(ByVal C As Control, ByVal H As Integer, ByVal V As Integer, Optional ByVal Bouton As MouseButtons = MouseButtons.Left)
-        Dim Méthode = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Méthode.Invoke(C, New Object() {New MouseEventArgs(Bouton, 1, H, V, 0)})
+        Déclencher(C, "OnMouseDown", New MouseEventArgs(Bouton, 1, H, V, 0))
+    End Sub
+
+    'Une touche enfoncée dans une fenêtre (les fenêtres du programme ont KeyPreview).
+    Sub Touche(ByVal F As Form, ByVal K As Keys)
+        Déclencher(F, "OnKeyDown", New KeyEventArgs(K))
     End Sub
 
     'Le nombre de pixels d'un contrôle qui ne sont pas de la couleur du fond.

@@ -1,0 +1,92 @@
+Option Strict Off
+
+'La planche 2D : barre d'outils, touches, pointeur et édition.
+Public Class Planche2DCadreTests
+
+    Private Shared Function NouvellePlanche() As Planche
+        Dim Fm As FeuilleMère = NouvelleFenêtre()
+        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
+        Application.DoEvents()
+        Return Filles(Of Planche)(Fm)(0)
+    End Function
+
+    'Le pixel du point (H, V) de la planche.
+    Private Shared Function Pixel(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As Point
+        Dim D As Dessin = P.Dessin1
+        Return New Point(CInt(H * D.RapportGlobal + D.H0 + D.dH), CInt(D.V0 - (V * D.RapportGlobal + D.dV)))
+    End Function
+
+    Private Shared Sub Clic(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
+        Dim Px As Point = Pixel(P, H, V)
+        Cliquer(P.Dessin1.PictureBox1, Px.X, Px.Y)
+    End Sub
+
+    <Fact>
+    Public Sub ChaqueBoutonChoisitSonModeEtSonMenu()
+        Dim P As Planche = NouvellePlanche()
+        Dim Attendus As New Dictionary(Of String, String) From {{"POINT", "Point: Pointage"}, {"DROITE", "Droite: 2 points"},
+            {"CERCLE", "Cercle Centre+Point"}, {"COURBE", "Courbe JaltaRio"}, {"COTE", "Cote"}, {"TEXTE", "Texte"},
+            {"ZONE", "Zone"}, {"SYMBOLE", "Symbole"}}
+        Dim Menus As New List(Of ContextMenu)
+        For Each B As ToolBarButton In P.BarreOutils.Buttons
+            If Not Attendus.ContainsKey(CStr(B.Tag)) Then Continue For
+            Déclencher(P.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(B))
+            Assert.Equal(Attendus(CStr(B.Tag)), Mode)
+            Assert.NotNull(P.ContextMenu)
+            Assert.DoesNotContain(P.ContextMenu, Menus)
+            Menus.Add(P.ContextMenu)
+            Attendus.Remove(CStr(B.Tag))
+        Next
+        Assert.Empty(Attendus)
+    End Sub
+
+    <Fact>
+    Public Sub ShiftOuvreLaSaisieEtEchapAbandonneLaCourbe()
+        Dim P As Planche = NouvellePlanche()
+        P.MnuDroiteHorizontale.PerformClick()
+        Dim Titre As String = Nothing
+        AuxDialogues(Sub(F As Form)
+                         Titre = F.Text
+                         CType(F, EditeurLongueur).Nombre = 25
+                         F.DialogResult = DialogResult.OK
+                     End Sub)
+        Touche(P, Keys.ShiftKey Or Keys.Shift)
+        Clic(P, 10, 10)
+        Assert.Equal("Position droite horizontale", Titre)
+        Dim D As Droite = Assert.IsType(Of Droite)(Géométrie(Géométrie.Count))
+        Assert.Equal(25, Déplace(D.Pt0, P.Dessin1.Matrice).Y, 6)
+        'Une courbe en cours : Echap l'abandonne, Entrée n'ajoute alors rien.
+        Dim N As Integer = Géométrie.Count
+        For Each B As ToolBarButton In P.BarreOutils.Buttons
+            If CStr(B.Tag) = "COURBE" Then Déclencher(P.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(B))
+        Next
+        Clic(P, 0, 0) : Clic(P, 30, 20) : Clic(P, 60, 0)
+        Assert.Equal(3, CourbeLT1.Lieu.Count)
+        Touche(P, Keys.Escape)
+        Touche(P, Keys.Enter)
+        Assert.Equal(N, Géométrie.Count)
+        Assert.Equal(0, CourbeLT1.Lieu.Count)
+    End Sub
+
+    <Fact>
+    Public Sub LePointeurMontreSesCoordonnéesEtEditerRetientLaDroite()
+        Dim P As Planche = NouvellePlanche()
+        Dim Px As Point = Pixel(P, 40, 30)
+        Déclencher(P.Dessin1.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, Px.X, Px.Y, 0))
+        Dim D0 As Dessin = P.Dessin1
+        Assert.Equal(Format((Px.X - D0.H0 - D0.dH) / D0.RapportGlobal / Unité, FormatCote) & vbCrLf &
+                     Format((D0.V0 - Px.Y - D0.dV) / D0.RapportGlobal / Unité, FormatCote), P.HV.Text)
+        Dim D As New Droite(0, 1)
+        D.Pt0 = Replace(New Coordonnées(-50, 0, P.Dessin1.Profondeur), P.Dessin1.Matrice)
+        D.Pt1 = Replace(New Coordonnées(50, 0, P.Dessin1.Profondeur), P.Dessin1.Matrice)
+        Géométrie.Add(New Point3D(0, 0, 0))
+        Géométrie.Add(D)
+        P.Dessin1.Refresh()
+        P.MnuModifierEditer.PerformClick()
+        Clic(P, 20, 0)
+        Assert.Equal("Editer Droite", Mode)
+        Assert.Same(P.MenuModifDroite, P.ContextMenu)
+        Assert.Equal(2, GetType(Planche).GetField("Iédit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(P))
+    End Sub
+
+End Class
