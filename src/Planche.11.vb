@@ -5,6 +5,8 @@ Partial Public Class Planche
     Dim f As Coordonnées
     Dim r As Coordonnées
     Dim s As Coordonnées
+    ' The clicked points of the lines or circles picked by the multi-click tools, kept with them.
+    Dim Où1, Où2, Où3 As Coordonnées
 
 #End Region
 
@@ -522,6 +524,237 @@ Partial Public Class Planche
 
         Géométrie.Add(Droite1)
         PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Création de droite par 2 points : le premier attend dans Point1
+    Private Sub Droite2Points(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+
+        If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
+
+        If Not Point1.Visible Then
+            Point1 = New Point3D(X, Y, Z)
+            Voir(Point1)
+            Exit Sub
+        End If
+        ' A second click on the first point gives no line; the first point keeps waiting.
+        If DistPP(Point1.Coor, New Coordonnées(X, Y, Z)) = 0 Then Exit Sub
+
+        Dim Drt As New Droite(0, 1)
+        With Drt
+            .Pt0 = Point1.Coor
+            .Pt1 = New Coordonnées(X, Y, Z)
+            .Couleur = CouleurParDéfaut
+            .Largeur = 1
+            .Visible = True
+        End With
+
+        Géométrie.Add(Drt)
+        Point1 = New Point3D
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Création de droite parallèle : une droite, puis un point de passage (SHIFT = distance numérique)
+    Private Sub DroiteParallèle(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Msg As String = "Droite"
+        Dim Drt As Droite
+        Dim LungEd As EditeurLongueur
+
+        ' The line comes first and waits in Droite1 (not yet Visible after MenuInitialise).
+        If Not Droite1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+
+        If Shift Then
+            ' The distance is typed; the click only tells the side.
+            Shift = False
+            LungEd = New EditeurLongueur
+            LungEd.Text = "DISTANCE"
+            LungEd.Aide("Droite parallèle (2D)")
+            LungEd.Nombre = DistPD(Où, Droite1)
+            If LungEd.ShowDialog = DialogResult.OK Then
+                Drt = Droite1.Parallèle(LungEd.Nombre, Où, Dessin1)
+                LungEd.Dispose()
+            Else
+                LungEd.Dispose()
+                Exit Sub
+            End If
+        ElseIf Defpoint(X, Y, Z, H, V) Then
+            ' The copy is moved so that its middle lies on the passing point.
+            Drt = DroitePara(Droite1, New Point3D(X, Y, Z))
+        Else
+            Exit Sub
+        End If
+
+        Drt.Couleur = CouleurParDéfaut
+        Drt.Largeur = 1
+        Drt.Visible = True
+        Géométrie.Add(Drt)
+        Droite1 = New Droite
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' The line through Pt, square to Drt in the plane of the sheet (about the depth of
+    ''' Dessin1.Matrice), as long as Drt and centred on Pt.
+    ''' </summary>
+    Private Function PerpendiculaireEn(ByVal Drt As Droite, ByVal Pt As Coordonnées) As Droite
+        Dim Profond As Coordonnées = Replace(New Coordonnées(0, 0, 1), Dessin1.Matrice)
+        Dim Normale As New Vecteur(Profond.X, Profond.Y, Profond.Z)
+        Dim Travers As Vecteur = ProdVect(Normale, New Vecteur(Drt.Pt0, Drt.Pt1))
+        Travers.Longueur = Drt.Longueur / 2
+        PerpendiculaireEn = New Droite(0, 1)
+        PerpendiculaireEn.Pt0 = New Coordonnées(Pt.X - Travers.X, Pt.Y - Travers.Y, Pt.Z - Travers.Z)
+        PerpendiculaireEn.Pt1 = New Coordonnées(Pt.X + Travers.X, Pt.Y + Travers.Y, Pt.Z + Travers.Z)
+    End Function
+
+    'Création de droite perpendiculaire : une droite, puis un point de passage
+    Private Sub DroitePerpendiculaire(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Msg As String = "Droite"
+        Dim Drt As Droite
+        Dim Pied As Coordonnées
+
+        If Not Droite1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Droite" Then
+                Droite1 = CType(Géométrie(Rep), Droite)
+                Voir(Droite1)
+            End If
+            Exit Sub
+        End If
+
+        If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
+
+        Pied = Droite1.ProjPoint(New Coordonnées(X, Y, Z))
+        If DistPP(Pied, New Coordonnées(X, Y, Z)) < 0.000001 Then
+            ' A point on the line: the perpendicular is raised there, in the sheet.
+            Drt = PerpendiculaireEn(Droite1, Pied)
+        Else
+            ' Otherwise it joins the point to its foot on the line.
+            Drt = New Droite(0, 1)
+            Drt.Pt0 = New Coordonnées(X, Y, Z)
+            Drt.Pt1 = Pied
+        End If
+
+        Drt.Couleur = CouleurParDéfaut
+        Drt.Largeur = 1
+        Drt.Visible = True
+        Géométrie.Add(Drt)
+        Droite1 = New Droite
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Création de droite bissectrice : deux droites, la première attend dans Droite1 avec son point cliqué dans Où1
+    Private Sub DroiteBissectrice()
+        Dim Msg As String = "Droite"
+        Dim M(,) As Double = Dessin1.Matrice
+        Dim Drt As Droite
+
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg <> "Droite" Then Exit Sub
+        If Not Droite1.Visible Then
+            Droite1 = CType(Géométrie(Rep), Droite)
+            Où1 = Où
+            Voir(Droite1)
+            Exit Sub
+        End If
+
+        ' The bisector halves the angle that holds both clicks. It is found on the sheet, where
+        ' Intersect2droites works, and brought back.
+        Drt = Bissectrice(Monter(Droite1, M), Déplace(Où1, M), Monter(Géométrie(Rep), M), Déplace(Où, M))
+        Drt = CType(Démonter(Drt, M), Droite)
+        ' Parallel lines have no bisector.
+        If Drt.Longueur > 0 Then
+            Drt.Couleur = CouleurParDéfaut
+            Drt.Largeur = 1
+            Drt.Visible = True
+            Géométrie.Add(Drt)
+            PetitPoucet()
+        End If
+        Droite1 = New Droite
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'Création de droite médiatrice d'un segment
+    Private Sub DroiteMédiatrice()
+        Dim Msg As String = "Droite"
+        Dim Drt As Droite
+
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg <> "Droite" Then Exit Sub
+        Drt = CType(Géométrie(Rep), Droite)
+        Drt = PerpendiculaireEn(Drt, Drt.Milieu)
+        Drt.Couleur = CouleurParDéfaut
+        Drt.Largeur = 1
+        Drt.Visible = True
+        Géométrie.Add(Drt)
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' A circle or a point is picked first and waits in Cercle1 (clicked point in Où1) or Point1.
+    ''' The next pick ends: a second circle gives their common tangent nearest both clicks, a point
+    ''' with a circle the tangent through the point on the side of the click on the circle, and the
+    ''' same circle again the tangent at the point clicked on it.
+    ''' </summary>
+    Private Sub DroiteTangente(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Msg As String = "Cercle Point"
+        Dim Drt As Droite
+        Dim Crcl As Cercle
+
+        If Not (Cercle1.Visible Or Point1.Visible) Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            Select Case Msg
+                Case "Cercle"
+                    Cercle1 = CType(Géométrie(Rep), Cercle)
+                    Où1 = Où
+                    Voir(Cercle1)
+                Case "Point"
+                    Point1 = CType(Géométrie(Rep), Point3D)
+                    Voir(Point1)
+            End Select
+            Exit Sub
+        End If
+
+        ' With a point in hand only a circle can follow.
+        If Point1.Visible Then Msg = "Cercle"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        Select Case Msg
+            Case "Cercle"
+                Crcl = CType(Géométrie(Rep), Cercle)
+                If Point1.Visible Then
+                    Drt = DrtTangCrcl(Point1.Coor, Où, Crcl, Dessin1)
+                ElseIf DistPP(Crcl.Centre.Coor, Cercle1.Centre.Coor) = 0 And Crcl.Rayon = Cercle1.Rayon Then
+                    Drt = PerpendiculaireEn(New Droite(0, 1) With {.Pt0 = Crcl.Centre.Coor, .Pt1 = Où}, Où)
+                Else
+                    Drt = DrtTang2Crcl(Où1, Où, Cercle1, Crcl, Dessin1)
+                End If
+            Case "Point"
+                Drt = DrtTangCrcl(CType(Géométrie(Rep), Point3D).Coor, Où1, Cercle1, Dessin1)
+            Case Else
+                Exit Sub
+        End Select
+
+        ' A point inside the circle, or a circle inside the other, has no tangent.
+        If Drt.Visible And Drt.Longueur > 0 Then
+            Drt.Couleur = CouleurParDéfaut
+            Drt.Largeur = 1
+            Géométrie.Add(Drt)
+            PetitPoucet()
+        End If
+        Cercle1 = New Cercle
+        Point1 = New Point3D
+        EntitésSélectionnées = New Collection
         Me.Refresh()
     End Sub
 

@@ -23,6 +23,104 @@ Partial Public Class Planche
 
 #Region "  Point 2D "
 
+    'Point par pointage (ou SHIFT = numérique, par Defpoint)
+    Private Sub PointPointage(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim I As Integer
+        ' The points already drawn are left out of the pick, so a click near one gives a new point
+        ' instead of the old one; ends, centres and the lines or circles under the click still
+        ' catch it.
+        For I = 1 To Géométrie.Count
+            If TypeOf Géométrie(I) Is Point3D Then Sauf.Add(I)
+        Next
+        If Defpoint(X, Y, Z, H, V) Then
+            Géométrie.Add(New Point3D(X, Y, Z))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+        ' Defpoint leaves Sauf as it was on Cancel, so it is emptied here either way.
+        Sauf = New Collection
+    End Sub
+
+    'Point au milieu d'une droite
+    Private Sub PointMilieu()
+        Dim Msg As String = "Droite"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Droite" Then
+            ' Milieu is the middle of the drawn part, between u0 and u1.
+            Géométrie.Add(New Point3D(CType(Géométrie(Rep), Droite).Milieu))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
+
+    'Point au centre d'un cercle
+    Private Sub PointCentre()
+        Dim Msg As String = "Cercle"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Cercle" Then
+            Géométrie.Add(New Point3D(CType(Géométrie(Rep), Cercle).Centre.Coor))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
+
+    'Point à l'extrémité d'une droite, d'un arc ou d'une courbe : celle qui est la plus proche du clic
+    Private Sub PointExtrémité()
+        Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Dim Origine, Extrémité As Coordonnées
+        Rep = Repère(Msg, Où, Près, , Dans)
+        Select Case Msg
+            Case "Droite"
+                Dim Drt As Droite = CType(Géométrie(Rep), Droite)
+                Origine = Drt.Origine.Coor
+                Extrémité = Drt.Extrémité.Coor
+            Case "Cercle"
+                Dim Crcl As Cercle = CType(Géométrie(Rep), Cercle)
+                Origine = Crcl.PointAlpha(Crcl.Alpha0)
+                Extrémité = Crcl.PointAlpha(Crcl.Alpha1)
+            Case "Courbe de Bézier", "Courbe JaltaRio"
+                ' The locus of a Bézier curve starts and ends on its net.
+                Dim Lieu As Collection = Géométrie(Rep).Lieu
+                Origine = Lieu(1)
+                Extrémité = Lieu(Lieu.Count)
+            Case Else
+                Exit Sub
+        End Select
+        ' Repère has left Où on the element, under the click.
+        If DistPP(Origine, Où) <= DistPP(Extrémité, Où) Then
+            Géométrie.Add(New Point3D(Origine))
+        Else
+            Géométrie.Add(New Point3D(Extrémité))
+        End If
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Point projeté : un point, puis l'élément sur lequel on le projette
+    Private Sub PointProjeté()
+        Dim Msg As String
+        Dim P As Coordonnées
+        ' The point comes first and waits in Point1 (not yet Visible after MenuInitialise).
+        If Not Point1.Visible Then
+            Msg = "Point"
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Point" Then
+                Point1 = CType(Géométrie(Rep), Point3D)
+                Voir(Point1)
+            End If
+            Exit Sub
+        End If
+        Msg = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Rien" Then Exit Sub
+        ' The foot on the whole line, or the nearest point of the circle or curve.
+        P = Géométrie(Rep).ProjPoint(Point1.Coor)
+        Géométrie.Add(New Point3D(P))
+        Point1 = New Point3D
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
 #End Region
 
 #Region " Droite 2D "
@@ -89,6 +187,251 @@ Partial Public Class Planche
 #End Region
 
 #Region " Cercle 2D "
+
+    ''' <summary>
+    ''' A full circle of the sheet: centred on Centre, of radius R, about the axis normal to the
+    ''' sheet (the depth of Dessin1.Matrice), in the current colour and style.
+    ''' </summary>
+    Private Function CercleDePlanche(ByVal Centre As Coordonnées, ByVal R As Double) As Cercle
+        Dim Axe As New Droite(0, 1)
+        Dim C As Coordonnées = Déplace(Centre, Dessin1.Matrice)
+        Axe.Pt0 = Centre
+        Axe.Pt1 = Replace(New Coordonnées(C.X, C.Y, C.Z + 1), Dessin1.Matrice)
+        ' The constructor makes it whole, from 0 to 2π, and Visible, in the default colour and style.
+        Return New Cercle(Axe, New Point3D(Centre), R)
+    End Function
+
+    'Création de cercle, centre + point : le centre attend dans Point1
+    Private Sub CercleCentrePoint(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim R As Double
+        If Not Defpoint(X, Y, Z, H, V) Then Exit Sub
+        If Not Point1.Visible Then
+            Point1 = New Point3D(X, Y, Z)
+            Voir(Point1)
+            Exit Sub
+        End If
+        R = DistPP(Point1.Coor, New Coordonnées(X, Y, Z))
+        ' A second click on the centre gives no circle; the centre keeps waiting.
+        If R = 0 Then Exit Sub
+        Géométrie.Add(CercleDePlanche(Point1.Coor, R))
+        Point1 = New Point3D
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Création de cercle, centre + rayon numérique
+    Private Sub CercleCentreRayon(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim R As Double
+        Dim LungEd As EditeurLongueur
+        If Not Defpoint(X, Y, Z, H, V) Then Exit Sub
+        Voir(New Point3D(X, Y, Z))
+        LungEd = New EditeurLongueur
+        LungEd.Text = "RAYON"
+        LungEd.Aide("Centre et rayon (cercle 2D)")
+        ' The editor asks again until the radius is positive; Cancel adds nothing.
+        Do
+            LungEd.Nombre = R
+            If LungEd.ShowDialog = DialogResult.OK Then
+                R = LungEd.Nombre
+            Else
+                LungEd.Dispose()
+                EntitésSélectionnées = New Collection
+                Me.Refresh()
+                Exit Sub
+            End If
+        Loop Until R > 0
+        LungEd.Dispose()
+        Géométrie.Add(CercleDePlanche(New Coordonnées(X, Y, Z), R))
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Création de cercle concentrique : un cercle, puis un point du nouveau cercle (SHIFT = rayon numérique)
+    Private Sub CercleConcentrique(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Msg As String = "Cercle"
+        Dim R As Double
+        Dim LungEd As EditeurLongueur
+        ' The circle comes first and waits in Cercle1 (not yet Visible after MenuInitialise).
+        If Not Cercle1.Visible Then
+            Rep = Repère(Msg, Où, Près, , Dans)
+            If Msg = "Cercle" Then
+                Cercle1 = CType(Géométrie(Rep), Cercle)
+                Voir(Cercle1)
+            End If
+            Exit Sub
+        End If
+        If Shift Then
+            Shift = False
+            LungEd = New EditeurLongueur
+            LungEd.Text = "RAYON"
+            LungEd.Aide("Concentrique (cercle 2D)")
+            LungEd.Nombre = Cercle1.Rayon
+            If LungEd.ShowDialog = DialogResult.OK Then R = LungEd.Nombre
+            LungEd.Dispose()
+        ElseIf Defpoint(X, Y, Z, H, V) Then
+            R = DistPP(Cercle1.Centre.Coor, New Coordonnées(X, Y, Z))
+        End If
+        ' Cancel, a point on the centre or the circle's own radius give no new circle.
+        If R <= 0 Or R = Cercle1.Rayon Then Exit Sub
+        ' The copy keeps the plane, centre and arc of the picked circle; its points are rebuilt.
+        Cercle1.Rayon = R
+        Cercle1.Valider(36)
+        Cercle1.Couleur = CouleurParDéfaut
+        Cercle1.Largeur = 1
+        Cercle1.Style = StyleContinu
+        Géométrie.Add(Cercle1)
+        Cercle1 = New Cercle
+        PetitPoucet()
+        Me.Refresh()
+    End Sub
+
+    'Création de cercle, trois points : les deux premiers attendent dans Point1 et Point2
+    Private Sub Cercle3points(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not Defpoint(X, Y, Z, H, V) Then Exit Sub
+        If Not Point1.Visible Then
+            Point1 = New Point3D(X, Y, Z)
+            Voir(Point1)
+            Exit Sub
+        End If
+        If Not Point2.Visible Then
+            Point2 = New Point3D(X, Y, Z)
+            Voir(Point2)
+            Exit Sub
+        End If
+        ' This constructor tells the user when the points are not distinct or are aligned, and
+        ' then leaves the radius at 0.
+        Cercle1 = New Cercle(Point1, Point2, New Point3D(X, Y, Z))
+        If Cercle1.Rayon > 0 Then
+            Cercle1.Visible = True
+            Géométrie.Add(Cercle1)
+            PetitPoucet()
+        End If
+        Point1 = New Point3D
+        Point2 = New Point3D
+        Cercle1 = New Cercle
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    'Création de cercle tangent à 3 droites
+    Private Sub MnuCercleTangent3droites_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCercleTangent3droites.Click
+        Mode = "Cercle tangent 3 Droites"
+        D1 = New Droite
+        D2 = New Droite
+        D3 = New Droite
+        HelpProvider1.SetHelpKeyword(Me, "Tangent à 3 droites (cercle 2D)")
+        AfficheInfoBulle("Création de cercle tangent:" & vbCr & "Sélectionner 3 droites")
+    End Sub
+
+    ''' <summary>
+    ''' Each click picks a line into the first of D1, D2, D3 still empty (not Visible), and its
+    ''' clicked point into Où1, Où2, Où3. At the third, the circle touches the three lines in the
+    ''' angles that hold the clicks: its centre is where the bisectors of D1, D2 and of D2, D3 meet.
+    ''' </summary>
+    Private Sub Cercle3droites(ByRef Da As Droite, ByRef Db As Droite, ByRef Dc As Droite)
+        Dim Msg As String = "Droite"
+        Dim M(,) As Double = Dessin1.Matrice
+        Dim B1, B2 As Droite
+        Dim Centre As Coordonnées
+        Dim R As Double
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg <> "Droite" Then Exit Sub
+        If Not Da.Visible Then
+            Da = CType(Géométrie(Rep), Droite)
+            Où1 = Où
+            Voir(Da)
+            Exit Sub
+        End If
+        If Not Db.Visible Then
+            Db = CType(Géométrie(Rep), Droite)
+            Où2 = Où
+            Voir(Db)
+            Exit Sub
+        End If
+        Dc = CType(Géométrie(Rep), Droite)
+        Où3 = Où
+        ' The bisectors are found on the sheet, where Intersect2droites works.
+        B1 = Bissectrice(Monter(Da, M), Déplace(Où1, M), Monter(Db, M), Déplace(Où2, M))
+        B2 = Bissectrice(Monter(Db, M), Déplace(Où2, M), Monter(Dc, M), Déplace(Où3, M))
+        Centre = Intersect2droites(B1, B2, Déplace(Où1, M))
+        R = DistPD(Centre, Monter(Da, M))
+        If R > 0 Then
+            Géométrie.Add(CercleDePlanche(Replace(Centre, M), R))
+            PetitPoucet()
+        End If
+        Da = New Droite
+        Db = New Droite
+        Dc = New Droite
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' A point (or a centre) picked first is the centre, and the element picked next sets the
+    ''' radius. A line or circle picked first waits in Droite1 or Cercle1 with its clicked point in
+    ''' Où1; with a second line or circle and a radius from the editor, the circle touches both,
+    ''' on the sides of the clicks.
+    ''' </summary>
+    Private Sub CercleTangent2(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Msg As String
+        Dim E1, E2 As Object
+        Dim Centre As Coordonnées
+        Dim R As Double
+        Dim LungEd As EditeurLongueur
+        If Not (Point1.Visible Or Droite1.Visible Or Cercle1.Visible) Then
+            Msg = "Point Centre Droite Cercle"
+            Rep = Repère(Msg, Où, Près, , Dans)
+            Select Case Msg
+                Case "Point", "Centre"
+                    Point1 = New Point3D(Où)
+                    Voir(Point1)
+                Case "Droite"
+                    Droite1 = CType(Géométrie(Rep), Droite)
+                    Où1 = Où
+                    Voir(Droite1)
+                Case "Cercle"
+                    Cercle1 = CType(Géométrie(Rep), Cercle)
+                    Où1 = Où
+                    Voir(Cercle1)
+            End Select
+            Exit Sub
+        End If
+        Msg = "Droite Cercle"
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Rien" Then Exit Sub
+        E2 = Géométrie(Rep)
+        If Point1.Visible Then
+            ' Centre given: the radius reaches the element.
+            Centre = Point1.Coor
+            R = DistPtElément(Centre, E2)
+        Else
+            If Droite1.Visible Then E1 = Droite1 Else E1 = Cercle1
+            Voir(E2)
+            LungEd = New EditeurLongueur
+            LungEd.Text = "RAYON"
+            LungEd.Aide("Tangent (cercle 2D)")
+            If LungEd.ShowDialog = DialogResult.OK Then R = LungEd.Nombre
+            LungEd.Dispose()
+            If R > 0 Then
+                If TypeOf E1 Is Droite And TypeOf E2 Is Droite Then
+                    Centre = CercleTangent2droites(E1, Où1, E2, Où, R, Dessin1).Centre.Coor
+                Else
+                    ' The centre lies on the parallels at R from both elements, each on the side
+                    ' of the click made on the other.
+                    Centre = Intersection(E1.Parallèle(R, Où, Dessin1), E2.Parallèle(R, Où1, Dessin1), Dessin1, Milieu(Où1, Où))
+                End If
+            End If
+        End If
+        If R > 0 Then
+            Géométrie.Add(CercleDePlanche(Centre, R))
+            PetitPoucet()
+        End If
+        Point1 = New Point3D
+        Droite1 = New Droite
+        Cercle1 = New Cercle
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
 
     Private Sub MnuModifCercleCentre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuModifCercleCentre.Click
         Mode = "Editer centre"

@@ -187,6 +187,66 @@ FINDEFPOINT:
 			Voir(New Point3D(X, Y, Z))
 		End If
 	End Sub
+	''' <summary>
+	''' The curve (or line, or circle) is picked first and waits in CourbeLT1, Bézier1, Droite1 or
+	''' Cercle1, Visible as the drawn element it copies (they are not Visible after MenuInitialise).
+	''' The next click tells the side; the editor offers its distance, and the copy is drawn at the
+	''' distance given, on that side.
+	''' </summary>
+	Private Sub CourbeParallèle(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+		Dim Msg As String = "Courbe JaltaRio Courbe de Bézier Droite Cercle"
+		Dim Elément As Object
+		Dim LungEd As EditeurLongueur
+		Dim Distance As Double
+		If CourbeLT1.Visible Then
+			Elément = CourbeLT1
+		ElseIf Bézier1.Visible Then
+			Elément = Bézier1
+		ElseIf Droite1.Visible Then
+			Elément = Droite1
+		ElseIf Cercle1.Visible Then
+			Elément = Cercle1
+		Else
+			Rep = Repère(Msg, Où, Près, Nothing, Dans)
+			Select Case Msg
+				Case "Courbe JaltaRio"
+					CourbeLT1 = Géométrie(Rep)
+					Voir(CourbeLT1)
+				Case "Courbe de Bézier"
+					Bézier1 = Géométrie(Rep)
+					Voir(Bézier1)
+				Case "Droite"
+					Droite1 = Géométrie(Rep)
+					Voir(Droite1)
+				Case "Cercle"
+					Cercle1 = Géométrie(Rep)
+					Voir(Cercle1)
+			End Select
+			Exit Sub
+		End If
+		LungEd = New EditeurLongueur
+		LungEd.Text = "DISTANCE"
+		LungEd.Aide("Courbe parallèle (2D)")
+		LungEd.Nombre = DistPtElément(Où, Elément)
+		If LungEd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+			Distance = LungEd.Nombre
+		End If
+		LungEd.Dispose()
+		' Cancel or a zero distance gives no copy; the element keeps waiting for another side.
+		If Distance <= 0 Then Exit Sub
+		' A Bézier curve gives a CourbeLT; each kind keeps its own kind otherwise.
+		Elément = Elément.Parallèle(Distance, Où, Dessin1)
+		Elément.Couleur = CouleurParDéfaut
+		Elément.Largeur = 1
+		Elément.Visible = True
+		Géométrie.Add(Elément)
+		CourbeLT1 = New CourbeLT(New Collection)
+		Bézier1 = New Bézier(0, 1)
+		Droite1 = New Droite
+		Cercle1 = New Cercle
+		PetitPoucet()
+		Me.Refresh()
+	End Sub
 	Private Sub MnuCourbeBézier_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCourbeBézier.Click
 		Mode = "Courbe de Bézier"
 		AfficheInfoBulle("Courbe de Bézier : Lieu des points du réseau")
