@@ -9,10 +9,11 @@ Public Class ListeDéplacements
     End Sub
 
     ''' <summary>
-    ''' Picking any entry closes the dialog at once, because the form has no OK button.
+    ''' Picking any entry closes the dialog at once, because the form has no OK button. The entry
+    ''' the caller presets before ShowDialog must not close the form that is not shown yet.
     ''' </summary>
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        Me.Close()
+        If Me.Visible Then Me.Close()
     End Sub
 
     Private Sub ListeDéplacements_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
