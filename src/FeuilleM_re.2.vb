@@ -465,6 +465,7 @@ Partial Public Class FeuilleMère
         End If
         '
         Géométrie = New Collection
+        Symboles = New Collection
         Traçabilité = New Collection
         PetitPoucet()
         NuméroPlanche = 0

@@ -247,6 +247,7 @@ Partial Public Class FeuilleMère
             ' The collection is replaced, not appended to. Unknown tags add nothing and read no
             ' data.
             Géométrie = New Collection
+            Symboles = New Collection
             For N = 1 To Nombre
                 Input(I, T)
                 Select Case T
@@ -298,6 +299,7 @@ Partial Public Class FeuilleMère
                     Case "Vallevo.ModuleGéométrie+Symbole"
 
                         Géométrie.Add(LireSymbole(I))
+                        Symboles.Add(Géométrie(Géométrie.Count))
 
                 End Select
 

@@ -209,6 +209,7 @@ Partial Public Class FeuilleMère
 
         Input(FF, Nombre)
         Géométrie = New Collection
+        Symboles = New Collection
         For N = 1 To Nombre
             Input(FF, T)
             Elément = Nothing
@@ -224,7 +225,7 @@ Partial Public Class FeuilleMère
                 Case "Vallevo.ModuleGéométrie+Cote" : Elément = LireCote(FF)
                 Case "Vallevo.ModuleGéométrie+Texte" : Elément = LireTexte(FF)
                 Case "Vallevo.ModuleGéométrie+Zone" : Elément = LireZone(FF)
-                Case "Vallevo.ModuleGéométrie+Symbole" : Elément = LireSymbole(FF)
+                Case "Vallevo.ModuleGéométrie+Symbole" : Elément = LireSymbole(FF) : Symboles.Add(Elément)
             End Select
             ' As in Lecture, an unknown tag reads nothing and adds nothing.
             If Elément IsNot Nothing Then Géométrie.Add(Elément)

@@ -10,7 +10,19 @@ Partial Public Class Planche
     ''' </summary>
     Private Sub Effacer()
         Dim Entité As String = Entités
-        Rep = Repère(Entité, Où, Près, Sauf, Dans)
+        Dim Parmi As New Collection
+        ' Hidden elements are drawn but never in Dans: while they are drawn (VoirEffacés) they can
+        ' be pointed as well, among Effacés.
+        For Each Indice As Object In Dans
+            Parmi.Add(Indice)
+        Next
+        If VoirEffacés Then
+            ListeEffacés()
+            For Each Indice As Object In Effacés
+                Parmi.Add(Indice)
+            Next
+        End If
+        Rep = Repère(Entité, Où, Près, Sauf, Parmi)
         If Entité = "Rien" Then
             Dessin1.Refresh()
             ' With nothing picked, this falls back to the clicked zone, but only if Entités allows
@@ -26,6 +38,20 @@ Partial Public Class Planche
         End If
         Dim Ref As Object = Géométrie(Rep)
         Dim ObjetQcq As Object, I As Integer, [Type] As String
+        ' An element already hidden (picked while the hidden ones are drawn) is offered to be
+        ' recalled or deleted: Rappeler and Supprimer pick it again at the same place among Effacés.
+        If Not Ref.Visible Then
+            Dim Dialogue As New DialogueEffacer
+            Dialogue.ShowDialog()
+            ListeEffacés()
+            If Dialogue.Action = "Rappeler" Then
+                Rappeler()
+            ElseIf Dialogue.Action = "Supprimer" Then
+                Supprimer()
+            End If
+            Dialogue.Dispose()
+            Exit Sub
+        End If
         ' A positive link means the element belongs to a figure, so the whole figure is hidden;
         ' otherwise only the element itself is.
         FigureCourante = LienFigure(Ref)
@@ -166,7 +192,7 @@ Partial Public Class Planche
                         If Math.Abs(CoorCentrE.Z - Dessin1.Profondeur) <= 0.000001 Then
                             Dim M(2, 2) As Double
                             ProdMat(M, Géométrie(I).Matrice, Dessin1.Matrice)
-                            If Math.Abs(M(2, 2)) - 1 <= 0.000001 Then Effacés.Add(I)
+                            If Math.Abs(Math.Abs(M(2, 2)) - 1) <= 0.000001 Then Effacés.Add(I)
                         End If
                     Case "Vallevo.ModuleGéométrie+Bézier"
                         Dim Q As Bézier = Géométrie(I), TestQ As Boolean = True, P As Coordonnées

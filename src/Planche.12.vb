@@ -382,6 +382,7 @@ Partial Public Class Planche
         ' MnuTexteAlignement_Select follow the last choice.
         Alignement = 1
         Texte1.Alignement = Alignement
+        RangerEdité(Texte1)
         ' The selection is emptied before Texte1 is shown again with its new alignment.
         EntitésSélectionnées = New Collection
         Voir(Texte1)
@@ -391,6 +392,7 @@ Partial Public Class Planche
     Private Sub MnuTexteAlignCentré_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexteAlignCentré.Click
         Alignement = 0
         Texte1.Alignement = Alignement
+        RangerEdité(Texte1)
         EntitésSélectionnées = New Collection
 
         Voir(Texte1)
@@ -400,6 +402,7 @@ Partial Public Class Planche
     Private Sub MnuTexteAlignDroite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexteAlignDroite.Click
         Alignement = 2
         Texte1.Alignement = Alignement
+        RangerEdité(Texte1)
         EntitésSélectionnées = New Collection
         Voir(Texte1)
         AfficheInfoBulle("Texte aligné à droite")
@@ -433,6 +436,33 @@ Partial Public Class Planche
         HelpProvider1.SetHelpKeyword(Me, "Translation (dessin 2D)")
         ' No context menu while translating, so right-click offers no filter.
         Me.ContextMenu = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Defines a translation by two points, the start then the end (Defpoint, so a point, an end
+    ''' or an intersection can be taken, and Shift types it). The start is kept in Point1, which
+    ''' MenuInitialise leaves hidden (Visible False) until the first click. The translation
+    ''' (Matrice identity, Vecteur = end − start) is added to Déplacements and becomes the current
+    ''' one, and the sheet goes on to "Déplacer".
+    ''' </summary>
+    Private Sub DéplacementTranslation(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not Defpoint(X, Y, Z, H, V) Then Exit Sub
+        If Not Point1.Visible Then
+            Point1 = New Point3D(X, Y, Z)
+            Voir(Point1)
+            AfficheInfoBulle("TRANSLATION: sélectionner l'arrivée")
+            Exit Sub
+        End If
+        Dim Translation As Déplacement
+        ReDim Translation.Matrice(2, 2)
+        Translation.Matrice(0, 0) = 1
+        Translation.Matrice(1, 1) = 1
+        Translation.Matrice(2, 2) = 1
+        Translation.Vecteur = New Vecteur(X - Point1.X, Y - Point1.Y, Z - Point1.Z)
+        Translation.Typ = "Translation"
+        Translation.Nom = "Translation " & CStr(Déplacements.Count + 1)
+        Point1 = New Point3D
+        NouveauDéplacement(Translation)
     End Sub
 
 End Class

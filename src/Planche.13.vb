@@ -214,6 +214,9 @@ Partial Public Class Planche
                 C.Add(Pt, , 4)
                 Entité.LienRéférent = C
             End If
+        ElseIf Entité.GetType.ToString = "Vallevo.ModuleGéométrie+Texte" Or Entité.GetType.ToString = "Vallevo.ModuleGéométrie+Cote" Then
+            ' Texts and dimensions hold sheet coordinates: out of the sheet's frame, transformed, and back.
+            Entité = Monter(Monter(Démonter(Entité, Dessin1.Matrice), Transformation.Matrice, Transformation.Vecteur), Dessin1.Matrice)
         Else
             Entité = Monter(Entité, Transformation.Matrice, Transformation.Vecteur)
         End If
@@ -269,6 +272,98 @@ Partial Public Class Planche
         AfficheInfoBulle("HOMOTHETIE: définir le centre et" & Chr(13) & "le rapport homothétique")
         HelpProvider1.SetHelpKeyword(Me, "Homothétie (dessin 2D)")
         ContextMenu = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Adds a transformation just defined to Déplacements and makes it the current one
+    ''' (Déplacement1); the sheet goes on to "Déplacer", where each pick moves an element with it.
+    ''' </summary>
+    Private Sub NouveauDéplacement(ByVal Transformation As Déplacement)
+        Déplacements.Add(Transformation)
+        Déplacement1 = Transformation
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+        Mode = "Déplacer"
+        ContextMenu = MenuSélectionner
+        If Copie = True Then
+            AfficheInfoBulle("Sélectionner l'élément à déplacer" & vbCr & Déplacement1.Nom & vbCr & "Avec copie")
+        Else
+            AfficheInfoBulle("Sélectionner l'élément à déplacer" & vbCr & Déplacement1.Nom & vbCr & "Sans copie")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A rotation in the sheet: its centre (Defpoint) and its angle (EditeurAngle, opening on the
+    ''' last angle used, Angle1). The axis goes through the centre, normal to the sheet, towards the
+    ''' viewer, so a positive angle turns anticlockwise on the sheet. Cancel defines nothing.
+    ''' </summary>
+    Private Sub DéplacementRotation(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not Defpoint(X, Y, Z, H, V) Then Exit Sub
+        Voir(New Point3D(X, Y, Z))
+        Dim EA As New EditeurAngle
+        EA.Aide("Rotation (dessin 2D)")
+        EA.Text = "ANGLE"
+        EA.Nombre = Angle1
+        If EA.ShowDialog <> Windows.Forms.DialogResult.OK Then
+            EntitésSélectionnées = New Collection
+            Me.Refresh()
+            EA.Dispose()
+            Exit Sub
+        End If
+        Angle1 = EA.Nombre
+        EA.Dispose()
+        Dim Axe As New Droite(0, 1)
+        Axe.Pt0 = New Coordonnées(X, Y, Z)
+        Axe.Pt1 = ModuleGéométrie.Replace(New Coordonnées(H, V, Dessin1.Profondeur + 1), Dessin1.Matrice)
+        Dim Rotation As New Déplacement(Axe, Angle1)
+        Rotation.Typ = "Rotation"
+        Rotation.Nom = "Rotation " & Format(Angle1 * 180 / Math.PI, "0.##") & "°"
+        NouveauDéplacement(Rotation)
+    End Sub
+
+    ''' <summary>
+    ''' The symmetry about a picked line of the sheet: a half turn about that line, which turns the
+    ''' sheet over onto itself.
+    ''' </summary>
+    Private Sub DéplacementSymétrie()
+        Dim Axe As String = "Droite"
+        Rep = Repère(Axe, Où, Près, Nothing, Dans)
+        If Axe <> "Droite" Then Exit Sub
+        Dim Symétrie As New Déplacement(Géométrie(Rep), Math.PI)
+        Symétrie.Typ = "Symétrie"
+        Symétrie.Nom = "Symétrie " & CStr(Déplacements.Count + 1)
+        NouveauDéplacement(Symétrie)
+    End Sub
+
+    ''' <summary>
+    ''' A homothety: its centre C (Defpoint) and its ratio k (EditeurValeur): P' = k·P + (1 − k)·C.
+    ''' Typ "Homothétie" makes Transformer scale a circle's radius by k. A ratio of 0, which no
+    ''' inverse could undo, and Cancel define nothing.
+    ''' </summary>
+    Private Sub DéplacementHomothétie(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not Defpoint(X, Y, Z, H, V) Then Exit Sub
+        Voir(New Point3D(X, Y, Z))
+        Dim EdValeur As New EditeurValeur
+        Dim k As Double
+        EdValeur.Aide("Homothétie (dessin 2D)")
+        EdValeur.Text = "RAPPORT"
+        EdValeur.Nombre = 1
+        If EdValeur.ShowDialog() = Windows.Forms.DialogResult.OK Then k = EdValeur.Nombre
+        EdValeur.Dispose()
+        If k = 0 Then
+            EntitésSélectionnées = New Collection
+            Me.Refresh()
+            Exit Sub
+        End If
+        Dim Homothétie As Déplacement
+        ReDim Homothétie.Matrice(2, 2)
+        Homothétie.Matrice(0, 0) = k
+        Homothétie.Matrice(1, 1) = k
+        Homothétie.Matrice(2, 2) = k
+        Homothétie.Vecteur = New Vecteur((1 - k) * X, (1 - k) * Y, (1 - k) * Z)
+        Homothétie.Typ = "Homothétie"
+        Homothétie.Nom = "Homothétie " & Format(k, "0.###")
+        NouveauDéplacement(Homothétie)
     End Sub
 
     Private Sub MnuModifierEditer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuModifierEditer.Click
@@ -361,6 +456,213 @@ Partial Public Class Planche
                 AfficheInfoBulle("Modifier le symbole")
         End Select
         Me.HelpProvider1.SetHelpKeyword(Me, Mode)
+    End Sub
+
+    ''' <summary>
+    ''' Stores an edited copy (Droite1, Cercle1, CourbeLT1, Bézier1, Cote1, Texte1, Zone1, Symbole1
+    ''' are structures: an edit changes only the copy) back at its place Iédit in Géométrie, as the
+    ''' drag does in Dessin1_Bougée; an element of another kind there is left alone.
+    ''' </summary>
+    Private Sub RangerEdité(ByVal Edité As Object)
+        If Iédit > 0 And Iédit <= Géométrie.Count Then
+            If Géométrie(Iédit).GetType Is Edité.GetType Then
+                Géométrie.Remove(Iédit)
+                If Iédit > Géométrie.Count Then Géométrie.Add(Edité) Else Géométrie.Add(Edité, , Iédit)
+                PetitPoucet()
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The click on the line being edited (Droite1, at Iédit): near its origin (TypEdit 0) or its
+    ''' end (TypEdit 1) it takes that end, elsewhere on the line (TypEdit 2) the whole line, and the
+    ''' drag "Editer Droite Down" (Dessin1_Bougée) moves it until the button is released. With Shift
+    ''' an end is typed instead (EditeurHV). A click off the line ends its edit: back to "Editer".
+    ''' </summary>
+    Private Sub EditerDroite(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Seule As New Collection
+        Dim Partie As String = "Origine Extrémité Droite"
+        Dim Clic As Coordonnées = Où
+        Seule.Add(Iédit)
+        Repère(Partie, Clic, Près, Nothing, Seule)
+        Select Case Partie
+            Case "Origine"
+                TypEdit = 0
+            Case "Extrémité"
+                TypEdit = 1
+            Case "Droite"
+                TypEdit = 2
+            Case Else
+                RangerEdité(Droite1)
+                EntitésSélectionnées = New Collection
+                Me.Refresh()
+                Mode = "Editer"
+                Me.ContextMenu = MenuSélectionner
+                AfficheInfoBulle("EDITER: Sélectionner un élément")
+                Exit Sub
+        End Select
+        If Shift And TypEdit < 2 Then
+            Shift = False
+            Dim DiagEdit As New EditeurHV
+            Dim PtEd As Coordonnées
+            ' The drawn part becomes the whole segment, so the other end stays where it is.
+            Droite1.Pt0 = Droite1.Origine.Coor
+            Droite1.Pt1 = Droite1.Extrémité.Coor
+            Droite1.u0 = 0
+            Droite1.u1 = 1
+            If TypEdit = 0 Then PtEd = Droite1.Pt0 Else PtEd = Droite1.Pt1
+            PtEd = Déplace(PtEd, Dessin1.Matrice, Nothing)
+            DiagEdit.Aide("Modifier une droite en 2D")
+            DiagEdit.Text = Partie
+            DiagEdit.PositionHorizontale = PtEd.X
+            DiagEdit.PositionVerticale = PtEd.Y
+            DiagEdit.Echelle = Dessin1.EchDessin
+            DiagEdit.Matrice = Dessin1.Matrice
+            DiagEdit.Profondeur = Dessin1.Profondeur
+            If DiagEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                PtEd = New Coordonnées(DiagEdit.PositionHorizontale, DiagEdit.PositionVerticale, Dessin1.Profondeur)
+                PtEd = ModuleGéométrie.Replace(PtEd, Dessin1.Matrice, Nothing)
+                If TypEdit = 0 Then Droite1.Pt0 = PtEd Else Droite1.Pt1 = PtEd
+                RangerEdité(Droite1)
+                EntitésSélectionnées = New Collection
+                Voir(Droite1)
+            End If
+            DiagEdit.Dispose()
+        Else
+            Mode = "Editer Droite Down"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The new origin of the edited line (Defpoint); the drawn part becomes the whole segment first,
+    ''' so its end stays. Stored at Iédit, then back to "Editer Droite".
+    ''' </summary>
+    Private Sub EditerOrigineDroite(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not (Defpoint(X, Y, Z, H, V)) Then Exit Sub
+        Droite1.Pt1 = Droite1.Extrémité.Coor
+        Droite1.u0 = 0
+        Droite1.u1 = 1
+        Droite1.Pt0 = New Coordonnées(X, Y, Z)
+        RangerEdité(Droite1)
+        EntitésSélectionnées = New Collection
+        Voir(Droite1)
+        Mode = "Editer Droite"
+        AfficheInfoBulle("Sélectionner un élément de la droite à modifier" & vbCr & "Shift = valeurs numériques")
+        Me.HelpProvider1.SetHelpKeyword(Me, Mode)
+    End Sub
+
+    ''' <summary>
+    ''' The new end of the edited line (Defpoint), its origin staying; as EditerOrigineDroite.
+    ''' </summary>
+    Private Sub EditerExtrémitéDroite(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not (Defpoint(X, Y, Z, H, V)) Then Exit Sub
+        Droite1.Pt0 = Droite1.Origine.Coor
+        Droite1.u0 = 0
+        Droite1.u1 = 1
+        Droite1.Pt1 = New Coordonnées(X, Y, Z)
+        RangerEdité(Droite1)
+        EntitésSélectionnées = New Collection
+        Voir(Droite1)
+        Mode = "Editer Droite"
+        AfficheInfoBulle("Sélectionner un élément de la droite à modifier" & vbCr & "Shift = valeurs numériques")
+        Me.HelpProvider1.SetHelpKeyword(Me, Mode)
+    End Sub
+
+    ''' <summary>
+    ''' The click on the circle being edited (Cercle1, at Iédit): near its centre (TypEdit 0) the
+    ''' drag "Editer Cercle Down" moves the centre, on the circle (TypEdit 1) it sets the radius.
+    ''' With Shift the centre (EditeurHV) or the radius (EditeurLongueur) is typed instead. A click
+    ''' off the circle ends its edit: back to "Editer".
+    ''' </summary>
+    Private Sub EditerCercle()
+        Dim Seule As New Collection
+        Dim Partie As String = "Centre Cercle"
+        Dim Clic As Coordonnées = Où
+        Seule.Add(Iédit)
+        Repère(Partie, Clic, Près, Nothing, Seule)
+        Select Case Partie
+            Case "Centre"
+                TypEdit = 0
+            Case "Cercle"
+                TypEdit = 1
+            Case Else
+                RangerEdité(Cercle1)
+                EntitésSélectionnées = New Collection
+                Me.Refresh()
+                Mode = "Editer"
+                Me.ContextMenu = MenuSélectionner
+                AfficheInfoBulle("EDITER: Sélectionner un élément")
+                Exit Sub
+        End Select
+        If Shift Then
+            Shift = False
+            If TypEdit = 0 Then
+                Dim DiagEdit As New EditeurHV
+                Dim PtEd As Coordonnées = Déplace(Cercle1.Centre.Coor, Dessin1.Matrice, Nothing)
+                DiagEdit.Aide("Centre (modifier un cercle en 2D)")
+                DiagEdit.Text = "Centre"
+                DiagEdit.PositionHorizontale = PtEd.X
+                DiagEdit.PositionVerticale = PtEd.Y
+                DiagEdit.Echelle = Dessin1.EchDessin
+                DiagEdit.Matrice = Dessin1.Matrice
+                DiagEdit.Profondeur = Dessin1.Profondeur
+                If DiagEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    PtEd = New Coordonnées(DiagEdit.PositionHorizontale, DiagEdit.PositionVerticale, Dessin1.Profondeur)
+                    PtEd = ModuleGéométrie.Replace(PtEd, Dessin1.Matrice, Nothing)
+                    Cercle1.Vecteur = New Vecteur(PtEd.X, PtEd.Y, PtEd.Z)
+                End If
+                DiagEdit.Dispose()
+            Else
+                Dim DiagEdit As New EditeurLongueur
+                DiagEdit.Text = "RAYON"
+                DiagEdit.Aide("Rayon (modifier un cercle en 2D)")
+                DiagEdit.Nombre = Cercle1.Rayon
+                If DiagEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    If DiagEdit.Nombre > 0 Then Cercle1.Rayon = DiagEdit.Nombre
+                End If
+                DiagEdit.Dispose()
+            End If
+            Cercle1.Valider(36)
+            RangerEdité(Cercle1)
+            EntitésSélectionnées = New Collection
+            Voir(Cercle1)
+        Else
+            Mode = "Editer Cercle Down"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The new centre of the edited circle (Defpoint), its radius and plane staying. Stored at
+    ''' Iédit, then back to "Editer Cercle".
+    ''' </summary>
+    Private Sub EditerCentre(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not (Defpoint(X, Y, Z, H, V)) Then Exit Sub
+        Cercle1.Vecteur = New Vecteur(X, Y, Z)
+        Cercle1.Valider(36)
+        RangerEdité(Cercle1)
+        EntitésSélectionnées = New Collection
+        Voir(Cercle1)
+        Mode = "Editer Cercle"
+        AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & vbCr & "Shift = valeurs numériques")
+        Me.HelpProvider1.SetHelpKeyword(Me, Mode)
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the point N° IdEdit of the edited curve's Lieu (the one MenuModifCourbeJaltaRio
+    ''' named) by a new point (Defpoint), its tangents staying. Stored at Iédit, then back to
+    ''' "Editer Courbe JaltaRio".
+    ''' </summary>
+    Private Sub RemplacerPointCourbeMiCo(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not (Defpoint(X, Y, Z, H, V)) Then Exit Sub
+        CourbeLT1.Lieu.Remove(IdEdit)
+        If IdEdit > CourbeLT1.Lieu.Count Then CourbeLT1.Lieu.Add(New Coordonnées(X, Y, Z)) Else CourbeLT1.Lieu.Add(New Coordonnées(X, Y, Z), , IdEdit)
+        CourbeLT1.Valider()
+        RangerEdité(CourbeLT1)
+        EntitésSélectionnées = New Collection
+        Voir(CourbeLT1)
+        Mode = "Editer Courbe JaltaRio"
+        AfficheInfoBulle("Modifier la courbe MiCôSystème" & vbCr & "Shift = valeurs numériques")
+        Me.HelpProvider1.SetHelpKeyword(Me, "Editer une courbe MiCôSystème en 2D")
     End Sub
 
     ''' <summary>

@@ -160,6 +160,7 @@ Partial Public Class Planche
         End If
         ' Clears the selection before the edited entity is shown.
         EntitésSélectionnées = New Collection
+        RangerEdité(Droite1)
         Voir(Droite1)
         DiagEdit.Dispose()
     End Sub
@@ -170,6 +171,7 @@ Partial Public Class Planche
         Droite1.Pt0 = Droite1.Pt1
         Droite1.Pt1 = Pt
         EntitésSélectionnées = New Collection
+        RangerEdité(Droite1)
         Voir(Droite1)
     End Sub
 
@@ -455,6 +457,7 @@ Partial Public Class Planche
                 Cercle1.Valider(36)
 
                 EntitésSélectionnées = New Collection
+                RangerEdité(Cercle1)
                 Voir(Cercle1)
             End If
         End If
@@ -473,6 +476,7 @@ Partial Public Class Planche
         Cercle1.Alpha0 = Cercle1.Angle(New Coordonnées(X, Y, Z))
         Cercle1.Valider(36)
         EntitésSélectionnées = New Collection
+        RangerEdité(Cercle1)
         Voir(Cercle1)
         ' Returns to the general circle editing mode, whose name is also used as the help keyword.
         Mode = "Editer Cercle"
@@ -491,6 +495,7 @@ Partial Public Class Planche
         Cercle1.Alpha1 = Cercle1.Angle(New Coordonnées(X, Y, Z))
         Cercle1.Valider(36)
         EntitésSélectionnées = New Collection
+        RangerEdité(Cercle1)
         Voir(Cercle1)
         Mode = "Editer Cercle"
         AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & vbCr & "Shift = valeurs numériques")
@@ -505,6 +510,7 @@ Partial Public Class Planche
         Cercle1.Valider(36)
         Me.HelpProvider1.SetHelpKeyword(Me, "Inverser le sens (cercle 2D)")
         EntitésSélectionnées = New Collection
+        RangerEdité(Cercle1)
         Voir(Cercle1)
     End Sub
 
@@ -515,6 +521,7 @@ Partial Public Class Planche
         Cercle1.Valider(36)
         Me.HelpProvider1.SetHelpKeyword(Me, "Fermer (modifier un cercle en 2D)")
         EntitésSélectionnées = New Collection
+        RangerEdité(Cercle1)
         Voir(Cercle1)
     End Sub
 
@@ -530,6 +537,7 @@ Partial Public Class Planche
         Cercle1.Valider(36)
         Me.HelpProvider1.SetHelpKeyword(Me, "Complément (modifier un cercle en 2D)")
         EntitésSélectionnées = New Collection
+        RangerEdité(Cercle1)
         Voir(Cercle1)
     End Sub
 
@@ -693,6 +701,7 @@ Partial Public Class Planche
         CourbeLT1.Tangentes1 = CTg1
         CourbeLT1.Valider()
         EntitésSélectionnées = New Collection
+        RangerEdité(CourbeLT1)
         Voir(CourbeLT1)
         AfficheInfoBulle("Inverser le sens de la courbe")
         Me.HelpProvider1.SetHelpKeyword(Me, "Inverser le sens d' une courbe MiCôSystème en 2D")

@@ -66,6 +66,24 @@ Partial Public Class Planche
             Mode = "Editer Bézier Down"
         End If
     End Sub
+
+    ''' <summary>
+    ''' Replaces the control point N° IdEdit of the edited curve's Réseau (the one
+    ''' MenuModifCourbeBézier named) by a new point (Defpoint). Stored at Iédit, then back to
+    ''' "Editer Courbe Bézier".
+    ''' </summary>
+    Private Sub RemplacerPointCourbeBézier(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        If Not (Defpoint(X, Y, Z, H, V)) Then Exit Sub
+        Bézier1.Réseau.Remove(IdEdit)
+        If IdEdit > Bézier1.Réseau.Count Then Bézier1.Réseau.Add(New ModuleGéométrie.Coordonnées(X, Y, Z)) Else Bézier1.Réseau.Add(New ModuleGéométrie.Coordonnées(X, Y, Z), , IdEdit)
+        Bézier1.Valider()
+        RangerEdité(Bézier1)
+        EntitésSélectionnées = New Collection
+        Voir(Bézier1)
+        Mode = "Editer Courbe Bézier"
+        AfficheInfoBulle("Modifier la courbe de Bézier" & vbCr & "Shift = valeurs numériques")
+        HelpProvider1.SetHelpKeyword(Me, "Modifier un point du réseau sur une courbe de Bézier (2D)")
+    End Sub
 #End Region
 
 #Region " Inverser le sens d'une courbe de Bézier "
@@ -83,6 +101,7 @@ Partial Public Class Planche
         Bézier1.Réseau = Piq
         ' The curve is validated again after its points are replaced.
         Bézier1.Valider()
+        RangerEdité(Bézier1)
         EntitésSélectionnées = New Collection
         Voir(Bézier1)
         AfficheInfoBulle("Inverser le sens de la courbe")
@@ -187,6 +206,32 @@ Partial Public Class Planche
         ' The clipboard is rewritten after each pick under the format name "CopieAcoller". Reading
         ' it back needs the same name.
         My.Computer.Clipboard.SetData("CopieAcoller", ElémentsCopiés)
+    End Sub
+    '-------------------------------------------
+    Private Sub MnuColler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuColler.Click
+        '
+        Dim Collés As CopieAcoller, I As Integer
+        '
+        HelpProvider1.SetHelpKeyword(Me, "Coller")
+        AfficheInfoBulle("")
+        If My.Computer.Clipboard.ContainsData("CopieAcoller") Then
+            Collés = My.Computer.Clipboard.GetData("CopieAcoller")
+            ' Elements are pasted only into another project than the one they were copied from.
+            If Collés.Créateur <> Fmère.Racine Then
+                For I = 1 To Collés.Taille
+                    Géométrie.Add(Collés.Item(I))
+                Next I
+                PetitPoucet()
+                ' The clipboard is emptied, so a copy is pasted once.
+                My.Computer.Clipboard.Clear()
+            Else
+                MsgBox("Les éléments géométriques copiés ne peuvent être collés dans ce projet" & vbCr _
+                       & "car le nom du projet source est identique au nom du projet cible ", MsgBoxStyle.Information, "Collage refusé")
+            End If
+        Else
+            MsgBox("Il n'y a pas d'élément géométrique copié", MsgBoxStyle.Information, "Coller")
+        End If
+        Me.Refresh()
     End Sub
     '------------------------------------------------------------------
     Private Sub Planche_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -188,4 +188,141 @@ Partial Public Class Planche
     End Function
 
 
+    '=========================================================================
+    ''' <summary>
+    ''' Segmenter: the first click picks the line, circle or MiCô curve to cut (among Entités; a
+    ''' Bézier has no limiter) and where it is clicked; the second gives the cut point, as Defpoint
+    ''' gives it. The element keeps, at its place Iédit, the part on the side of the first click, and
+    ''' the other part is added after it.
+    ''' </summary>
+    Private Sub Segmenter(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Nature As String = Entités
+        If Not Point1.Visible Then
+            Rep = Repère(Nature, Où, Près, Sauf, Dans)
+            If Nature <> "Droite" And Nature <> "Cercle" And Nature <> "Courbe JaltaRio" Then Exit Sub
+            Iédit = Rep
+            Point1 = New Point3D(Où)
+            EntitésSélectionnées = New Collection
+            Voir(Géométrie(Rep))
+            AfficheInfoBulle("SEGMENTER : Pointer le point de coupure")
+            Exit Sub
+        End If
+        If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
+        Dim Coupure As New Coordonnées(X, Y, Z)
+        ' Two copies of the element, each cut on its own side of Coupure.
+        Dim E1 As Object = Géométrie(Iédit)
+        Dim E2 As Object = Géométrie(Iédit)
+        E1.limiter(Coupure, Point1.Coor, False)
+        E2.limiter(Coupure, Point1.Coor, True)
+        Géométrie.Remove(Iédit)
+        If Iédit > Géométrie.Count Then Géométrie.Add(E1) Else Géométrie.Add(E1, , Iédit)
+        Géométrie.Add(E2)
+        PetitPoucet()
+        Point1 = New Point3D
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    '=========================================================================
+    ''' <summary>
+    ''' Limiter: the first click picks the line, circle or MiCô curve (among Entités) on the part to
+    ''' keep; the second gives the limit: the crossing with the line, circle or curve clicked, or else
+    ''' the point Defpoint gives. The element, cut there, is written back at its place Iédit.
+    ''' </summary>
+    Private Sub Limiter(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Nature As String = Entités
+        Dim Limite As Coordonnées
+        If Not Point1.Visible Then
+            Rep = Repère(Nature, Où, Près, Sauf, Dans)
+            If Nature <> "Droite" And Nature <> "Cercle" And Nature <> "Courbe JaltaRio" Then Exit Sub
+            Iédit = Rep
+            Point1 = New Point3D(Où)
+            EntitésSélectionnées = New Collection
+            Voir(Géométrie(Rep))
+            AfficheInfoBulle("LIMITER : Sélectionner l'élément limite" & vbCr & "ou pointer le point limite")
+            Exit Sub
+        End If
+        Nature = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Sauf = New Collection
+        Sauf.Add(Iédit)
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        Sauf = New Collection
+        If Nature <> "Rien" Then
+            Limite = Intersection(Géométrie(Iédit), Géométrie(Rep), Dessin1, Où)
+        Else
+            If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
+            Limite = New Coordonnées(X, Y, Z)
+        End If
+        Dim E As Object = Géométrie(Iédit)
+        E.limiter(Limite, Point1.Coor, False)
+        Géométrie.Remove(Iédit)
+        If Iédit > Géométrie.Count Then Géométrie.Add(E) Else Géométrie.Add(E, , Iédit)
+        PetitPoucet()
+        Point1 = New Point3D
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
+    '=========================================================================
+    ''' <summary>
+    ''' Raccorder: two clicks pick two lines, each on the part to keep, then the radius is typed.
+    ''' The arc of that radius tangent to both (CercleTangent2droites, its centre in the angle that
+    ''' holds both clicks) is added, and each line is cut at its tangent point and written back at its
+    ''' place.
+    ''' </summary>
+    Private Sub Raccorder(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Nature As String = "Droite"
+        Dim R As Double
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        If Nature = "Rien" Then Exit Sub
+        If Not Point1.Visible Then
+            Iédit = Rep
+            Point1 = New Point3D(Où)
+            Sauf.Add(Rep)
+            EntitésSélectionnées = New Collection
+            Voir(Géométrie(Rep))
+            Exit Sub
+        End If
+        Voir(Géométrie(Rep))
+        Dim LungEd As New EditeurLongueur
+        LungEd.Text = "RAYON"
+        LungEd.Aide("Raccorder")
+        Do
+            LungEd.Nombre = R
+            If LungEd.ShowDialog() = DialogResult.OK Then
+                R = LungEd.Nombre
+            Else
+                R = -1
+            End If
+        Loop Until R <> 0
+        LungEd.Dispose()
+        If R > 0 Then
+            Dim A As Droite = Géométrie(Iédit)
+            Dim B As Droite = Géométrie(Rep)
+            Dim Arc As Cercle = CercleTangent2droites(A, Point1.Coor, B, Où, R, Dessin1)
+            Dim T1 As Coordonnées = A.ProjPoint(Arc.Centre.Coor)
+            Dim T2 As Coordonnées = B.ProjPoint(Arc.Centre.Coor)
+            A.limiter(T1, Point1.Coor, False)
+            B.limiter(T2, Où, False)
+            ' The arc is the short way from one tangent point to the other.
+            Dim Alpha0 As Double = Arc.AlphaPoint(T1)
+            Dim Alpha1 As Double = Arc.AlphaPoint(T2)
+            If Alpha1 - Alpha0 > Math.PI Then Alpha1 -= 2 * Math.PI
+            If Alpha0 - Alpha1 > Math.PI Then Alpha1 += 2 * Math.PI
+            Arc.Alpha0 = Alpha0
+            Arc.Alpha1 = Alpha1
+            Arc.Valider(36)
+            Géométrie.Remove(Iédit)
+            If Iédit > Géométrie.Count Then Géométrie.Add(A) Else Géométrie.Add(A, , Iédit)
+            Géométrie.Remove(Rep)
+            If Rep > Géométrie.Count Then Géométrie.Add(B) Else Géométrie.Add(B, , Rep)
+            Géométrie.Add(Arc)
+            PetitPoucet()
+        End If
+        Point1 = New Point3D
+        Sauf = New Collection
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+    End Sub
+
 End Class

@@ -350,12 +350,14 @@ Partial Public Class Planche
     Private Sub MnuSymboleHorizontal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuSymboleHorizontal.Click
         Symbole1.Orientation = 0
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
     End Sub
 
     Private Sub MnuSymboleVertical_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuSymboleVertical.Click
         Symbole1.Orientation = -Math.PI / 2
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
         Me.Refresh()
     End Sub
@@ -366,6 +368,7 @@ Partial Public Class Planche
         Symbole1.Orientation += Math.PI
         If Symbole1.Orientation >= 3 * Math.PI / 2 Then Symbole1.Orientation -= 2 * Math.PI
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
         Me.Refresh()
     End Sub
@@ -375,6 +378,7 @@ Partial Public Class Planche
         ' Color.Empty means the symbol has no colour yet, so the dialog opens on black.
         If Symbole1.Couleur.Equals(System.Drawing.Color.Empty) = False Then ColorDialog1.Color = Symbole1.Couleur
         If ColorDialog1.ShowDialog() = DialogResult.OK Then Symbole1.Couleur = ColorDialog1.Color
+        RangerEdité(Symbole1)
     End Sub
 
     Private Sub MnuTexteChaine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexteChaine.Click
@@ -383,6 +387,7 @@ Partial Public Class Planche
         ' Stored text never keeps a double quote; each one becomes two single quotes.
         Texte1.Chaine = Texte1.Chaine.Replace("""", "''")
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Texte1)
         Voir(Texte1)
     End Sub
 
@@ -406,6 +411,7 @@ Partial Public Class Planche
         Symbole1.Ecritures.Remove(1)
         Symbole1.Ecritures.Add(UT, , 1)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
     End Sub
 
@@ -425,6 +431,7 @@ Partial Public Class Planche
         Symbole1.Ecritures.Remove(2)
         Symbole1.Ecritures.Add(UT, , 2)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
     End Sub
 
@@ -444,6 +451,7 @@ Partial Public Class Planche
         Symbole1.Ecritures.Remove(3)
         Symbole1.Ecritures.Add(UT, , 3)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
     End Sub
 
@@ -463,6 +471,7 @@ Partial Public Class Planche
         Symbole1.Ecritures.Remove(4)
         Symbole1.Ecritures.Add(UT, , 4)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Symbole1)
         Voir(Symbole1)
     End Sub
 
@@ -478,7 +487,287 @@ Partial Public Class Planche
             Cote1.Text += "absolu"
         End If
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
+        RangerEdité(Cote1)
         Voir(Cote1)
+    End Sub
+
+    ''' <summary>
+    ''' Cotation, one step per click, in sheet coordinates (H, V). The first click picks what is
+    ''' dimensioned: a circle (type 3), a line (the first side of an angle), or else a point, an end
+    ''' or a centre, as Defpoint gives it (the first end of a linear dimension). The second click gives
+    ''' the second end (type 11 horizontal, 12 vertical or 1 oblique, as OrientationCote holds them,
+    ''' which MnuCoteHorizontale/Verticale/Oblique then change) or the second line of the angle (type
+    ''' 32, the angle less than a half turn that holds the next click). The last click places the
+    ''' dimension line and the text: it goes through that point, Valeur is measured from the
+    ''' geometry (diameter for a circle, degrees for an angle), and the dimension is added with the
+    ''' current FormatCote, Police and TailleDesFlèches and the sheet's Tag. The mode becomes "Ajuster
+    ''' une cote", so the dimension follows the pointer until the button is released (Iédit is its
+    ''' place), and the next dimension starts afresh.
+    ''' </summary>
+    Private Sub Cotation(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Dim Nature As String
+        Dim A, B As Droite
+        Dim O As Coordonnées
+        Dim Ici As New Coordonnées(H, V, 0)
+
+        If Point2.Visible Or Cercle1.Visible Then
+            'Le clic qui place la ligne de cote et le texte
+            If Cercle1.Visible Then
+                Cote1.Type = 3
+                Cote1.Cercle = Monter(Cercle1, Dessin1.Matrice)
+                Cote1.Valeur = 2 * Cercle1.Rayon
+            ElseIf Cote1.Type = 32 Then
+                ' Each side is the ray of its line that lies on the click's side of the other line;
+                ' the arc runs counterclockwise from the first ray to the second, through the click.
+                O = Point2.Coor
+                Dim Ua As New Vecteur(Cote1.DroiteA.Pt0, Cote1.DroiteA.Pt1)
+                Dim Ub As New Vecteur(Cote1.DroiteB.Pt0, Cote1.DroiteB.Pt1)
+                Dim Vp As New Vecteur(O, Ici)
+                If Math.Sign(Ub.X * Ua.Y - Ub.Y * Ua.X) <> Math.Sign(Ub.X * Vp.Y - Ub.Y * Vp.X) Then Ua = New Vecteur(-Ua.X, -Ua.Y, 0)
+                If Math.Sign(Ua.X * Ub.Y - Ua.Y * Ub.X) <> Math.Sign(Ua.X * Vp.Y - Ua.Y * Vp.X) Then Ub = New Vecteur(-Ub.X, -Ub.Y, 0)
+                Ua.Longueur = Vp.Longueur
+                Ub.Longueur = Vp.Longueur
+                ' The lines are drawn on to the arc when it lies beyond them.
+                Dim U As Double = Cote1.DroiteA.Upoint(New Coordonnées(O.X + Ua.X, O.Y + Ua.Y, Cote1.DroiteA.Pt0.Z))
+                If U > Cote1.DroiteA.u1 Then Cote1.DroiteA.u1 = U
+                If U < Cote1.DroiteA.u0 Then Cote1.DroiteA.u0 = U
+                U = Cote1.DroiteB.Upoint(New Coordonnées(O.X + Ub.X, O.Y + Ub.Y, Cote1.DroiteB.Pt0.Z))
+                If U > Cote1.DroiteB.u1 Then Cote1.DroiteB.u1 = U
+                If U < Cote1.DroiteB.u0 Then Cote1.DroiteB.u0 = U
+                Dim Alpha0 As Double = Math.Atan2(Ua.Y, Ua.X)
+                Dim Alpha1 As Double = Math.Atan2(Ub.Y, Ub.X)
+                If Ua.X * Ub.Y - Ua.Y * Ub.X < 0 Then
+                    Alpha0 = Alpha1
+                    Alpha1 = Math.Atan2(Ua.Y, Ua.X)
+                End If
+                If Alpha1 < Alpha0 Then Alpha1 += 2 * Math.PI
+                Cote1.Cercle = New Cercle(Alpha0, Alpha1)
+                Cote1.Cercle.Rayon = Vp.Longueur
+                Cote1.Cercle.Vecteur = New Vecteur(O.X, O.Y, 0)
+                Cote1.Cercle.Valider()
+                Cote1.Valeur = (Alpha1 - Alpha0) * 180 / Math.PI
+            End If
+            Cote1.PointCote = New Point3D(H, V, 0)
+            Cote1.PointTexte = New Point3D(H, V, 0)
+            Géométrie.Add(Cote1)
+            Iédit = Géométrie.Count
+            PetitPoucet()
+            Point1 = New Point3D
+            Point2 = New Point3D
+            Droite1 = New Droite
+            Cercle1 = New Cercle
+            Sauf = New Collection
+            Mode = "Ajuster une cote"
+            EntitésSélectionnées = New Collection
+            Voir(Cote1)
+            Exit Sub
+        End If
+
+        If Point1.Visible Then
+            'Deuxième extrémité d'une cote linéaire
+            If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
+            Point2 = New Point3D(X, Y, Z)
+            Cote1.PointB = New Point3D(H, V, 0)
+            If OrientationCote = 11 Or OrientationCote = 12 Then Cote1.Type = OrientationCote Else Cote1.Type = 1
+            Select Case Cote1.Type
+                Case 11
+                    Cote1.Valeur = Math.Abs(Cote1.PointB.X - Cote1.PointA.X)
+                Case 12
+                    Cote1.Valeur = Math.Abs(Cote1.PointB.Y - Cote1.PointA.Y)
+                Case Else
+                    Cote1.Valeur = DistPP(Cote1.PointA.Coor, Cote1.PointB.Coor)
+            End Select
+            ' Until it is placed, the dimension line lies on the two points.
+            Cote1.PointCote = New Point3D((Cote1.PointA.X + H) / 2, (Cote1.PointA.Y + V) / 2, 0)
+            Cote1.PointTexte = Cote1.PointCote
+            MnuCoteVerticale.Visible = True
+            MnuCoteHorizontale.Visible = True
+            MnuCoteOblique.Visible = True
+            AfficheInfoBulle("Cotation :" & vbCr & "Pointer la position de la cote")
+            EntitésSélectionnées = New Collection
+            Voir(Cote1)
+            Exit Sub
+        End If
+
+        If Droite1.Visible Then
+            'Deuxième côté d'un angle
+            Nature = "Droite"
+            Rep = Repère(Nature, Où, Près, Sauf, Dans)
+            If Nature = "Rien" Then Exit Sub
+            A = Monter(Droite1, Dessin1.Matrice)
+            B = Monter(Géométrie(Rep), Dessin1.Matrice)
+            ' Parallel lines make no angle.
+            If (A.Pt1.X - A.Pt0.X) * (B.Pt1.Y - B.Pt0.Y) - (A.Pt1.Y - A.Pt0.Y) * (B.Pt1.X - B.Pt0.X) = 0 Then Exit Sub
+            O = Intersect2droites(A, B, Ici)
+            Cote1.Type = 32
+            Cote1.DroiteA = A
+            Cote1.DroiteB = B
+            Cote1.PointA = New Point3D(O.X, O.Y, 0)
+            Point2 = New Point3D(O.X, O.Y, 0)
+            AfficheInfoBulle("Cotation :" & vbCr & "Pointer la position de la cote")
+            Voir(Géométrie(Rep))
+            Exit Sub
+        End If
+
+        'Premier clic : ce qui est coté
+        Cote1 = New Cote With {.Text = "", .Format = FormatCote, .Police = Police, .TailleDesFlèches = TailleDesFlèches, .Visible = True, .Tag = CStr(Me.Tag)}
+        MnuCoteVerticale.Visible = False
+        MnuCoteHorizontale.Visible = False
+        MnuCoteOblique.Visible = False
+        EntitésSélectionnées = New Collection
+        Nature = "Point Origine Extrémité Centre Droite Cercle"
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        Select Case Nature
+            Case "Cercle"
+                Cercle1 = Géométrie(Rep)
+                Cercle1.Visible = True
+                Voir(Cercle1)
+            Case "Droite"
+                Droite1 = Géométrie(Rep)
+                Droite1.Visible = True
+                Sauf.Add(Rep)
+                Voir(Droite1)
+            Case Else
+                Où = New Coordonnées(X, Y, Z)
+                If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
+                Point1 = New Point3D(X, Y, Z)
+                Cote1.PointA = New Point3D(H, V, 0)
+                Voir(Point1)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' A text typed for the clicked place: the string (in capitals when Majuscule is set, each double
+    ''' quote made two single quotes) is written at (H, V) with the current Police and Alignement and
+    ''' the sheet's Tag. The mode becomes "Ajuster un texte", so the text follows the pointer until
+    ''' the button is released (Iédit is its place). An empty string writes nothing.
+    ''' </summary>
+    Private Sub Ecriture(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
+        Chaine = InputBox("Chaine de caractères à écrire", "TEXTE", "")
+        If Chaine = "" Then Exit Sub
+        Dim Ecrit As String = Chaine
+        If Majuscule Then Ecrit = UCase(Chaine)
+        Ecrit = Ecrit.Replace("""", "''")
+        Texte1 = New Texte(New Coordonnées(H, V, 0), Ecrit, CouleurParDéfaut, True, CStr(Me.Tag), Police, Alignement)
+        Géométrie.Add(Texte1)
+        Iédit = Géométrie.Count
+        PetitPoucet()
+        Mode = "Ajuster un texte"
+        EntitésSélectionnées = New Collection
+        Voir(Texte1)
+    End Sub
+
+    ''' <summary>
+    ''' "Editer texte": the text nearest the click becomes the one edited (Texte1 at Iédit; the one
+    ''' already in hand keeps its pending changes), it is put at (H, V) and written back at Iédit,
+    ''' ready for the drag ("Glisser/déposer un texte") that Bougée and Stopée carry on.
+    ''' </summary>
+    Private Sub ReplaceTexte(ByVal H As Double, ByVal V As Double)
+        Dim Nature As String = "Texte"
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        If Nature = "Texte" And Rep <> Iédit Then
+            Iédit = Rep
+            Texte1 = Géométrie(Rep)
+            Chaine = Texte1.Chaine
+        End If
+        If Iédit < 1 Or Iédit > Géométrie.Count Then Exit Sub
+        If Not TypeOf Géométrie(Iédit) Is Texte Then Exit Sub
+        Texte1.Position = New Coordonnées(H, V, 0)
+        Géométrie.Remove(Iédit)
+        If Iédit > Géométrie.Count Then Géométrie.Add(Texte1) Else Géométrie.Add(Texte1, , Iédit)
+        PetitPoucet()
+        EntitésSélectionnées = New Collection
+        Voir(Texte1)
+    End Sub
+
+    ''' <summary>
+    ''' "Editer cote": the dimension nearest the click becomes the one edited (Cote1 at Iédit; the
+    ''' one already in hand keeps its pending changes), its line and text are put through (H, V) and
+    ''' it is written back at Iédit, ready for the drag ("Glisser/déposer une cote") that Bougée and
+    ''' Stopée carry on.
+    ''' </summary>
+    Private Sub ReplaceCote(ByVal H As Double, ByVal V As Double)
+        Dim Nature As String = "Cote"
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        If Nature = "Cote" And Rep <> Iédit Then
+            Iédit = Rep
+            Cote1 = Géométrie(Rep)
+            OrientationCote = Cote1.Type
+        End If
+        If Iédit < 1 Or Iédit > Géométrie.Count Then Exit Sub
+        If Not TypeOf Géométrie(Iédit) Is Cote Then Exit Sub
+        Cote1.PointCote = New Point3D(H, V, 0)
+        Cote1.PointTexte = New Point3D(H, V, 0)
+        Géométrie.Remove(Iédit)
+        If Iédit > Géométrie.Count Then Géométrie.Add(Cote1) Else Géométrie.Add(Cote1, , Iédit)
+        PetitPoucet()
+        EntitésSélectionnées = New Collection
+        Voir(Cote1)
+    End Sub
+
+    ''' <summary>
+    ''' "Symbole". A click near the position of the symbol in hand (Symbole1, at Iédit), or near the
+    ''' end of one of its links, starts dragging it ("Edit position symbole", "Edit lien principal",
+    ''' "Edit lien référent", carried on by Bougée until Stopée). Any other click shows the drawing's
+    ''' symbols (Symboles), each in a Symbolisation control, and places at (H, V) a copy of the one
+    ''' clicked, with the sheet's Tag; it becomes the symbol in hand and can be dragged at once.
+    ''' </summary>
+    Private Sub Symboliser(ByVal H As Double, ByVal V As Double)
+        Dim Ici As New Coordonnées(H, V, 0)
+        Dim Lien As Collection
+        If Iédit > 0 And Iédit <= Géométrie.Count Then
+            If TypeOf Géométrie(Iédit) Is Symbole Then
+                If DistPP(Ici, New Coordonnées(Symbole1.Position.X, Symbole1.Position.Y, 0)) <= Près Then
+                    Mode = "Edit position symbole"
+                    Exit Sub
+                End If
+                For I As Integer = 1 To 2
+                    If I = 1 Then Lien = Symbole1.LienPrincipal Else Lien = Symbole1.LienRéférent
+                    If Not Lien Is Nothing Then
+                        If Lien.Count > 3 Then
+                            If Lien(1) And DistPP(Ici, Lien(4)) <= Près Then
+                                If I = 1 Then Mode = "Edit lien principal" Else Mode = "Edit lien référent"
+                                Exit Sub
+                            End If
+                        End If
+                    End If
+                Next I
+            End If
+        End If
+
+        'Choix du symbole parmi ceux de la figure
+        If Symboles.Count = 0 Then
+            MsgBox("Aucun symbole dans la figure", MsgBoxStyle.Information, "SYMBOLE")
+            Exit Sub
+        End If
+        Dim Choix As New Form
+        Dim Vignette As Symbolisation
+        Choix.Text = "SYMBOLES"
+        Choix.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow
+        Choix.StartPosition = FormStartPosition.CenterParent
+        Choix.AutoScroll = True
+        Symbole1 = New Symbole
+        For Each Modèle As Symbole In Symboles
+            Vignette = New Symbolisation(Modèle)
+            Vignette.Top = Choix.Controls.Count * Vignette.Height
+            Choix.Controls.Add(Vignette)
+            ' Its own MouseDown makes Symbole1 a copy of the symbol; this one then closes the choice.
+            AddHandler Vignette.PictureBox1.MouseDown, Sub() Choix.DialogResult = DialogResult.OK
+        Next Modèle
+        Choix.ClientSize = New Size(Choix.Controls(0).Width, Math.Min(Choix.Controls.Count, 6) * Choix.Controls(0).Height)
+        Choix.ShowDialog()
+        Choix.Dispose()
+        If Symbole1.Géométrie Is Nothing Then Exit Sub
+
+        Symbole1.Position = New Vecteur(H, V, 0)
+        Symbole1.Tag = CStr(Me.Tag)
+        Symbole1.Visible = True
+        Géométrie.Add(Symbole1)
+        Iédit = Géométrie.Count
+        PetitPoucet()
+        Mode = "Edit position symbole"
+        EntitésSélectionnées = New Collection
+        Voir(Symbole1)
     End Sub
 
     Private Sub Planche_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -541,9 +830,8 @@ Partial Public Class Planche
                         End If
                         MenuInitialise()
                     Case "Assembler une figure", "Ajouter/Supprimer", "Fusionner figures"
-                        ' Figure work is done in GéométrieNouvelle; its end, copying it back into
-                        ' Géométrie, belongs to the figure tools (issue "2D sheet: transforms, edits,
-                        ' figures…").
+                        ' The figure work, done in GéométrieNouvelle, goes back into Géométrie.
+                        ValiderFigure()
                 End Select
             Case Keys.Escape
                 MenuInitialise()

@@ -78,7 +78,7 @@ Partial Public Class Planche
                     Case "Vallevo.ModuleGéométrie+Bézier"
                         Dim CourbeTmp As ModuleGéométrie.Bézier = CType(ModuleGéométrie.Monter(G, Dessin1.Matrice, New ModuleGéométrie.Vecteur), ModuleGéométrie.Bézier)
                         A = New ModuleGéométrie.Droite(0, 1)
-                        For I As Integer = 1 To CourbeTmp.Lieu.Count
+                        For I As Integer = 1 To CourbeTmp.Lieu.Count - 1
                             A.Pt0 = CType(CourbeTmp.Lieu(I), ModuleGéométrie.Coordonnées)
                             A.Pt1 = CType(CourbeTmp.Lieu(I + 1), ModuleGéométrie.Coordonnées)
                             If P > A.Pt0.X And P < A.Pt1.X Or P > A.Pt1.X And P < A.Pt0.X Then

@@ -211,6 +211,21 @@ Partial Public Class Planche
         End If
     End Sub
     ''' <summary>
+    ''' Ends the figure work (Enter in "Assembler une figure", "Ajouter/Supprimer" or "Fusionner
+    ''' figures"): the working copy GéométrieNouvelle, where the new links were written, becomes
+    ''' Géométrie. The mode is left, so a second Enter commits nothing.
+    ''' </summary>
+    Private Sub ValiderFigure()
+        If GéométrieNouvelle.Count <> Géométrie.Count Then Exit Sub
+        Géométrie = GéométrieNouvelle
+        GéométrieNouvelle = New Collection
+        PetitPoucet()
+        Sauf = New Collection
+        Mode = ""
+        AfficheInfoBulle("")
+        Me.Refresh()
+    End Sub
+    ''' <summary>
     ''' Returns the smallest figure number from 1 up that no Point3D, Droite, Cercle, Bézier or
     ''' CourbeLT in Eléments uses as Lien. With Liens 0, 1, 2 and 4 it returns 3; with an empty
     ''' collection it returns 1.

@@ -226,7 +226,7 @@ Partial Public Class Planche
                 ' The selection is emptied before SélectionnerFigure runs, so nothing from an
                 ' earlier tool carries over.
                 EntitésSélectionnées = New Collection
-                If SélectionnerFigure() Then Mode = Mode
+                If SélectionnerFigure() Then EclaterFigure(FigureCourante)
 
             Case "Figure à Modifier"
                 ' Mode advances only when a figure was selected; the refresh and the copy below

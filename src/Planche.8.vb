@@ -363,6 +363,7 @@ FINDEFPOINT:
 			If EntitésSélectionnées(EntitésSélectionnées.Count).GetType.ToString = "Vallevo.ModuleGéométrie+Cote" Then EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
 		End If
 		
+		RangerEdité(Cote1)
 		Voir(Cote1)
 		
 	End Sub
@@ -373,6 +374,7 @@ FINDEFPOINT:
 		If EntitésSélectionnées.Count > 0 Then
 			If EntitésSélectionnées(EntitésSélectionnées.Count).GetType.ToString = "Vallevo.ModuleGéométrie+Cote" Then EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
 		End If
+		RangerEdité(Cote1)
 		Voir(Cote1)
 		
 	End Sub
@@ -383,6 +385,7 @@ FINDEFPOINT:
 		If EntitésSélectionnées.Count > 0 Then
 			If EntitésSélectionnées(EntitésSélectionnées.Count).GetType.ToString = "Vallevo.ModuleGéométrie+Cote" Then EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
 		End If
+		RangerEdité(Cote1)
 		Voir(Cote1)
 	End Sub
 	Private Sub MnuCotePolice_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCotePolice.Click
@@ -396,6 +399,7 @@ FINDEFPOINT:
 		Police = FontDialog1.Font
 		Cote1.Police = Police
 		EntitésSélectionnées = New Collection
+		RangerEdité(Cote1)
 		Voir(Cote1)
 		
 	End Sub
@@ -418,6 +422,7 @@ FINDEFPOINT:
 			Cote1.Text = ""
 			Cote1.Format = FormatCote
 			EntitésSélectionnées = New Collection
+			RangerEdité(Cote1)
 			Voir(Cote1)
 		End If
 		EdNombre.Dispose()
@@ -435,6 +440,7 @@ FINDEFPOINT:
 			TailleDesFlèches = CByte(EdValeur.Nombre)
 			Cote1.TailleDesFlèches = TailleDesFlèches
 			EntitésSélectionnées = New Collection
+			RangerEdité(Cote1)
 			Voir(Cote1)
 		End If
 		EdValeur.Dispose()
@@ -471,6 +477,7 @@ FINDEFPOINT:
 			Cote1.Text = ""
 		End If
 		EntitésSélectionnées = New Collection
+		RangerEdité(Cote1)
 		Voir(Cote1)
 		ET.Dispose()
 	End Sub
@@ -502,6 +509,7 @@ FINDEFPOINT:
 		' For example, 90 becomes 270. Applying it twice restores the original value.
 		Cote1.Valeur = 360 - Cote1.Valeur
 		EntitésSélectionnées = New Collection
+		RangerEdité(Cote1)
 		Voir(Cote1)
 	End Sub
 	Private Sub MnuTextePolice_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuTextePolice.Click
@@ -513,6 +521,7 @@ FINDEFPOINT:
 		Police = FontDialog1.Font
 		Texte1.Police = Police
 		EntitésSélectionnées = New Collection
+		RangerEdité(Texte1)
 		Voir(Texte1)
 		
 	End Sub
@@ -532,6 +541,7 @@ FINDEFPOINT:
 			Texte1.Chaine = Chaine
 		End If
 		EntitésSélectionnées = New Collection
+		RangerEdité(Texte1)
 		Voir(Texte1)
 	End Sub
 End Class

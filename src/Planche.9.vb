@@ -35,6 +35,7 @@ Partial Public Class Planche
                 Exit Sub
             End If
             Texte1.Couleur = ColorDialog1.Color
+            RangerEdité(Texte1)
             ' The sum (255-R)+(255-G)+(255-B) measures how far the colour is from white. For
             ' example, grey 170,170,170 gives 85*3 = 255 and draws the warning, while 169,169,169
             ' gives 258 and does not. The colour has already been stored, so this is only a
@@ -63,9 +64,59 @@ Partial Public Class Planche
                 Exit Sub
             End If
             Cote1.Couleur = ColorDialog1.Color
+            RangerEdité(Cote1)
             ' Same whiteness test as for texts: a distance from white below 256 draws the warning
             ' after the colour is stored.
             If 255 - Cote1.Couleur.R + (255 - Cote1.Couleur.G) + (255 - Cote1.Couleur.B) < 256 Then
+                MsgBox("Cette couleur claire n'est pas très adaptée pour un dessin sur fond blanc", _
+                MsgBoxStyle.Information, "ATTENTION")
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The colour of the line, circle, MiCô curve or Bézier curve being edited (Droite1, Cercle1,
+    ''' CourbeLT1 or Bézier1, after the modification menu the item belongs to), as for dimensions;
+    ''' the element is stored back at its place Iédit.
+    ''' </summary>
+    Private Sub MnuModifCouleur_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuModifDroiteCouleur.Click, MnuModifCercleCouleur.Click, MnuModifTalrovelCouleur.Click, MnuModifBézierCouleur.Click
+        Dim Edité As Object
+        If sender Is MnuModifDroiteCouleur Then
+            Edité = Droite1
+        ElseIf sender Is MnuModifCercleCouleur Then
+            Edité = Cercle1
+        ElseIf sender Is MnuModifTalrovelCouleur Then
+            Edité = CourbeLT1
+        Else
+            Edité = Bézier1
+        End If
+        AfficheInfoBulle("Modifier la couleur")
+        HelpProvider1.SetHelpKeyword(Me, "Couleur (modifier un élément en 2D)")
+        If Edité.Couleur.Equals(Drawing.Color.Empty) Then ' l'objet est hérité
+            ColorDialog1.Color = CouleurParDéfaut
+        Else
+            ColorDialog1.Color = Edité.Couleur
+        End If
+        If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If ColorDialog1.Color.Equals(CouleurPapier) Then
+                MsgBox("Il n'est pas judicieux d'utiliser cette couleur" & vbCr & _
+                "C'est la couleur du fond", MsgBoxStyle.Information, "ATTENTION")
+                Exit Sub
+            End If
+            Edité.Couleur = ColorDialog1.Color
+            If sender Is MnuModifDroiteCouleur Then
+                Droite1 = Edité
+            ElseIf sender Is MnuModifCercleCouleur Then
+                Cercle1 = Edité
+            ElseIf sender Is MnuModifTalrovelCouleur Then
+                CourbeLT1 = Edité
+            Else
+                Bézier1 = Edité
+            End If
+            RangerEdité(Edité)
+            EntitésSélectionnées = New Collection
+            Voir(Edité)
+            If 255 - Edité.Couleur.R + (255 - Edité.Couleur.G) + (255 - Edité.Couleur.B) < 256 Then
                 MsgBox("Cette couleur claire n'est pas très adaptée pour un dessin sur fond blanc", _
                 MsgBoxStyle.Information, "ATTENTION")
             End If
@@ -587,6 +638,7 @@ Partial Public Class Planche
         EntitésSélectionnées = New Collection
         Sauf = New Collection
         Contour = New Collection
+        Iédit = 0
         Point1 = New Point3D
         Point2 = New Point3D
         Point3 = New Point3D

@@ -28,6 +28,7 @@ Public Class Symbolisation
     Friend Sub New(ByVal S As Symbole)
         Me.New()
         Smb = S
+        Titre.Text = Smb.Nom
     End Sub
 #End Region
 

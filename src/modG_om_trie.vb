@@ -650,20 +650,20 @@ Suite1:
 
                     Crc1 = Monter(C, Dess1.Matrice, Nothing)
                     VcnDrt = New Vecteur(Drt.Pt0, Drt.Pt1)
-                    Pente = VcnDrt.Y / VcnDrt.X
-                    OrdOrigine = Drt.Pt0.Y - Pente * Drt.Pt0.X
-                    ' Substituting y = Pente·x + OrdOrigine into (x − Xc)² + (y − Yc)² = R² gives
-                    ' A·x² + B·x + C1 = 0 for the X of the crossing points.
-                    A = 1 + Pente ^ 2
-                    B = 2 * Pente * OrdOrigine - (2 * Crc1.Centre.X + 2 * Crc1.Centre.Y * Pente)
-                    C1 = OrdOrigine ^ 2 + Crc1.Centre.X ^ 2 + Crc1.Centre.Y ^ 2 - (2 * Crc1.Centre.Y * OrdOrigine + Crc1.Rayon ^ 2)
+                    ' The points of Drt are Pt0 + t·VcnDrt, with no slope, so a vertical line is
+                    ' handled too: putting them into (x − Xc)² + (y − Yc)² = R² gives
+                    ' A·t² + B·t + C1 = 0 for the parameters t of the crossing points.
+                    A = VcnDrt.X ^ 2 + VcnDrt.Y ^ 2
+                    B = 2 * (VcnDrt.X * (Drt.Pt0.X - Crc1.Centre.X) + VcnDrt.Y * (Drt.Pt0.Y - Crc1.Centre.Y))
+                    C1 = (Drt.Pt0.X - Crc1.Centre.X) ^ 2 + (Drt.Pt0.Y - Crc1.Centre.Y) ^ 2 - Crc1.Rayon ^ 2
 
                     Det = B ^ 2 - 4 * A * C1
 
                     If Det < 0 Then GoTo Suite2
 
-                    Pt1.X = (-B + Math.Sqrt(Det)) / (2 * A)
-                    Pt1.Y = Pente * Pt1.X + OrdOrigine
+                    Ya = (-B + Math.Sqrt(Det)) / (2 * A)
+                    Pt1.X = Drt.Pt0.X + Ya * VcnDrt.X
+                    Pt1.Y = Drt.Pt0.Y + Ya * VcnDrt.Y
                     ' Z is set to the drawing depth so the point lies in the contour's plane
                     ' before its angle and its parameter on Drt are measured.
                     Pt1.Z = Dess1.Profondeur
@@ -698,8 +698,9 @@ Suite4:                     If Upoint > Lst(Lst.Count) Then Lst.Add(Upoint)
 
                     End If
 
-                    Pt2.X = (-B - Math.Sqrt(Det)) / (2 * A)
-                    Pt2.Y = Pente * Pt2.X + OrdOrigine
+                    Ya = (-B - Math.Sqrt(Det)) / (2 * A)
+                    Pt2.X = Drt.Pt0.X + Ya * VcnDrt.X
+                    Pt2.Y = Drt.Pt0.Y + Ya * VcnDrt.Y
                     Pt2.Z = Dess1.Profondeur
                     Alpha = Crc1(Pt2)
 

@@ -1,0 +1,316 @@
+Option Strict Off
+
+'La planche 2D : cotes, textes, symboles, hachures, zones, centre de gravité ; segmenter, limiter, raccorder.
+Public Class Planche2DCotationTests
+
+    Private Shared Function NouvellePlanche() As Planche
+        Dim Fm As FeuilleMère = NouvelleFenêtre()
+        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
+        Application.DoEvents()
+        Return Filles(Of Planche)(Fm)(0)
+    End Function
+
+    'Le point de l'espace qui est en (H, V) sur la planche.
+    Private Shared Function Espace(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As Coordonnées
+        Return Replace(New Coordonnées(H, V, P.Dessin1.Profondeur), P.Dessin1.Matrice)
+    End Function
+
+    'Le pixel du point (H, V) de la planche, comme Dessin le calcule.
+    Private Shared Function Pixel(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As MouseEventArgs
+        Dim D As Dessin = P.Dessin1
+        Return New MouseEventArgs(MouseButtons.Left, 1, CInt(H * D.RapportGlobal + D.H0 + D.dH), CInt(D.V0 - (V * D.RapportGlobal + D.dV)), 0)
+    End Function
+
+    'Un clic en (H, V) : bouton enfoncé, puis relâché sans bouger.
+    Private Shared Sub Clic(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
+        Glisser(P, H, V, H, V)
+    End Sub
+
+    'Bouton enfoncé en (H0, V0), pointeur amené en (H1, V1), bouton relâché.
+    Private Shared Sub Glisser(ByVal P As Planche, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double)
+        Déclencher(P.Dessin1.PictureBox1, "OnMouseDown", Pixel(P, H0, V0))
+        If H1 <> H0 Or V1 <> V0 Then Déclencher(P.Dessin1.PictureBox1, "OnMouseMove", Pixel(P, H1, V1))
+        Déclencher(P.Dessin1.PictureBox1, "OnMouseUp", Pixel(P, H1, V1))
+        'La planche redessinée, comme l'écran entre deux clics (Dans suit les éléments ajoutés).
+        P.Dessin1.Refresh()
+    End Sub
+
+    Private Shared Sub Bouton(ByVal P As Planche, ByVal Tag As String)
+        For Each B As ToolBarButton In P.BarreOutils.Buttons
+            If CStr(B.Tag) = Tag Then Déclencher(P.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(B))
+        Next
+    End Sub
+
+    'Un outil du menu Modifier, ouvert comme par la souris.
+    Private Shared Sub Modifier(ByVal P As Planche, ByVal Outil As MenuItem)
+        Déclencher(P.MnuModifier, "OnSelect", EventArgs.Empty)
+        Outil.PerformClick()
+    End Sub
+
+    Private Shared Function Segment(ByVal P As Planche, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double) As Droite
+        Dim D As New Droite(0, 1)
+        D.Pt0 = Espace(P, H0, V0)
+        D.Pt1 = Espace(P, H1, V1)
+        Géométrie.Add(D)
+        Return D
+    End Function
+
+    'Les deux bouts d'une droite, vus sur la planche.
+    Private Shared Function Bouts(ByVal P As Planche, ByVal D As Droite) As PointF()
+        Dim A As Coordonnées = Déplace(D.Origine.Coor, P.Dessin1.Matrice), B As Coordonnées = Déplace(D.Extrémité.Coor, P.Dessin1.Matrice)
+        Return New PointF() {New PointF(A.X, A.Y), New PointF(B.X, B.Y)}
+    End Function
+
+    <Fact>
+    Public Sub LesCotesMesurentDeuxPointsUnCercleEtUnAngle()
+        Dim P As Planche = NouvellePlanche()
+        Géométrie.Add(New Point3D(Espace(P, 10, 10)))
+        Géométrie.Add(New Point3D(Espace(P, 40, 50)))
+        Dim Axe As New Droite(0, 1)
+        Axe.Pt0 = Espace(P, 100, 0)
+        Axe.Pt1 = Replace(New Coordonnées(100, 0, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
+        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, 120, 0))))
+        Segment(P, 0, -60, 100, -60)
+        Segment(P, 0, -60, 60, 0)
+        P.Dessin1.Refresh()
+        Bouton(P, "COTE")
+        'Entre deux points, horizontale, verticale puis oblique : le menu choisit le sens avant le clic qui place la cote.
+        For Each Sens As Object() In {New Object() {P.MnuCoteHorizontale, 11, 30.0}, New Object() {P.MnuCoteVerticale, 12, 40.0}, New Object() {P.MnuCoteOblique, 1, 50.0}}
+            Clic(P, 10, 10)
+            Clic(P, 40, 50)
+            Assert.True(P.MnuCoteHorizontale.Visible)
+            CType(Sens(0), MenuItem).PerformClick()
+            Clic(P, 25, 70)
+            Dim Ct As Cote = Assert.IsType(Of Cote)(Géométrie(Géométrie.Count))
+            Assert.Equal(CByte(Sens(1)), Ct.Type)
+            Assert.Equal(CDbl(Sens(2)), Ct.Valeur, 6)
+            Assert.Equal(25, Ct.PointCote.X, 1.0)
+            Assert.Equal(70, Ct.PointTexte.Y, 1.0)
+            Assert.Equal(CStr(P.Tag), Ct.Tag)
+            Assert.Equal("Cote", Mode)
+        Next
+        'Le diamètre d'un cercle, passant par le point de cote.
+        Clic(P, 100, 20)
+        Clic(P, 130, 30)
+        Dim Cc As Cote = Géométrie(Géométrie.Count)
+        Assert.Equal(3, Cc.Type)
+        Assert.Equal(40, Cc.Valeur, 6)
+        Assert.Equal(100, Cc.Cercle.Centre.X, 6)
+        'Un angle entre deux droites : celui des deux secteurs qui contient le clic.
+        Clic(P, 50, -60)
+        Clic(P, 30, -30)
+        Clic(P, 30, -50)
+        Dim Ca As Cote = Géométrie(Géométrie.Count)
+        Assert.Equal(32, Ca.Type)
+        Assert.Equal(45, Ca.Valeur, 6)
+        Clic(P, 50, -60)
+        Clic(P, 30, -30)
+        Clic(P, -20, -50)
+        Ca = Géométrie(Géométrie.Count)
+        Assert.Equal(135, Ca.Valeur, 6)
+        Assert.Equal(0, Ca.Cercle.Centre.X, 6)
+        Assert.Equal(-60, Ca.Cercle.Centre.Y, 6)
+        Assert.Equal(5 + 6, Géométrie.Count)
+    End Sub
+
+    <Fact>
+    Public Sub UnTexteSePlaceEtSeGlisseDeMêmeQuUneCote()
+        Dim P As Planche = NouvellePlanche()
+        Bouton(P, "TEXTE")
+        AuxDialogues(Sub(F As Form)
+                         For Each C As Control In F.Controls
+                             If TypeOf C Is TextBox Then C.Text = "Vue de ""face"""
+                         Next
+                         F.DialogResult = DialogResult.OK
+                     End Sub)
+        'Le texte est écrit au clic et suit le pointeur tant que le bouton reste enfoncé.
+        Glisser(P, 20, 80, 30, 90)
+        Dim T As Texte = Assert.IsType(Of Texte)(Géométrie(Géométrie.Count))
+        Assert.Equal("Vue de ''face''", T.Chaine)
+        Assert.Equal(30, T.Position.X, 1.0)
+        Assert.Equal(90, T.Position.Y, 1.0)
+        Assert.Equal(CStr(P.Tag), T.Tag)
+        Assert.Same(Police, T.Police)
+        Assert.Equal("Texte", Mode)
+        'Editer : le texte cliqué se glisse ailleurs, à sa place dans la géométrie.
+        Dim Ct As New Cote With {.Type = 11, .PointA = New Point3D(-80, 0, 0), .PointB = New Point3D(-20, 0, 0), .PointCote = New Point3D(-50, 20, 0),
+                                 .PointTexte = New Point3D(-50, 20, 0), .Valeur = 60, .Format = "0", .Visible = True, .Tag = CStr(P.Tag)}
+        Géométrie.Add(Ct)
+        Géométrie.Add(New Point3D(Espace(P, 60, -60)))
+        P.Dessin1.Refresh()
+        Modifier(P, P.MnuModifierEditer)
+        Clic(P, 30, 90)
+        Assert.Equal("Editer texte", Mode)
+        Glisser(P, 31, 89, -40, 60)
+        Assert.Equal("Editer texte", Mode)
+        T = Géométrie(1)
+        Assert.Equal(-40, T.Position.X, 1.0)
+        Assert.Equal(60, T.Position.Y, 1.0)
+        'Une cote glissée : sa ligne et son texte passent par le point lâché, sa mesure reste.
+        P.MnuModifierEditer.PerformClick()
+        Clic(P, -50, 20)
+        Assert.Equal("Editer cote", Mode)
+        Glisser(P, -50, 21, -50, 40)
+        Assert.Equal(3, Géométrie.Count)
+        Ct = Géométrie(2)
+        Assert.Equal(40, Ct.PointCote.Y, 1.0)
+        Assert.Equal(40, Ct.PointTexte.Y, 1.0)
+        Assert.Equal(60, Ct.Valeur)
+    End Sub
+
+    <Fact>
+    Public Sub UnSymboleDeLaFigureSePlaceSurLaPlanche()
+        Dim P As Planche = NouvellePlanche()
+        Dim D As New Droite(0, 1)
+        D.Pt1 = New Coordonnées(10, 5, 0)
+        Dim Modèle As New Symbole With {.Nom = "Vanne", .Géométrie = New Collection, .Ecritures = New Collection, .Xmax = 10, .Ymax = 5, .Visible = True}
+        Modèle.Géométrie.Add(D)
+        Symboles = New Collection
+        Symboles.Add(Modèle)
+        Dim Noms As New List(Of String)
+        Bouton(P, "SYMBOLE")
+        AuxDialogues(Sub(F As Form)
+                         For Each S As Symbolisation In F.Controls
+                             Noms.Add(S.Titre.Text)
+                             Cliquer(S.PictureBox1, 5, 5)
+                         Next
+                     End Sub)
+        Clic(P, 40, -30)
+        Assert.Equal({"Vanne"}, Noms)
+        Dim Sb As Symbole = Assert.IsType(Of Symbole)(Géométrie(Géométrie.Count))
+        Assert.Equal("Vanne", Sb.Nom)
+        Assert.Equal(1, Sb.Géométrie.Count)
+        Assert.NotSame(Modèle.Géométrie, Sb.Géométrie)
+        Assert.Equal(40, Sb.Position.X, 1.0)
+        Assert.Equal(-30, Sb.Position.Y, 1.0)
+        Assert.Equal(CStr(P.Tag), Sb.Tag)
+        'Un clic sur sa position le reprend pour le déplacer, sans en placer un autre.
+        Glisser(P, 40, -30, 50, -20)
+        Assert.Equal(1, Géométrie.Count)
+        Sb = Géométrie(1)
+        Assert.Equal(50, Sb.Position.X, 1.0)
+        Assert.Equal("Symbole", Mode)
+    End Sub
+
+    <Fact>
+    Public Sub UnContourFerméDevientZoneDonneSonCentreDeGravitéEtSeHachure()
+        Dim P As Planche = NouvellePlanche()
+        Segment(P, 10, 10, 70, 10) : Segment(P, 70, 10, 70, 50) : Segment(P, 70, 50, 10, 50) : Segment(P, 10, 50, 10, 10)
+        P.Dessin1.Refresh()
+        Dim Contourer As Action = Sub()
+                                      Clic(P, 40, 10) : Clic(P, 70, 30) : Clic(P, 40, 50) : Clic(P, 10, 30)
+                                      Touche(P, Keys.Enter)
+                                  End Sub
+        'Une zone de la couleur choisie.
+        Bouton(P, "ZONE")
+        AuxDialogues(Sub(F As Form)
+                         P.ColorDialog1.Color = Color.Red
+                         F.DialogResult = DialogResult.OK
+                     End Sub)
+        P.MnuZoneCouleur.PerformClick()
+        Contourer()
+        Dim Zn As Zone = Assert.IsType(Of Zone)(Géométrie(5))
+        Assert.Equal(Color.Red.ToArgb, Zn.Couleur.ToArgb)
+        Assert.Equal(CStr(P.Tag), Zn.Tag)
+        Assert.Equal(5, Zn.Contour.Count)
+        'Le centre de gravité du rectangle.
+        P.MnuPointCentreGravité.PerformClick()
+        Contourer()
+        Dim G As Point3D = Assert.IsType(Of Point3D)(Géométrie(6))
+        Dim Gv As Coordonnées = Déplace(G.Coor, P.Dessin1.Matrice)
+        Assert.Equal(40, Gv.X, 1 / P.Dessin1.EchDessin)
+        Assert.Equal(30, Gv.Y, 0.001)
+        'Hachures à 30° espacées de 3 : les traits, parallèles, restent dans le rectangle.
+        P.MnuHachures.PerformClick()
+        AuxDialogues(Sub(F As Form)
+                         Dim O As OptionsHachures = F
+                         O.RadioButton4.Checked = True
+                         O.Ecartement.Value = 3
+                         F.DialogResult = DialogResult.OK
+                     End Sub, Fermer(DialogResult.OK))
+        Contourer()
+        Assert.True(Géométrie.Count > 10)
+        Dim Ecarts As New List(Of Double)
+        For I As Integer = 7 To Géométrie.Count
+            Dim B As PointF() = Bouts(P, Géométrie(I))
+            Assert.Equal(30, Math.Atan2(B(1).Y - B(0).Y, B(1).X - B(0).X) * 180 / Math.PI, 0.01)
+            For Each Pt As PointF In B
+                Assert.InRange(Pt.X, 9.99, 70.01)
+                Assert.InRange(Pt.Y, 9.99, 50.01)
+            Next
+            'La distance de chaque trait à la droite de pente 30° passant par l'origine.
+            Ecarts.Add(B(0).Y * Math.Cos(Math.PI / 6) - B(0).X * Math.Sin(Math.PI / 6))
+        Next
+        Ecarts.Sort()
+        For I As Integer = 1 To Ecarts.Count - 1
+            Assert.Equal(3 / P.Dessin1.EchDessin, Ecarts(I) - Ecarts(I - 1), 0.001)
+        Next
+        'Un disque hachuré de traits verticaux (un angle qu'aucun bouton du dialogue ne change) : chaque trait va d'un bord à l'autre.
+        Dim Axe As New Droite(0, 1)
+        Axe.Pt0 = Espace(P, 110, 30)
+        Axe.Pt1 = Replace(New Coordonnées(110, 30, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
+        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, 125, 30))))
+        Dim N As Integer = Géométrie.Count
+        P.Dessin1.Refresh()
+        AngleHachures = Math.PI / 2
+        AuxDialogues(Sub(F As Form)
+                         'Aucun angle coché : l'angle en cours est gardé.
+                         Dim O As OptionsHachures = F
+                         For Each R As RadioButton In {O.RadioButton1, O.RadioButton2, O.RadioButton3, O.RadioButton4, O.RadioButton5, O.RadioButton6}
+                             R.Checked = False
+                         Next
+                         F.DialogResult = DialogResult.OK
+                     End Sub, Fermer(DialogResult.OK))
+        Clic(P, 110, 45)
+        Touche(P, Keys.Enter)
+        AngleHachures = Math.PI / 4
+        Assert.InRange(Géométrie.Count - N, 8, 10)
+        For I As Integer = N + 1 To Géométrie.Count
+            Dim B As PointF() = Bouts(P, Géométrie(I))
+            Assert.Equal(B(0).X, B(1).X, 0.001)
+            For Each Pt As PointF In B
+                Assert.Equal(15, Math.Sqrt((Pt.X - 110) ^ 2 + (Pt.Y - 30) ^ 2), 0.001)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub UneDroiteSeCoupeSeLimiteEtSeRaccorde()
+        Dim P As Planche = NouvellePlanche()
+        Segment(P, -80, -40, -20, -40)
+        Géométrie.Add(New Point3D(Espace(P, -50, -40)))
+        Segment(P, 0, -40, 60, -40)
+        Segment(P, 40, -70, 40, -10)
+        Segment(P, 100, -80, 160, -80)
+        Segment(P, 100, -80, 100, -20)
+        P.Dessin1.Refresh()
+        'Coupée au point : deux droites, celle du premier clic à sa place.
+        Modifier(P, P.MnuModifierSegmenter)
+        Clic(P, -70, -40)
+        Clic(P, -50, -40)
+        Assert.Equal(New PointF() {New PointF(-80, -40), New PointF(-50, -40)}, Bouts(P, Géométrie(1)))
+        Assert.Equal(New PointF() {New PointF(-50, -40), New PointF(-20, -40)}, Bouts(P, Géométrie(7)))
+        'Limitée à la droite qui la croise, du côté cliqué.
+        Modifier(P, P.MnuModifierLimiter)
+        Clic(P, 10, -40)
+        Clic(P, 40, -20)
+        Assert.Equal(New PointF() {New PointF(0, -40), New PointF(40, -40)}, Bouts(P, Géométrie(3)))
+        'Deux droites raccordées par un arc du rayon tapé.
+        Modifier(P, P.MnuModifierRaccorder)
+        AuxDialogues(Sub(F As Form)
+                         CType(F, EditeurLongueur).Nombre = 10
+                         F.DialogResult = DialogResult.OK
+                     End Sub)
+        Clic(P, 140, -80)
+        Clic(P, 100, -40)
+        Assert.Equal(New PointF() {New PointF(110, -80), New PointF(160, -80)}, Bouts(P, Géométrie(5)))
+        Assert.Equal(New PointF() {New PointF(100, -70), New PointF(100, -20)}, Bouts(P, Géométrie(6)))
+        Dim Arc As Cercle = Assert.IsType(Of Cercle)(Géométrie(8))
+        Assert.Equal(10, Arc.Rayon, 6)
+        Assert.Equal(Math.PI / 2, Math.Abs(Arc.Alpha1 - Arc.Alpha0), 6)
+        Dim C As Coordonnées = Déplace(Arc.Centre.Coor, P.Dessin1.Matrice)
+        Assert.Equal(110, C.X, 6)
+        Assert.Equal(-70, C.Y, 6)
+    End Sub
+
+End Class
