@@ -617,8 +617,8 @@ Public Class Dessin
     Private Function DessineCercle3(ByVal Crc As ModuleGéométrie.Cercle, ByVal Graphique As Graphics, ByVal _
         Sélection As Boolean) As Boolean
 
-        Dim Pn As New Pen(Crc.Couleur), Rc As Double
-        Dim FH1, FV1, FH2, FV2, W0, W1, S(), VSp() As Single, I, N As Integer
+        Dim Pn As New Pen(Crc.Couleur), Tracer As Boolean
+        Dim N As Integer
         Dim Blc, Nrm As ModuleGéométrie.Coordonnées, Pts() As PointF
 
         'Un cercle sans rayon n'a pas de points à tracer
@@ -626,104 +626,19 @@ Public Class Dessin
         N = Crc.Points.Count
         If N < 2 Then Exit Function
 
-        'bloc servant à ajuster proprement la largeur de trait
-
-        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-            Pn.Width = Crc.Largeur * 0.1 * Zoom * EchEcran
-        Else
-            Pn.Width = Round(Crc.Largeur * 0.1 * Zoom * EchEcran)
-        End If
-
-        If Crc.Style Is Nothing Then
-            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
-        Else
-            ReDim S(UBound(Crc.Style))
-
-            For I = 0 To UBound(Crc.Style)
-                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-                    S(I) = Crc.Style(I) / Pn.Width
-                Else
-
-                    S(I) = EchEcran * Crc.Style(I) * Zoom
-                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
-                End If
-            Next I
-            Pn.DashPattern = S
-        End If
+        RègleTrait(Pn, Crc.Largeur, Crc.Style, Graphique)
 
         ' The circle lies in the sheet when its centre is at Profondeur and its normal, row 2 of
         ' its Matrice, is seen along the depth axis: the same test as ListeEffacés.
         Blc = ModuleGéométrie.Déplace(Crc.Centre.Coor, Matrice, Nothing)
         Nrm = ModuleGéométrie.Déplace(New ModuleGéométrie.Coordonnées(Crc.Matrice(2, 0), Crc.Matrice(2, 1), Crc.Matrice(2, 2)), Matrice, Nothing)
 
-        If Abs(Blc.Z - Me.Profondeur) > 0.000001 Or Abs(Nrm.X) > 0.000001 Or Abs(Nrm.Y) > 0.000001 Then
-
-            DessineCercle3 = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
-                'a l'impression on ne trace rien
-                Exit Function
-            End If
-            Pn.Color = ModuleGlobal.CouleurEffacé
-            Pn.Width = Zoom
-            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
-            Pn.DashPattern = VSp
-
-        Else
-            DessineCercle3 = True
-        End If
-
-        If Not Crc.Visible Then
-
-            DessineCercle3 = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-                'a l'impression on ne trace rien
-                Exit Function
-            ElseIf ModuleGlobal.VoirEffacés Then
-                Pn.Color = ModuleGlobal.CouleurEffacé
-            Else
-                Exit Function
-            End If
-
-        End If
-
-        If ModuleGlobal.Mode = "Assembler une figure" And Crc.Lien > 0 Then
-            DessineCercle3 = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Eclater une figure" And Crc.Lien = 0 Then
-            DessineCercle3 = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Figure à Modifier" And Crc.Lien = 0 Then
-            DessineCercle3 = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Crc.Lien = ModuleGlobal.FigureCourante And Crc.Lien > 0 Then
-            DessineCercle3 = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Figure à fusionner" And Crc.Lien = 0 Then
-            DessineCercle3 = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Fusionner figures" And (Crc.Lien = 0 Or Crc.Lien = ModuleGlobal.FigureCourante) Then
-            DessineCercle3 = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If Sélection Then Pn.Color = Color.Red
+        DessineCercle3 = ÉtatDuTracé(Pn, Abs(Blc.Z - Me.Profondeur) > 0.000001 Or Abs(Nrm.X) > 0.000001 Or Abs(Nrm.Y) > 0.000001, _
+            Crc.Visible, Crc.Lien, Graphique, Sélection, Tracer)
+        If Not Tracer Then Exit Function
 
         'Le cercle est tracé par ses points d'affichage ramenés dans la visée courante
-        ReDim Pts(N - 1)
-        For I = 1 To N
-            Blc = ModuleGéométrie.Déplace(Crc.Points(I), Matrice, Nothing)
-            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
-        Next I
+        Pts = PointsÉcran(Crc.Points)
 
         Graphique.DrawLines(Pn, Pts)
 
@@ -734,17 +649,7 @@ Public Class Dessin
             Graphique.DrawEllipse(Pn, New RectangleF(Pts(0).X - 3, Pts(0).Y - 3, 6, 6))
 
             ' The arrow head at Alpha1 follows the last chord, as DessineDroite does at u1.
-            FH1 = Pts(N - 2).X
-            FV1 = Pts(N - 2).Y
-            FH2 = Pts(N - 1).X
-            FV2 = Pts(N - 1).Y
-            Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
-            W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
-            W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
-            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
-            W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
-            W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
-            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+            DessinePointe(Pn, Graphique, Pts(N - 2), Pts(N - 1))
 
         End If
 
@@ -755,116 +660,24 @@ Public Class Dessin
     Private Function DessineCourbeBézier(ByVal Bz As ModuleGéométrie.Bézier, ByVal Graphique As Graphics, ByVal _
         Sélection As Boolean) As Boolean
 
-        Dim Pn As New Pen(Bz.Couleur), Rc As Double
-        Dim FH1, FV1, FH2, FV2, W0, W1, S(), VSp() As Single, I, N As Integer
-        Dim Blc As ModuleGéométrie.Coordonnées, Pts() As PointF, Dedans As Boolean
+        Dim Pn As New Pen(Bz.Couleur), Tracer As Boolean
+        Dim S() As Single, I, N As Integer
+        Dim Blc As ModuleGéométrie.Coordonnées, Pts() As PointF
 
         'Une courbe non validée n'a pas de lieu à tracer
         If Bz.Lieu Is Nothing Then Exit Function
         N = Bz.Lieu.Count
         If N < 2 Then Exit Function
 
-        'bloc servant à ajuster proprement la largeur de trait
-
-        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-            Pn.Width = Bz.Largeur * 0.1 * Zoom * EchEcran
-        Else
-            Pn.Width = Round(Bz.Largeur * 0.1 * Zoom * EchEcran)
-        End If
-
-        If Bz.Style Is Nothing Then
-            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
-        Else
-            ReDim S(UBound(Bz.Style))
-
-            For I = 0 To UBound(Bz.Style)
-                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-                    S(I) = Bz.Style(I) / Pn.Width
-                Else
-
-                    S(I) = EchEcran * Bz.Style(I) * Zoom
-                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
-                End If
-            Next I
-            Pn.DashPattern = S
-        End If
+        RègleTrait(Pn, Bz.Largeur, Bz.Style, Graphique)
 
         ' The curve lies in the sheet when every control point is at Profondeur, as ListeEffacés
         ' tests it.
-        Dedans = True
-        For I = 1 To Bz.Réseau.Count
-            Blc = ModuleGéométrie.Déplace(Bz.Réseau(I), Matrice, Nothing)
-            If Abs(Blc.Z - Me.Profondeur) > 0.000001 Then Dedans = False
-        Next I
-
-        If Not Dedans Then
-
-            DessineCourbeBézier = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
-                'a l'impression on ne trace rien
-                Exit Function
-            End If
-            Pn.Color = ModuleGlobal.CouleurEffacé
-            Pn.Width = Zoom
-            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
-            Pn.DashPattern = VSp
-
-        Else
-            DessineCourbeBézier = True
-        End If
-
-        If Not Bz.Visible Then
-
-            DessineCourbeBézier = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-                'a l'impression on ne trace rien
-                Exit Function
-            ElseIf ModuleGlobal.VoirEffacés Then
-                Pn.Color = ModuleGlobal.CouleurEffacé
-            Else
-                Exit Function
-            End If
-
-        End If
-
-        If ModuleGlobal.Mode = "Assembler une figure" And Bz.Lien > 0 Then
-            DessineCourbeBézier = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Eclater une figure" And Bz.Lien = 0 Then
-            DessineCourbeBézier = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Figure à Modifier" And Bz.Lien = 0 Then
-            DessineCourbeBézier = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Bz.Lien = ModuleGlobal.FigureCourante And Bz.Lien > 0 Then
-            DessineCourbeBézier = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Figure à fusionner" And Bz.Lien = 0 Then
-            DessineCourbeBézier = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Fusionner figures" And (Bz.Lien = 0 Or Bz.Lien = ModuleGlobal.FigureCourante) Then
-            DessineCourbeBézier = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If Sélection Then Pn.Color = Color.Red
+        DessineCourbeBézier = ÉtatDuTracé(Pn, Not DansLaFeuille(Bz.Réseau), Bz.Visible, Bz.Lien, Graphique, Sélection, Tracer)
+        If Not Tracer Then Exit Function
 
         'La courbe est tracée par les points de son lieu ramenés dans la visée courante
-        ReDim Pts(N - 1)
-        For I = 1 To N
-            Blc = ModuleGéométrie.Déplace(Bz.Lieu(I), Matrice, Nothing)
-            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
-        Next I
+        Pts = PointsÉcran(Bz.Lieu)
 
         Graphique.DrawLines(Pn, Pts)
 
@@ -874,17 +687,7 @@ Public Class Dessin
             Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
             Graphique.DrawEllipse(Pn, New RectangleF(Pts(0).X - 3, Pts(0).Y - 3, 6, 6))
 
-            FH1 = Pts(N - 2).X
-            FV1 = Pts(N - 2).Y
-            FH2 = Pts(N - 1).X
-            FV2 = Pts(N - 1).Y
-            Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
-            W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
-            W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
-            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
-            W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
-            W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
-            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+            DessinePointe(Pn, Graphique, Pts(N - 2), Pts(N - 1))
 
             'Le polygone de contrôle (Réseau) est ajouté en trait mixte
             ' A style array still at its zero default cannot make a dash pattern; the polygon is then
@@ -917,9 +720,9 @@ Public Class Dessin
     Private Function dessineCourbeLT(ByVal Crb As ModuleGéométrie.CourbeLT, ByVal Graphique As Graphics, ByVal _
         Sélection As Boolean) As Boolean
 
-        Dim Pn As New Pen(Crb.Couleur), Rc As Double
-        Dim FH1, FV1, FH2, FV2, W0, W1, S(), VSp() As Single, I, N As Integer
-        Dim Blc, T As ModuleGéométrie.Coordonnées, Pts() As PointF, Dedans As Boolean
+        Dim Pn As New Pen(Crb.Couleur), Tracer As Boolean
+        Dim FH1, FV1 As Single, I, N As Integer
+        Dim Blc, T As ModuleGéométrie.Coordonnées, Pts() As PointF
         Dim Tg As ModuleGéométrie.Droite
 
         'Une courbe non validée n'a pas de points à tracer
@@ -927,107 +730,15 @@ Public Class Dessin
         N = Crb.Points.Count
         If N < 2 Then Exit Function
 
-        'bloc servant à ajuster proprement la largeur de trait
-
-        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-            Pn.Width = Crb.Largeur * 0.1 * Zoom * EchEcran
-        Else
-            Pn.Width = Round(Crb.Largeur * 0.1 * Zoom * EchEcran)
-        End If
-
-        If Crb.Style Is Nothing Then
-            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
-        Else
-            ReDim S(UBound(Crb.Style))
-
-            For I = 0 To UBound(Crb.Style)
-                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-                    S(I) = Crb.Style(I) / Pn.Width
-                Else
-
-                    S(I) = EchEcran * Crb.Style(I) * Zoom
-                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
-                End If
-            Next I
-            Pn.DashPattern = S
-        End If
+        RègleTrait(Pn, Crb.Largeur, Crb.Style, Graphique)
 
         ' The curve lies in the sheet when every point of its Lieu is at Profondeur, as
         ' ListeEffacés tests it.
-        Dedans = True
-        For I = 1 To Crb.Lieu.Count
-            Blc = ModuleGéométrie.Déplace(Crb.Lieu(I), Matrice, Nothing)
-            If Abs(Blc.Z - Me.Profondeur) > 0.000001 Then Dedans = False
-        Next I
-
-        If Not Dedans Then
-
-            dessineCourbeLT = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
-                'a l'impression on ne trace rien
-                Exit Function
-            End If
-            Pn.Color = ModuleGlobal.CouleurEffacé
-            Pn.Width = Zoom
-            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
-            Pn.DashPattern = VSp
-
-        Else
-            dessineCourbeLT = True
-        End If
-
-        If Not Crb.Visible Then
-
-            dessineCourbeLT = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
-                'a l'impression on ne trace rien
-                Exit Function
-            ElseIf ModuleGlobal.VoirEffacés Then
-                Pn.Color = ModuleGlobal.CouleurEffacé
-            Else
-                Exit Function
-            End If
-
-        End If
-
-        If ModuleGlobal.Mode = "Assembler une figure" And Crb.Lien > 0 Then
-            dessineCourbeLT = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Eclater une figure" And Crb.Lien = 0 Then
-            dessineCourbeLT = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Figure à Modifier" And Crb.Lien = 0 Then
-            dessineCourbeLT = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Crb.Lien = ModuleGlobal.FigureCourante And Crb.Lien > 0 Then
-            dessineCourbeLT = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Figure à fusionner" And Crb.Lien = 0 Then
-            dessineCourbeLT = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If ModuleGlobal.Mode = "Fusionner figures" And (Crb.Lien = 0 Or Crb.Lien = ModuleGlobal.FigureCourante) Then
-            dessineCourbeLT = False
-            Pn.Color = ModuleGlobal.CouleurEffacé
-        End If
-
-        If Sélection Then Pn.Color = Color.Red
+        dessineCourbeLT = ÉtatDuTracé(Pn, Not DansLaFeuille(Crb.Lieu), Crb.Visible, Crb.Lien, Graphique, Sélection, Tracer)
+        If Not Tracer Then Exit Function
 
         'La courbe est tracée par ses points d'affichage ramenés dans la visée courante
-        ReDim Pts(N - 1)
-        For I = 1 To N
-            Blc = ModuleGéométrie.Déplace(Crb.Points(I), Matrice, Nothing)
-            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
-        Next I
+        Pts = PointsÉcran(Crb.Points)
 
         Graphique.DrawLines(Pn, Pts)
 
@@ -1036,17 +747,7 @@ Public Class Dessin
             Pn.Width = 0
             Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
 
-            FH1 = Pts(N - 2).X
-            FV1 = Pts(N - 2).Y
-            FH2 = Pts(N - 1).X
-            FV2 = Pts(N - 1).Y
-            Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
-            W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
-            W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
-            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
-            W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
-            W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
-            Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+            DessinePointe(Pn, Graphique, Pts(N - 2), Pts(N - 1))
 
             'Les points de passage sont marqués d'un rond
             For I = 1 To Crb.Lieu.Count
@@ -1084,6 +785,175 @@ Public Class Dessin
         Pn.Dispose()
 
     End Function
+
+    ''' <summary>
+    ''' The pen width and dashes of an element drawn by its points (DessineCercle3,
+    ''' DessineCourbeBézier, dessineCourbeLT), from its Largeur and Style, as DessineDroite sets a
+    ''' line's.
+    ''' </summary>
+    Private Sub RègleTrait(ByVal Pn As Pen, ByVal Largeur As Single, ByVal Style() As Single, ByVal Graphique As Graphics)
+
+        Dim S() As Single, I As Integer
+
+        'bloc servant à ajuster proprement la largeur de trait
+
+        If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+            Pn.Width = Largeur * 0.1 * Zoom * EchEcran
+        Else
+            Pn.Width = Round(Largeur * 0.1 * Zoom * EchEcran)
+        End If
+
+        If Style Is Nothing Then
+            Pn.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
+        Else
+            ReDim S(UBound(Style))
+
+            For I = 0 To UBound(Style)
+                If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                    S(I) = Style(I) / Pn.Width
+                Else
+
+                    S(I) = EchEcran * Style(I) * Zoom
+                    If Pn.Width > 1 Then S(I) = S(I) / Pn.Width
+                End If
+            Next I
+            Pn.DashPattern = S
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' The pen colour of an element drawn by its points, as DessineDroite sets a line's: out of the
+    ''' sheet (HorsFeuille) dashed in CouleurEffacé, hidden in CouleurEffacé, greyed by the figure
+    ''' modes, red when selected. Tracer is False when there is nothing to draw (out of the sheet
+    ''' without Voir3D, hidden without VoirEffacés, either when printing). The result is what the
+    ''' drawing function returns: True only for an element in the sheet, visible and not greyed.
+    ''' </summary>
+    Private Function ÉtatDuTracé(ByVal Pn As Pen, ByVal HorsFeuille As Boolean, ByVal Visible As Boolean, ByVal Lien As Long, _
+        ByVal Graphique As Graphics, ByVal Sélection As Boolean, ByRef Tracer As Boolean) As Boolean
+
+        Dim VSp() As Single
+
+        Tracer = False
+
+        If HorsFeuille Then
+
+            ÉtatDuTracé = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not ModuleGlobal.Voir3D Then
+                'a l'impression on ne trace rien
+                Exit Function
+            End If
+            Pn.Color = ModuleGlobal.CouleurEffacé
+            Pn.Width = Zoom
+            VSp = {EchEcran * ModuleGlobal.StylePointillé(0), EchEcran * ModuleGlobal.StylePointillé(1)}
+            Pn.DashPattern = VSp
+
+        Else
+            ÉtatDuTracé = True
+        End If
+
+        If Not Visible Then
+
+            ÉtatDuTracé = False
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Then
+                'a l'impression on ne trace rien
+                Exit Function
+            ElseIf ModuleGlobal.VoirEffacés Then
+                Pn.Color = ModuleGlobal.CouleurEffacé
+            Else
+                Exit Function
+            End If
+
+        End If
+
+        If ModuleGlobal.Mode = "Assembler une figure" And Lien > 0 Then
+            ÉtatDuTracé = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Eclater une figure" And Lien = 0 Then
+            ÉtatDuTracé = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à Modifier" And Lien = 0 Then
+            ÉtatDuTracé = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Ajouter/Supprimer" And Not Lien = ModuleGlobal.FigureCourante And Lien > 0 Then
+            ÉtatDuTracé = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Figure à fusionner" And Lien = 0 Then
+            ÉtatDuTracé = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If ModuleGlobal.Mode = "Fusionner figures" And (Lien = 0 Or Lien = ModuleGlobal.FigureCourante) Then
+            ÉtatDuTracé = False
+            Pn.Color = ModuleGlobal.CouleurEffacé
+        End If
+
+        If Sélection Then Pn.Color = Color.Red
+
+        Tracer = True
+
+    End Function
+
+    ''' <summary>
+    ''' True when every point of Points, brought into the current view, is at Profondeur: the test
+    ''' ListeEffacés makes for a curve.
+    ''' </summary>
+    Private Function DansLaFeuille(ByVal Points As Collection) As Boolean
+
+        Dim Blc As ModuleGéométrie.Coordonnées, I As Integer
+
+        DansLaFeuille = True
+        For I = 1 To Points.Count
+            Blc = ModuleGéométrie.Déplace(Points(I), Matrice, Nothing)
+            If Abs(Blc.Z - Me.Profondeur) > 0.000001 Then DansLaFeuille = False
+        Next I
+
+    End Function
+
+    ''' <summary>
+    ''' The points of a collection of Coordonnées brought into the current view, in screen units.
+    ''' </summary>
+    Private Function PointsÉcran(ByVal Points As Collection) As PointF()
+
+        Dim Blc As ModuleGéométrie.Coordonnées, I As Integer, Pts(Points.Count - 1) As PointF
+
+        For I = 1 To Points.Count
+            Blc = ModuleGéométrie.Déplace(Points(I), Matrice, Nothing)
+            Pts(I - 1) = New PointF(Blc.X * Me.RapportGlobal + Me.H0 + Me.dH, Me.V0 - (Blc.Y * Me.RapportGlobal + Me.dV))
+        Next I
+        Return Pts
+
+    End Function
+
+    ''' <summary>
+    ''' The arrow head DessineDroite draws at u1, here at Bout, following the chord from Avant: it
+    ''' reaches back 3.46·TailleDesPoints along it and spreads TailleDesPoints to each side.
+    ''' </summary>
+    Private Sub DessinePointe(ByVal Pn As Pen, ByVal Graphique As Graphics, ByVal Avant As PointF, ByVal Bout As PointF)
+
+        Dim FH1, FV1, FH2, FV2, W0, W1 As Single, Rc As Double
+
+        FH1 = Avant.X
+        FV1 = Avant.Y
+        FH2 = Bout.X
+        FV2 = Bout.Y
+        Rc = Sqrt((FH2 - FH1) ^ 2 + (FV2 - FV1) ^ 2)
+        W0 = FH2 - (3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1))
+        W1 = FV2 - 3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1)
+        Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+        W0 = FH2 - 3.46 * TailleDesPoints / Rc * (FH2 - FH1) + TailleDesPoints / Rc * (FV2 - FV1)
+        W1 = FV2 - (3.46 * TailleDesPoints / Rc * (FV2 - FV1) + TailleDesPoints / Rc * (FH2 - FH1))
+        Graphique.DrawLine(Pn, FH2, FV2, W0, W1)
+
+    End Sub
 
     Private Sub DessineTangente(ByVal Drt As ModuleGéométrie.Droite, ByVal Couleur As Color, ByVal Graphique As Graphics)
 
@@ -2036,22 +1906,8 @@ Public Class Dessin
                 End Select
 
                 'Lignes d'attache, du point coté jusqu'un peu au delà de la ligne de cote
-                L = ModuleGéométrie.DistPP(A, FA)
-                If L > 0 Then
-                    Rappel = New ModuleGéométrie.Droite(0, 1)
-                    Rappel.Pt0 = A
-                    Rappel.Pt1 = FA
-                    Rappel.u1 = 1 + Dépassement / L
-                    DessineSegment(Rappel, Graphique, Stylo)
-                End If
-                L = ModuleGéométrie.DistPP(B, FB)
-                If L > 0 Then
-                    Rappel = New ModuleGéométrie.Droite(0, 1)
-                    Rappel.Pt0 = B
-                    Rappel.Pt1 = FB
-                    Rappel.u1 = 1 + Dépassement / L
-                    DessineSegment(Rappel, Graphique, Stylo)
-                End If
+                DessineAttache(A, FA, Dépassement, Graphique, Stylo)
+                DessineAttache(B, FB, Dépassement, Graphique, Stylo)
 
                 'Ligne de cote et ses flèches
                 Ligne = New ModuleGéométrie.Droite(0, 1)
@@ -2089,6 +1945,26 @@ Public Class Dessin
         DessineTexte(Txt, "", Cte.PointTexte.Coor, Police, Graphique, Couleur, 0, False, False)
 
         Stylo.Dispose()
+
+    End Sub
+
+    ''' <summary>
+    ''' An extension line of a dimension, from the dimensioned point Coté to its foot Pied on the
+    ''' dimension line and Dépassement beyond; none when the two are one.
+    ''' </summary>
+    Private Sub DessineAttache(ByVal Coté As ModuleGéométrie.Coordonnées, ByVal Pied As ModuleGéométrie.Coordonnées, _
+        ByVal Dépassement As Double, ByVal Graphique As Graphics, ByVal Stylo As Pen)
+
+        Dim Rappel As ModuleGéométrie.Droite, L As Double
+
+        L = ModuleGéométrie.DistPP(Coté, Pied)
+        If L > 0 Then
+            Rappel = New ModuleGéométrie.Droite(0, 1)
+            Rappel.Pt0 = Coté
+            Rappel.Pt1 = Pied
+            Rappel.u1 = 1 + Dépassement / L
+            DessineSegment(Rappel, Graphique, Stylo)
+        End If
 
     End Sub
 

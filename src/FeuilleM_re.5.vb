@@ -181,7 +181,7 @@ Partial Public Class FeuilleMère
     ''' </summary>
     Private Function LireCarreau(ByVal FF As Integer) As SurfaceBézier
         Dim Rx As Collection
-        Dim i As Integer, j As Integer, k As Integer, N As Integer, M As Integer, Couleur As Integer
+        Dim i As Integer, j As Integer, N As Integer, M As Integer, Couleur As Integer
         Dim x As Double, y As Double, Z As Double
         Dim Résx As New Collection
         Input(FF, N)
@@ -195,14 +195,7 @@ Partial Public Class FeuilleMère
             Résx.Add(Rx)
         Next i
         Dim Car As New SurfaceBézier(Résx)
-        Input(FF, N) : Input(FF, M)
-        ReDim Car.Trame(N, M)
-        For j = 0 To N
-            For k = 0 To M
-                Input(FF, x) : Input(FF, y) : Input(FF, Z)
-                Car.Trame(j, k) = New Coordonnées(x, y, Z)
-            Next
-        Next
+        Car.Trame = LireTrame(FF)
         Input(FF, Couleur) : Car.CouleurContours = Color.FromArgb(Couleur)
         If Couleur = -16777216 Then Car.CouleurContours = Color.Black
         Input(FF, Couleur) : Car.CouleurRéseaux = Color.FromArgb(Couleur)
@@ -214,6 +207,23 @@ Partial Public Class FeuilleMère
         Input(FF, Car.Largeur)
         Input(FF, Car.Visible)
         Return Car
+    End Function
+    ''' <summary>
+    ''' Reads a Trame as EcrireCarreau and EcrireSurface write it: its two upper bounds, then the X,
+    ''' Y and Z of each node, row by row.
+    ''' </summary>
+    Private Function LireTrame(ByVal FF As Integer) As Coordonnées(,)
+        Dim i As Integer, j As Integer, N As Integer, M As Integer
+        Dim x As Double, y As Double, Z As Double
+        Input(FF, N) : Input(FF, M)
+        Dim Trame(N, M) As Coordonnées
+        For i = 0 To N
+            For j = 0 To M
+                Input(FF, x) : Input(FF, y) : Input(FF, Z)
+                Trame(i, j) = New Coordonnées(x, y, Z)
+            Next
+        Next
+        Return Trame
     End Function
     Private Sub EcrireSurface(ByVal FF As Integer, ByVal Surf As Surface)
         Dim Classe As Object
@@ -254,8 +264,7 @@ Partial Public Class FeuilleMère
     ''' </summary>
     Private Function LireSurface(ByVal FF As Integer) As Surface
         Dim Classe As String = ""
-        Dim i As Integer, j As Integer, N As Integer, M As Integer, Couleur As Integer
-        Dim x As Double, y As Double, Z As Double
+        Dim i As Integer, N As Integer, Couleur As Integer
         Dim Géné As New Collection
         Input(FF, N)
         For i = 1 To N
@@ -268,14 +277,7 @@ Partial Public Class FeuilleMère
             End Select
         Next i
         Dim Surf As New Surface(Géné)
-        Input(FF, N) : Input(FF, M)
-        ReDim Surf.Trame(N, M)
-        For i = 0 To N
-            For j = 0 To M
-                Input(FF, x) : Input(FF, y) : Input(FF, Z)
-                Surf.Trame(i, j) = New Coordonnées(x, y, Z)
-            Next
-        Next
+        Surf.Trame = LireTrame(FF)
         Input(FF, Couleur) : Surf.CouleurContours = Color.FromArgb(Couleur)
         If Couleur = -16777216 Then Surf.CouleurContours = Color.Black
         Input(FF, Couleur) : Surf.CouleurIsos = Color.FromArgb(Couleur)

@@ -150,8 +150,6 @@ Partial Public Class FeuilleMère
     Private Function LireSymbole(ByVal FF As Integer) As Symbole
         '----------
         Dim I, Q, Coul As Integer
-        Dim X, Y, Z As Double
-        Dim B As Boolean
         Dim T As String = ""
         Dim S As Symbole
         '-------------------------------------------
@@ -188,41 +186,38 @@ Partial Public Class FeuilleMère
         If Coul = -16777216 Then S.Couleur = Color.Black
         Input(FF, S.Visible)
         ' Each linked item is its type name, then its data.
-        S.LienPrincipal = New Collection
-        Input(FF, Q)
-        For I = 1 To Q
-            Input(FF, T)
-            Select Case T
-                Case "System.Boolean" : Input(FF, B) : S.LienPrincipal.Add(B)
-                Case "Vallevo.ModuleGéométrie+Coordonnées"
-                    Input(FF, X) : Input(FF, Y) : Input(FF, Z)
-                    S.LienPrincipal.Add(New Coordonnées(X, Y, Z))
-                Case "Vallevo.ModuleGéométrie+Point3D" : S.LienPrincipal.Add(LirePoint(FF))
-                Case "Vallevo.ModuleGéométrie+Droite" : S.LienPrincipal.Add(LireDroite(FF))
-                Case "Vallevo.ModuleGéométrie+Cercle" : S.LienPrincipal.Add(LireCercle(FF))
-                Case "Vallevo.ModuleGéométrie+Bézier" : S.LienPrincipal.Add(LireBézier(FF))
-                Case "Vallevo.ModuleGéométrie+CourbeLT" : S.LienPrincipal.Add(LireCourbeLT(FF))
-                Case "Vallevo.ModuleGéométrie+Zone" : S.LienPrincipal.Add(LireZone(FF))
-            End Select
-        Next I
-        S.LienRéférent = New Collection
-        Input(FF, Q)
-        For I = 1 To Q
-            Input(FF, T)
-            Select Case T
-                Case "System.Boolean" : Input(FF, B) : S.LienRéférent.Add(B)
-                Case "Vallevo.ModuleGéométrie+Coordonnées"
-                    Input(FF, X) : Input(FF, Y) : Input(FF, Z)
-                    S.LienRéférent.Add(New Coordonnées(X, Y, Z))
-                Case "Vallevo.ModuleGéométrie+Point3D" : S.LienRéférent.Add(LirePoint(FF))
-                Case "Vallevo.ModuleGéométrie+Droite" : S.LienRéférent.Add(LireDroite(FF))
-                Case "Vallevo.ModuleGéométrie+Cercle" : S.LienRéférent.Add(LireCercle(FF))
-                Case "Vallevo.ModuleGéométrie+Bézier" : S.LienRéférent.Add(LireBézier(FF))
-                Case "Vallevo.ModuleGéométrie+CourbeLT" : S.LienRéférent.Add(LireCourbeLT(FF))
-                Case "Vallevo.ModuleGéométrie+Zone" : S.LienRéférent.Add(LireZone(FF))
-            End Select
-        Next I
+        S.LienPrincipal = LireLienSymbole(FF)
+        S.LienRéférent = LireLienSymbole(FF)
         Return S
+    End Function
+
+    ''' <summary>
+    ''' One link of a symbol (LienPrincipal or LienRéférent) as EcrireSymbole writes it: its count,
+    ''' then each item's type name and data. An item whose tag carries no data is dropped.
+    ''' </summary>
+    Private Function LireLienSymbole(ByVal FF As Integer) As Collection
+        Dim I, Q As Integer
+        Dim X, Y, Z As Double
+        Dim B As Boolean
+        Dim T As String = ""
+        Dim Lien As New Collection
+        Input(FF, Q)
+        For I = 1 To Q
+            Input(FF, T)
+            Select Case T
+                Case "System.Boolean" : Input(FF, B) : Lien.Add(B)
+                Case "Vallevo.ModuleGéométrie+Coordonnées"
+                    Input(FF, X) : Input(FF, Y) : Input(FF, Z)
+                    Lien.Add(New Coordonnées(X, Y, Z))
+                Case "Vallevo.ModuleGéométrie+Point3D" : Lien.Add(LirePoint(FF))
+                Case "Vallevo.ModuleGéométrie+Droite" : Lien.Add(LireDroite(FF))
+                Case "Vallevo.ModuleGéométrie+Cercle" : Lien.Add(LireCercle(FF))
+                Case "Vallevo.ModuleGéométrie+Bézier" : Lien.Add(LireBézier(FF))
+                Case "Vallevo.ModuleGéométrie+CourbeLT" : Lien.Add(LireCourbeLT(FF))
+                Case "Vallevo.ModuleGéométrie+Zone" : Lien.Add(LireZone(FF))
+            End Select
+        Next I
+        Return Lien
     End Function
 
     ''' <summary>

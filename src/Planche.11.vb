@@ -527,6 +527,33 @@ Partial Public Class Planche
         Me.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Adds a line a tool has made to Géométrie, in the default colour, 1 wide and visible, and
+    ''' records the step.
+    ''' </summary>
+    Private Sub AjouterDroite(ByVal Drt As Droite)
+        Drt.Couleur = CouleurParDéfaut
+        Drt.Largeur = 1
+        Drt.Visible = True
+        Géométrie.Add(Drt)
+        PetitPoucet()
+    End Sub
+
+    ''' <summary>
+    ''' True when the line a tool starts from is already in Droite1 (Visible). Otherwise the click
+    ''' picks it, if it is on a line, and the result is False: the click is spent.
+    ''' </summary>
+    Private Function Droite1Prise() As Boolean
+        Dim Msg As String = "Droite"
+        If Droite1.Visible Then Return True
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Droite" Then
+            Droite1 = CType(Géométrie(Rep), Droite)
+            Voir(Droite1)
+        End If
+        Return False
+    End Function
+
     'Création de droite par 2 points : le premier attend dans Point1
     Private Sub Droite2Points(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
 
@@ -541,35 +568,20 @@ Partial Public Class Planche
         If DistPP(Point1.Coor, New Coordonnées(X, Y, Z)) = 0 Then Exit Sub
 
         Dim Drt As New Droite(0, 1)
-        With Drt
-            .Pt0 = Point1.Coor
-            .Pt1 = New Coordonnées(X, Y, Z)
-            .Couleur = CouleurParDéfaut
-            .Largeur = 1
-            .Visible = True
-        End With
-
-        Géométrie.Add(Drt)
+        Drt.Pt0 = Point1.Coor
+        Drt.Pt1 = New Coordonnées(X, Y, Z)
+        AjouterDroite(Drt)
         Point1 = New Point3D
-        PetitPoucet()
         Me.Refresh()
     End Sub
 
     'Création de droite parallèle : une droite, puis un point de passage (SHIFT = distance numérique)
     Private Sub DroiteParallèle(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
-        Dim Msg As String = "Droite"
         Dim Drt As Droite
         Dim LungEd As EditeurLongueur
 
         ' The line comes first and waits in Droite1 (not yet Visible after MenuInitialise).
-        If Not Droite1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Droite" Then
-                Droite1 = CType(Géométrie(Rep), Droite)
-                Voir(Droite1)
-            End If
-            Exit Sub
-        End If
+        If Not Droite1Prise() Then Exit Sub
 
         If Shift Then
             ' The distance is typed; the click only tells the side.
@@ -592,12 +604,8 @@ Partial Public Class Planche
             Exit Sub
         End If
 
-        Drt.Couleur = CouleurParDéfaut
-        Drt.Largeur = 1
-        Drt.Visible = True
-        Géométrie.Add(Drt)
+        AjouterDroite(Drt)
         Droite1 = New Droite
-        PetitPoucet()
         Me.Refresh()
     End Sub
 
@@ -617,18 +625,10 @@ Partial Public Class Planche
 
     'Création de droite perpendiculaire : une droite, puis un point de passage
     Private Sub DroitePerpendiculaire(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
-        Dim Msg As String = "Droite"
         Dim Drt As Droite
         Dim Pied As Coordonnées
 
-        If Not Droite1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Droite" Then
-                Droite1 = CType(Géométrie(Rep), Droite)
-                Voir(Droite1)
-            End If
-            Exit Sub
-        End If
+        If Not Droite1Prise() Then Exit Sub
 
         If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
 
@@ -643,12 +643,8 @@ Partial Public Class Planche
             Drt.Pt1 = Pied
         End If
 
-        Drt.Couleur = CouleurParDéfaut
-        Drt.Largeur = 1
-        Drt.Visible = True
-        Géométrie.Add(Drt)
+        AjouterDroite(Drt)
         Droite1 = New Droite
-        PetitPoucet()
         Me.Refresh()
     End Sub
 
@@ -672,13 +668,7 @@ Partial Public Class Planche
         Drt = Bissectrice(Monter(Droite1, M), Déplace(Où1, M), Monter(Géométrie(Rep), M), Déplace(Où, M))
         Drt = CType(Démonter(Drt, M), Droite)
         ' Parallel lines have no bisector.
-        If Drt.Longueur > 0 Then
-            Drt.Couleur = CouleurParDéfaut
-            Drt.Largeur = 1
-            Drt.Visible = True
-            Géométrie.Add(Drt)
-            PetitPoucet()
-        End If
+        If Drt.Longueur > 0 Then AjouterDroite(Drt)
         Droite1 = New Droite
         EntitésSélectionnées = New Collection
         Me.Refresh()
@@ -693,11 +683,7 @@ Partial Public Class Planche
         If Msg <> "Droite" Then Exit Sub
         Drt = CType(Géométrie(Rep), Droite)
         Drt = PerpendiculaireEn(Drt, Drt.Milieu)
-        Drt.Couleur = CouleurParDéfaut
-        Drt.Largeur = 1
-        Drt.Visible = True
-        Géométrie.Add(Drt)
-        PetitPoucet()
+        AjouterDroite(Drt)
         Me.Refresh()
     End Sub
 
@@ -746,12 +732,7 @@ Partial Public Class Planche
         End Select
 
         ' A point inside the circle, or a circle inside the other, has no tangent.
-        If Drt.Visible And Drt.Longueur > 0 Then
-            Drt.Couleur = CouleurParDéfaut
-            Drt.Largeur = 1
-            Géométrie.Add(Drt)
-            PetitPoucet()
-        End If
+        If Drt.Visible And Drt.Longueur > 0 Then AjouterDroite(Drt)
         Cercle1 = New Cercle
         Point1 = New Point3D
         EntitésSélectionnées = New Collection

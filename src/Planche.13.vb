@@ -474,6 +474,19 @@ Partial Public Class Planche
     End Sub
 
     ''' <summary>
+    ''' A click off the element being edited ends its edit: the copy is stored back at Iédit, the
+    ''' selection is cleared and the sheet goes back to "Editer".
+    ''' </summary>
+    Private Sub FinÉdition(ByVal Edité As Object)
+        RangerEdité(Edité)
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+        Mode = "Editer"
+        Me.ContextMenu = MenuSélectionner
+        AfficheInfoBulle("EDITER: Sélectionner un élément")
+    End Sub
+
+    ''' <summary>
     ''' The click on the line being edited (Droite1, at Iédit): near its origin (TypEdit 0) or its
     ''' end (TypEdit 1) it takes that end, elsewhere on the line (TypEdit 2) the whole line, and the
     ''' drag "Editer Droite Down" (Dessin1_Bougée) moves it until the button is released. With Shift
@@ -493,41 +506,26 @@ Partial Public Class Planche
             Case "Droite"
                 TypEdit = 2
             Case Else
-                RangerEdité(Droite1)
-                EntitésSélectionnées = New Collection
-                Me.Refresh()
-                Mode = "Editer"
-                Me.ContextMenu = MenuSélectionner
-                AfficheInfoBulle("EDITER: Sélectionner un élément")
+                FinÉdition(Droite1)
                 Exit Sub
         End Select
         If Shift And TypEdit < 2 Then
             Shift = False
-            Dim DiagEdit As New EditeurHV
             Dim PtEd As Coordonnées
             ' The drawn part becomes the whole segment, so the other end stays where it is.
+            Dim Bout As Coordonnées = Droite1.Extrémité.Coor
             Droite1.Pt0 = Droite1.Origine.Coor
-            Droite1.Pt1 = Droite1.Extrémité.Coor
+            Droite1.Pt1 = Bout
             Droite1.u0 = 0
             Droite1.u1 = 1
             If TypEdit = 0 Then PtEd = Droite1.Pt0 Else PtEd = Droite1.Pt1
             PtEd = Déplace(PtEd, Dessin1.Matrice, Nothing)
-            DiagEdit.Aide("Modifier une droite en 2D")
-            DiagEdit.Text = Partie
-            DiagEdit.PositionHorizontale = PtEd.X
-            DiagEdit.PositionVerticale = PtEd.Y
-            DiagEdit.Echelle = Dessin1.EchDessin
-            DiagEdit.Matrice = Dessin1.Matrice
-            DiagEdit.Profondeur = Dessin1.Profondeur
-            If DiagEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                PtEd = New Coordonnées(DiagEdit.PositionHorizontale, DiagEdit.PositionVerticale, Dessin1.Profondeur)
-                PtEd = ModuleGéométrie.Replace(PtEd, Dessin1.Matrice, Nothing)
+            If SaisieHV("Modifier une droite en 2D", Partie, PtEd.X, PtEd.Y, PtEd) Then
                 If TypEdit = 0 Then Droite1.Pt0 = PtEd Else Droite1.Pt1 = PtEd
                 RangerEdité(Droite1)
                 EntitésSélectionnées = New Collection
                 Voir(Droite1)
             End If
-            DiagEdit.Dispose()
         Else
             Mode = "Editer Droite Down"
         End If
@@ -543,12 +541,7 @@ Partial Public Class Planche
         Droite1.u0 = 0
         Droite1.u1 = 1
         Droite1.Pt0 = New Coordonnées(X, Y, Z)
-        RangerEdité(Droite1)
-        EntitésSélectionnées = New Collection
-        Voir(Droite1)
-        Mode = "Editer Droite"
-        AfficheInfoBulle("Sélectionner un élément de la droite à modifier" & vbCr & "Shift = valeurs numériques")
-        Me.HelpProvider1.SetHelpKeyword(Me, Mode)
+        DroiteEditée()
     End Sub
 
     ''' <summary>
@@ -560,6 +553,14 @@ Partial Public Class Planche
         Droite1.u0 = 0
         Droite1.u1 = 1
         Droite1.Pt1 = New Coordonnées(X, Y, Z)
+        DroiteEditée()
+    End Sub
+
+    ''' <summary>
+    ''' The edited line, given a new origin or end, is stored at Iédit and shown; back to "Editer
+    ''' Droite".
+    ''' </summary>
+    Private Sub DroiteEditée()
         RangerEdité(Droite1)
         EntitésSélectionnées = New Collection
         Voir(Droite1)
@@ -586,32 +587,16 @@ Partial Public Class Planche
             Case "Cercle"
                 TypEdit = 1
             Case Else
-                RangerEdité(Cercle1)
-                EntitésSélectionnées = New Collection
-                Me.Refresh()
-                Mode = "Editer"
-                Me.ContextMenu = MenuSélectionner
-                AfficheInfoBulle("EDITER: Sélectionner un élément")
+                FinÉdition(Cercle1)
                 Exit Sub
         End Select
         If Shift Then
             Shift = False
             If TypEdit = 0 Then
-                Dim DiagEdit As New EditeurHV
                 Dim PtEd As Coordonnées = Déplace(Cercle1.Centre.Coor, Dessin1.Matrice, Nothing)
-                DiagEdit.Aide("Centre (modifier un cercle en 2D)")
-                DiagEdit.Text = "Centre"
-                DiagEdit.PositionHorizontale = PtEd.X
-                DiagEdit.PositionVerticale = PtEd.Y
-                DiagEdit.Echelle = Dessin1.EchDessin
-                DiagEdit.Matrice = Dessin1.Matrice
-                DiagEdit.Profondeur = Dessin1.Profondeur
-                If DiagEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    PtEd = New Coordonnées(DiagEdit.PositionHorizontale, DiagEdit.PositionVerticale, Dessin1.Profondeur)
-                    PtEd = ModuleGéométrie.Replace(PtEd, Dessin1.Matrice, Nothing)
+                If SaisieHV("Centre (modifier un cercle en 2D)", "Centre", PtEd.X, PtEd.Y, PtEd) Then
                     Cercle1.Vecteur = New Vecteur(PtEd.X, PtEd.Y, PtEd.Z)
                 End If
-                DiagEdit.Dispose()
             Else
                 Dim DiagEdit As New EditeurLongueur
                 DiagEdit.Text = "RAYON"
@@ -713,8 +698,9 @@ Partial Public Class Planche
             Case "Editer Droite Down"
                 ' The drawn part becomes the whole segment first, so moving one end leaves the
                 ' other where it is.
+                Dim Bout As Coordonnées = Droite1.Extrémité.Coor
                 Droite1.Pt0 = Droite1.Origine.Coor
-                Droite1.Pt1 = Droite1.Extrémité.Coor
+                Droite1.Pt1 = Bout
                 Droite1.u0 = 0
                 Droite1.u1 = 1
                 If TypEdit = 0 Then

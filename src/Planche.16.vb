@@ -190,21 +190,31 @@ Partial Public Class Planche
 
     '=========================================================================
     ''' <summary>
+    ''' The first click of Segmenter and Limiter: the line, circle or MiCô curve picked (among
+    ''' Entités) becomes the one edited (Iédit), the point clicked on it waits in Point1, and Bulle
+    ''' tells what the second click gives. Anything else picked is left.
+    ''' </summary>
+    Private Sub PrendreÀCouper(ByVal Bulle As String)
+        Dim Nature As String = Entités
+        Rep = Repère(Nature, Où, Près, Sauf, Dans)
+        If Nature <> "Droite" And Nature <> "Cercle" And Nature <> "Courbe JaltaRio" Then Exit Sub
+        Iédit = Rep
+        Point1 = New Point3D(Où)
+        EntitésSélectionnées = New Collection
+        Voir(Géométrie(Rep))
+        AfficheInfoBulle(Bulle)
+    End Sub
+
+    '=========================================================================
+    ''' <summary>
     ''' Segmenter: the first click picks the line, circle or MiCô curve to cut (among Entités; a
     ''' Bézier has no limiter) and where it is clicked; the second gives the cut point, as Defpoint
     ''' gives it. The element keeps, at its place Iédit, the part on the side of the first click, and
     ''' the other part is added after it.
     ''' </summary>
     Private Sub Segmenter(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
-        Dim Nature As String = Entités
         If Not Point1.Visible Then
-            Rep = Repère(Nature, Où, Près, Sauf, Dans)
-            If Nature <> "Droite" And Nature <> "Cercle" And Nature <> "Courbe JaltaRio" Then Exit Sub
-            Iédit = Rep
-            Point1 = New Point3D(Où)
-            EntitésSélectionnées = New Collection
-            Voir(Géométrie(Rep))
-            AfficheInfoBulle("SEGMENTER : Pointer le point de coupure")
+            PrendreÀCouper("SEGMENTER : Pointer le point de coupure")
             Exit Sub
         End If
         If Defpoint(X, Y, Z, H, V) = False Then Exit Sub
@@ -230,16 +240,10 @@ Partial Public Class Planche
     ''' the point Defpoint gives. The element, cut there, is written back at its place Iédit.
     ''' </summary>
     Private Sub Limiter(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
-        Dim Nature As String = Entités
+        Dim Nature As String
         Dim Limite As Coordonnées
         If Not Point1.Visible Then
-            Rep = Repère(Nature, Où, Près, Sauf, Dans)
-            If Nature <> "Droite" And Nature <> "Cercle" And Nature <> "Courbe JaltaRio" Then Exit Sub
-            Iédit = Rep
-            Point1 = New Point3D(Où)
-            EntitésSélectionnées = New Collection
-            Voir(Géométrie(Rep))
-            AfficheInfoBulle("LIMITER : Sélectionner l'élément limite" & vbCr & "ou pointer le point limite")
+            PrendreÀCouper("LIMITER : Sélectionner l'élément limite" & vbCr & "ou pointer le point limite")
             Exit Sub
         End If
         Nature = "Droite Cercle Courbe de Bézier Courbe JaltaRio"

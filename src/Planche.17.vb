@@ -673,9 +673,7 @@ Partial Public Class Planche
         If Iédit < 1 Or Iédit > Géométrie.Count Then Exit Sub
         If Not TypeOf Géométrie(Iédit) Is Texte Then Exit Sub
         Texte1.Position = New Coordonnées(H, V, 0)
-        Géométrie.Remove(Iédit)
-        If Iédit > Géométrie.Count Then Géométrie.Add(Texte1) Else Géométrie.Add(Texte1, , Iédit)
-        PetitPoucet()
+        RangerEdité(Texte1)
         EntitésSélectionnées = New Collection
         Voir(Texte1)
     End Sub
@@ -698,9 +696,7 @@ Partial Public Class Planche
         If Not TypeOf Géométrie(Iédit) Is Cote Then Exit Sub
         Cote1.PointCote = New Point3D(H, V, 0)
         Cote1.PointTexte = New Point3D(H, V, 0)
-        Géométrie.Remove(Iédit)
-        If Iédit > Géométrie.Count Then Géométrie.Add(Cote1) Else Géométrie.Add(Cote1, , Iédit)
-        PetitPoucet()
+        RangerEdité(Cote1)
         EntitésSélectionnées = New Collection
         Voir(Cote1)
     End Sub

@@ -266,24 +266,36 @@ Partial Public Class Planche
     ''' Cancel adds nothing.
     ''' </summary>
     Private Sub PointCoordonnées(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
-        Dim Ef As New EditeurHV
         Dim K As Coordonnées
-        Ef.Aide("Coordonnées horizontale et verticale")
-        Ef.Text = "Position du point"
+        If SaisieHV("Coordonnées horizontale et verticale", "Position du point", H, V, K) Then
+            Géométrie.Add(New Point3D(K))
+            PetitPoucet()
+            Me.Refresh()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A position typed in sheet coordinates: the EditeurHV, titled Titre with the help keyword
+    ''' Aide, opens on (H, V) in the sheet's scale, matrix and depth. OK gives in Pt the typed point
+    ''' at the sheet's depth, taken back out of the sheet's frame, and returns True; Cancel returns
+    ''' False and leaves Pt.
+    ''' </summary>
+    Private Function SaisieHV(ByVal Aide As String, ByVal Titre As String, ByVal H As Double, ByVal V As Double, ByRef Pt As Coordonnées) As Boolean
+        Dim Ef As New EditeurHV
+        Ef.Aide(Aide)
+        Ef.Text = Titre
         Ef.PositionHorizontale = H
         Ef.PositionVerticale = V
         Ef.Echelle = Dessin1.EchDessin
         Ef.Matrice = Dessin1.Matrice
         Ef.Profondeur = Dessin1.Profondeur
         If Ef.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            K = New Coordonnées(Ef.PositionHorizontale, Ef.PositionVerticale, Dessin1.Profondeur)
-            K = Replace(K, Dessin1.Matrice, New Vecteur)
-            Géométrie.Add(New Point3D(K))
-            PetitPoucet()
-            Me.Refresh()
+            Pt = New Coordonnées(Ef.PositionHorizontale, Ef.PositionVerticale, Dessin1.Profondeur)
+            Pt = ModuleGéométrie.Replace(Pt, Dessin1.Matrice, Nothing)
+            SaisieHV = True
         End If
         Ef.Dispose()
-    End Sub
+    End Function
 
     Private Sub MnuPointMilieu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuPointMilieu.Click
         Mode = "Point: Milieu"

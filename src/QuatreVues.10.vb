@@ -8,6 +8,24 @@ Partial Public Class QuatreVues
         HelpProvider1.SetHelpKeyword(Me, "Modifier point courbe MiCôSurf")
     End Sub
 
+    ''' <summary>
+    ''' Replaces the point N° IdEdit of the edited curve's Lieu (the one MenuModifCourbeMiCôSurf
+    ''' named) by a new point (PointageOK), its tangents staying. Stored at Iédit, then back to
+    ''' "Editer Courbe JaltaRio".
+    ''' </summary>
+    Private Sub RemplacerPointCourbeTalroVel(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        If IdEdit < 1 Or IdEdit > CourbeLT1.Lieu.Count Then Exit Sub
+        CourbeLT1.Lieu.Remove(IdEdit)
+        If IdEdit > CourbeLT1.Lieu.Count Then CourbeLT1.Lieu.Add(Point1.Coor) Else CourbeLT1.Lieu.Add(Point1.Coor, , IdEdit)
+        CourbeLT1.Valider()
+        RangerEdité(CourbeLT1)
+        EntitésSélectionnées = New Collection
+        Voir(CourbeLT1)
+        Mode = "Editer Courbe JaltaRio"
+        AfficheInfoBulle("Modifier la courbe MiCôSurf")
+    End Sub
+
 
     ''' <summary>
     ''' Reverses a MiCôSurf curve. The points are reversed, and each tangent is reversed in order
@@ -39,6 +57,7 @@ Partial Public Class QuatreVues
         CourbeLT1.Tangentes0 = t1t
         CourbeLT1.Tangentes1 = t0t
         CourbeLT1.Valider()
+        RangerEdité(CourbeLT1)
         ' The old selection is dropped so no stale entity stays selected after the change.
         EntitésSélectionnées = New Collection
         Voir(CourbeLT1)
@@ -51,6 +70,24 @@ Partial Public Class QuatreVues
         AfficheInfoBulle("Sélectionner un point" & vbCr & _
         "Pour remplacer le point N°" & IdEdit)
         HelpProvider1.SetHelpKeyword(Me, "")
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the control point N° IdEdit of the edited Bézier curve (the one
+    ''' MenuModifCourbeBézier named) by a new point (PointageOK). Stored at Iédit, then back to
+    ''' "Editer Courbe Bézier".
+    ''' </summary>
+    Private Sub RemplacerPointCourbeBézier(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
+        If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
+        If IdEdit < 1 Or IdEdit > Bézier1.Réseau.Count Then Exit Sub
+        Bézier1.Réseau.Remove(IdEdit)
+        If IdEdit > Bézier1.Réseau.Count Then Bézier1.Réseau.Add(Point1.Coor) Else Bézier1.Réseau.Add(Point1.Coor, , IdEdit)
+        Bézier1.Valider()
+        RangerEdité(Bézier1)
+        EntitésSélectionnées = New Collection
+        Voir(Bézier1)
+        Mode = "Editer Courbe Bézier"
+        AfficheInfoBulle("Modifier la courbe de Bézier")
     End Sub
 
     Private Sub MenuModifCourbeBézier_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuModifCourbeBézier.Popup
@@ -70,6 +107,7 @@ Partial Public Class QuatreVues
         Next
         Bézier1.Réseau = pt
         Bézier1.Valider()
+        RangerEdité(Bézier1)
         EntitésSélectionnées = New Collection
         Voir(Bézier1)
         AfficheInfoBulle("Inverser le sens de la courbe")
@@ -79,7 +117,7 @@ Partial Public Class QuatreVues
     Private Sub BarreOutils_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles BarreOutils.ButtonClick
         MenuInitialise()
         ' The toolbar button's position decides the tool, so reordering the buttons changes which
-        ' mode each one starts. An index outside 0 to 5 only resets the menus.
+        ' mode each one starts. An index outside 0 to 6 only resets the menus.
         Select Case BarreOutils.Buttons.IndexOf(e.Button)
             Case 0
                 Mode = "Point pointage"
@@ -120,6 +158,11 @@ Partial Public Class QuatreVues
                  "... et passant par un point")
                 Me.ContextMenu = MenuPlan
                 HelpProvider1.SetHelpKeyword(Me, "Bouton Plan")
+            Case 6
+                Mode = "Perspective"
+                AfficheInfoBulle("PERSPECTIVE:" & vbCr & "Sélectionner un plan à voir de face")
+                Me.ContextMenu = MenuVue
+                HelpProvider1.SetHelpKeyword(Me, "Bouton Vue")
         End Select
     End Sub
 
@@ -300,6 +343,8 @@ Partial Public Class QuatreVues
 
     Private Sub SélectionnerCadre()
         Recadrer()
+        ' The crossing follows the pointer until the button is released (VueBougée, VueStopée).
+        Mode = "Editer cadrage"
     End Sub
     Private Sub MnuAffichageAutomatique_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAffichageAutomatique.Click
         ' The starting bounds are inverted sentinels, with minima at 1e8 and maxima at -1e8, so
@@ -426,10 +471,11 @@ Partial Public Class QuatreVues
         ' VueF fills the top-left, VueG the top-right, VueD the bottom-left and VueP the
         ' bottom-right.
         VueF.Width = PointToClient(Cursor.Position).X
-        VueF.Height = PointToClient(Cursor.Position).Y
-        VueD.Top = VueF.Height
+        VueF.Height = PointToClient(Cursor.Position).Y - VueF.Top
+        VueD.Top = VueF.Top + VueF.Height
         VueD.Width = VueF.Width
-        ' The toolbar height is subtracted so the lower views stop above the toolbar.
+        ' The views start under the toolbar (VueF.Top, as Cadrage sets it), so the lower views reach
+        ' the bottom.
         VueD.Height = ClientSize.Height - BarreOutils.Height - VueF.Height
         VueG.Left = VueF.Width
         VueG.Width = ClientSize.Width - VueF.Width

@@ -124,6 +124,46 @@ Partial Public Class QuatreVues
         HelpProvider1.SetHelpKeyword(Me, "Menu Editer (3D)")
         Me.ContextMenu = Nothing
     End Sub
+
+    ''' <summary>
+    ''' Picks the element to edit, a line, a circle or a curve, remembers its place in Iédit, copies
+    ''' it into Droite1, Cercle1, Bézier1 or CourbeLT1 for the edit, shows it and attaches its
+    ''' modification menu. The mode becomes the one the next click and the drag carry on with:
+    ''' "Editer Droite", "Editer Cercle", "Editer Courbe Bézier" or "Editer Courbe JaltaRio".
+    ''' </summary>
+    Private Sub Editer()
+        Dim Nature As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
+        Rep = Repère(Nature, Où, Près, Nothing, Dans)
+        If Nature = "Rien" Then Exit Sub
+        Iédit = Rep
+        EntitésSélectionnées = New Collection
+        Select Case Nature
+            Case "Droite"
+                Droite1 = Géométrie(Rep)
+                Voir(Droite1)
+                Mode = "Editer Droite"
+                Me.ContextMenu = MenuModifDroite
+                AfficheInfoBulle("Sélectionner un élément de la droite à modifier" & Chr(13) & "Shift = valeurs numériques")
+            Case "Cercle"
+                Cercle1 = Géométrie(Rep)
+                Voir(Cercle1)
+                Mode = "Editer Cercle"
+                Me.ContextMenu = MenuModifCercle
+                AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & Chr(13) & "Shift = valeurs numériques")
+            Case "Courbe de Bézier"
+                Bézier1 = Géométrie(Rep)
+                Voir(Bézier1)
+                Mode = "Editer Courbe Bézier"
+                Me.ContextMenu = MenuModifCourbeBézier
+                AfficheInfoBulle("Modifier la courbe de Bézier" & Chr(13) & "Shift = valeurs numériques")
+            Case "Courbe JaltaRio"
+                CourbeLT1 = Géométrie(Rep)
+                Voir(CourbeLT1)
+                Mode = "Editer Courbe JaltaRio"
+                Me.ContextMenu = MenuModifCourbeMiCôSurf
+                AfficheInfoBulle("Modifier la courbe MiCôSurf" & Chr(13) & "Shift = valeurs numériques")
+        End Select
+    End Sub
 #End Region
 #Region "Copier / Coller (MnuCopier et MnuColler)"
     Private Sub MnuCopier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCopier.Click

@@ -120,6 +120,8 @@ Partial Public Class QuatreVues
                 Supprimer()
             Case "Recadrer"
                 SélectionnerCadre()
+            Case "Perspective"
+                PerspectivePlan()
             Case "Déplacer"
                 Déplacer()
             Case "Déplacement Translation"

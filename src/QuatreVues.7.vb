@@ -55,6 +55,7 @@ Partial Public Class QuatreVues
         CourbeLT1 = New CourbeLT(New Collection)
         Surface1 = New Surface(New Collection)
         SurfaceBézier1 = New SurfaceBézier(New Collection)
+        PointsBalancement = New Collection
         Elément1 = Nothing
         Elément2 = Nothing
         ' A point placed from two views starts again with no axis entered.
@@ -427,6 +428,7 @@ Partial Public Class QuatreVues
                 ' The selection is replaced rather than extended, so only the entity being edited
                 ' is highlighted while dragging.
                 CourbeLT1.ValiderRapide()
+                RangerEdité(CourbeLT1)
                 EntitésSélectionnées = New Collection
                 Voir(CourbeLT1)
                 Me.Refresh()
@@ -439,6 +441,7 @@ Partial Public Class QuatreVues
                 Bézier1.Réseau.Remove(IdEdit)
                 Bézier1.Réseau.Add(B, , IdEdit)
                 Bézier1.Valider()
+                RangerEdité(Bézier1)
                 EntitésSélectionnées = New Collection
                 Voir(Bézier1)
                 Me.Refresh()
@@ -465,6 +468,7 @@ Partial Public Class QuatreVues
                     If Vue.Matrice(1, 0) <> 0 Or Vue.Matrice(1, 1) <> 0 Then Droite1.Pt1.Y = Y + V.Y / 2
                     If Vue.Matrice(2, 0) <> 0 Or Vue.Matrice(2, 1) <> 0 Then Droite1.Pt1.Z = Z + V.Z / 2
                 End If
+                RangerEdité(Droite1)
                 EntitésSélectionnées = New Collection
                 Voir(Droite1)
                 Me.Refresh()
@@ -478,6 +482,7 @@ Partial Public Class QuatreVues
                     Cercle1.Valider(36)
                 Else
                 End If
+                RangerEdité(Cercle1)
                 EntitésSélectionnées = New Collection
                 Voir(Cercle1)
                 Me.Refresh()
@@ -490,7 +495,7 @@ Partial Public Class QuatreVues
         ' Each drag mode falls back to its idle editing mode when a view stops, so later mouse
         ' moves no longer edit. Mode strings must match these literals exactly, and modes not
         ' listed here are kept.
-        If Mode = "Editer Courbe LT Down" Then Mode = "Editer Courbe MiCô"
+        If Mode = "Editer Courbe LT Down" Then Mode = "Editer Courbe JaltaRio"
         If Mode = "Editer Bézier Down" Then Mode = "Editer Courbe Bézier"
         If Mode = "Editer Droite Down" Then Mode = "Editer Droite"
         If Mode = "Editer Cercle Down" Then Mode = "Editer Cercle"
@@ -516,11 +521,12 @@ Partial Public Class QuatreVues
 
     Private Sub VuePivotée(ByVal Rotation As Déplacement)
         Dim C As Control, P As Coordonnées
-        Dim Mat(2, 2) As Double
         Dim Vue As Vue
         For Each C In Me.Controls
             If TypeOf C Is Vue Then
                 Vue = CType(C, Vue)
+                ' Each view gets its own new matrix, never one array shared by the four.
+                Dim Mat(2, 2) As Double
                 ' The rotation is applied on the left of each view's matrix. A matrix product is
                 ' not commutative, so swapping the operands would rotate in the view's own frame
                 ' instead.

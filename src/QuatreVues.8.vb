@@ -226,6 +226,7 @@ Partial Public Class QuatreVues
             If R > 0 Then
                 Cercle1.Rayon = R
                 Cercle1.Valider(36)
+                RangerEdité(Cercle1)
                 ' The selection is cleared before Voir, so only the edited circle is shown as
                 ' selected.
                 EntitésSélectionnées = New Collection
@@ -264,6 +265,7 @@ Partial Public Class QuatreVues
         Cercle1.Alpha0 = Cercle1.Alpha1
         Cercle1.Alpha1 = a
         Cercle1.Valider(36)
+        RangerEdité(Cercle1)
         HelpProvider1.SetHelpKeyword(Me, "Modifier le sens d' un cercle")
         EntitésSélectionnées = New Collection
         Voir(Cercle1)
@@ -275,6 +277,7 @@ Partial Public Class QuatreVues
         Cercle1.Alpha0 = 0
         Cercle1.Alpha1 = 2 * Math.PI
         Cercle1.Valider(36)
+        RangerEdité(Cercle1)
         HelpProvider1.SetHelpKeyword(Me, "Fermer un cercle")
         EntitésSélectionnées = New Collection
         Voir(Cercle1)
@@ -293,6 +296,7 @@ Partial Public Class QuatreVues
         Cercle1.Alpha0 = Cercle1.Alpha1
         Cercle1.Alpha1 = a + 2 * Math.PI * i
         Cercle1.Valider(36)
+        RangerEdité(Cercle1)
         HelpProvider1.SetHelpKeyword(Me, "Modifier le sens d' un cercle")
         EntitésSélectionnées = New Collection
         Voir(Cercle1)

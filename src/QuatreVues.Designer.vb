@@ -408,6 +408,7 @@ Partial Public Class QuatreVues
         '
         'BoutonVue
         '
+        Me.BoutonVue.DropDownMenu = Me.MenuVue
         Me.BoutonVue.Name = "BoutonVue"
         Me.BoutonVue.Tag = "VUE"
         resources.ApplyResources(Me.BoutonVue, "BoutonVue")

@@ -329,27 +329,11 @@ Partial Public Class Vue
 
     Private Sub DessineCercle(ByVal Crcl As Cercle, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
         Dim Crayon As New Pen(CouleurCercle)
-        Dim P As Coordonnées
-        Dim X0, Y0, X1, Y1 As Single
-        Dim i As Integer
 
-        If Sélection Then
-            Crayon.Color = Color.Red
-        ElseIf Crcl.Visible Then
-            Crayon.Color = CouleurCercle
-        Else
-            Crayon.Color = CouleurEffacé
-        End If
+        Crayon.Color = CouleurDuCrayon(CouleurCercle, Crcl.Visible, Sélection)
 
         'Le cercle est tracé par la polyligne de ses points d'affichage (calculés par Valider)
-        For i = 1 To Crcl.Points.Count
-            P = Déplace(Crcl.Points(i), Matrice, Nothing)
-            X1 = CSng(H0 + P.X * Echelle)
-            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
-            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
-            X0 = X1
-            Y0 = Y1
-        Next
+        DessinePolyligne(Crcl.Points, Crayon, Graphique)
 
         Crayon.Dispose()
 
@@ -357,39 +341,16 @@ Partial Public Class Vue
 
     Private Sub DessineCourbeBézier(ByVal Bzr As Bézier, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
         Dim Crayon As New Pen(CouleurCourbeBézier)
-        Dim P As Coordonnées
-        Dim X0, Y0, X1, Y1 As Single
-        Dim i As Integer
 
-        If Sélection Then
-            Crayon.Color = Color.Red
-        ElseIf Bzr.Visible Then
-            Crayon.Color = CouleurCourbeBézier
-        Else
-            Crayon.Color = CouleurEffacé
-        End If
+        Crayon.Color = CouleurDuCrayon(CouleurCourbeBézier, Bzr.Visible, Sélection)
 
         'Polyligne du lieu de la courbe
-        For i = 1 To Bzr.Lieu.Count
-            P = Déplace(Bzr.Lieu(i), Matrice, Nothing)
-            X1 = CSng(H0 + P.X * Echelle)
-            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
-            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
-            X0 = X1
-            Y0 = Y1
-        Next
+        DessinePolyligne(Bzr.Lieu, Crayon, Graphique)
 
         'Sélectionnée, la courbe montre aussi son réseau de contrôle en tirets
         If Sélection Then
             Crayon.DashStyle = Drawing2D.DashStyle.Dash
-            For i = 1 To Bzr.Réseau.Count
-                P = Déplace(Bzr.Réseau(i), Matrice, Nothing)
-                X1 = CSng(H0 + P.X * Echelle)
-                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
-                If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
-                X0 = X1
-                Y0 = Y1
-            Next
+            DessinePolyligne(Bzr.Réseau, Crayon, Graphique)
         End If
 
         Crayon.Dispose()
@@ -399,27 +360,13 @@ Partial Public Class Vue
     Private Sub dessineCourbeLT(ByVal Crb As CourbeLT, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
         Dim Crayon As New Pen(CouleurCourbeLT)
         Dim P, T As Coordonnées
-        Dim X0, Y0, X1, Y1 As Single
         Dim i As Integer
         Dim Drt As New Droite(0, 1)
 
-        If Sélection Then
-            Crayon.Color = Color.Red
-        ElseIf Crb.Visible Then
-            Crayon.Color = CouleurCourbeLT
-        Else
-            Crayon.Color = CouleurEffacé
-        End If
+        Crayon.Color = CouleurDuCrayon(CouleurCourbeLT, Crb.Visible, Sélection)
 
         'Polyligne des points de la courbe (calculés par Valider)
-        For i = 1 To Crb.Points.Count
-            P = Déplace(Crb.Points(i), Matrice, Nothing)
-            X1 = CSng(H0 + P.X * Echelle)
-            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
-            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
-            X0 = X1
-            Y0 = Y1
-        Next
+        DessinePolyligne(Crb.Points, Crayon, Graphique)
 
         'Sélectionnée, la courbe montre ses poignées de tangentes : Lieu(i) + T0(i)/2 et Lieu(i+1) - T1(i)/2
         If Sélection Then
@@ -451,13 +398,7 @@ Partial Public Class Vue
         Dim Coins() As Coordonnées = {New Coordonnées(-30, 30, 0), New Coordonnées(30, 30, 0), _
             New Coordonnées(30, -30, 0), New Coordonnées(-30, -30, 0), New Coordonnées(-30, 30, 0)}
 
-        If Sélection Then
-            Crayon.Color = Color.Red
-        ElseIf Pln.Visible Then
-            Crayon.Color = CouleurPlan
-        Else
-            Crayon.Color = CouleurEffacé
-        End If
+        Crayon.Color = CouleurDuCrayon(CouleurPlan, Pln.Visible, Sélection)
 
         For i = 0 To UBound(Coins)
             P = Déplace(Coins(i), Pln.Matrice, Pln.Décalage)
@@ -476,58 +417,12 @@ Partial Public Class Vue
     Private Sub DessineSurface(ByVal Srf As Surface, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
         Dim CrayonIso As New Pen(CouleurIsoSurfaceLT)
         Dim CrayonContour As New Pen(CouleurContourLT)
-        Dim P As Coordonnées
-        Dim X0, Y0, X1, Y1 As Single
-        Dim i, j, Nu, Nv As Integer
 
-        If Sélection Then
-            CrayonIso.Color = Color.Red
-            CrayonContour.Color = Color.Red
-        ElseIf Srf.Visible Then
-            CrayonIso.Color = CouleurIsoSurfaceLT
-            CrayonContour.Color = CouleurContourLT
-        Else
-            CrayonIso.Color = CouleurEffacé
-            CrayonContour.Color = CouleurEffacé
-        End If
+        CrayonIso.Color = CouleurDuCrayon(CouleurIsoSurfaceLT, Srf.Visible, Sélection)
+        CrayonContour.Color = CouleurDuCrayon(CouleurContourLT, Srf.Visible, Sélection)
 
         'La surface est tracée par sa trame : une ligne par indice u (isos U), une colonne par indice v (isos V)
-        Nu = UBound(Srf.Trame, 1)
-        Nv = UBound(Srf.Trame, 2)
-
-        For i = 0 To Nu
-            For j = 0 To Nv
-                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
-                X1 = CSng(H0 + P.X * Echelle)
-                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
-                If j > 0 Then
-                    If (i = 0 Or i = Nu) And TracerContour Then
-                        Graphique.DrawLine(CrayonContour, X0, Y0, X1, Y1)
-                    ElseIf TracerIsoU Then
-                        Graphique.DrawLine(CrayonIso, X0, Y0, X1, Y1)
-                    End If
-                End If
-                X0 = X1
-                Y0 = Y1
-            Next
-        Next
-
-        For j = 0 To Nv
-            For i = 0 To Nu
-                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
-                X1 = CSng(H0 + P.X * Echelle)
-                Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
-                If i > 0 Then
-                    If (j = 0 Or j = Nv) And TracerContour Then
-                        Graphique.DrawLine(CrayonContour, X0, Y0, X1, Y1)
-                    ElseIf TracerIsoV Then
-                        Graphique.DrawLine(CrayonIso, X0, Y0, X1, Y1)
-                    End If
-                End If
-                X0 = X1
-                Y0 = Y1
-            Next
-        Next
+        DessineTrame(Srf.Trame, CrayonIso, CrayonContour, Graphique)
 
         CrayonIso.Dispose()
         CrayonContour.Dispose()
@@ -537,28 +432,67 @@ Partial Public Class Vue
     Private Sub DessineSurfaceBézier(ByVal Srf As SurfaceBézier, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
         Dim CrayonIso As New Pen(CouleurIsoCarreau)
         Dim CrayonContour As New Pen(CouleurContourCarreau)
+
+        CrayonIso.Color = CouleurDuCrayon(CouleurIsoCarreau, Srf.Visible, Sélection)
+        CrayonContour.Color = CouleurDuCrayon(CouleurContourCarreau, Srf.Visible, Sélection)
+
+        'Le carreau est tracé par sa trame, comme une surface
+        DessineTrame(Srf.Trame, CrayonIso, CrayonContour, Graphique)
+
+        CrayonIso.Dispose()
+        CrayonContour.Dispose()
+
+    End Sub
+
+    ''' <summary>
+    ''' The colour of a pen drawing an element: red when selected, else the colour of its kind when
+    ''' it is visible, else CouleurEffacé.
+    ''' </summary>
+    Private Function CouleurDuCrayon(ByVal Couleur As System.Drawing.Color, ByVal Visible As Boolean, ByVal Sélection As Boolean) As System.Drawing.Color
+        If Sélection Then
+            Return Color.Red
+        ElseIf Visible Then
+            Return Couleur
+        Else
+            Return CouleurEffacé
+        End If
+    End Function
+
+    ''' <summary>
+    ''' The polyline through a collection of Coordonnées, each brought into the view.
+    ''' </summary>
+    Private Sub DessinePolyligne(ByVal Points As Collection, ByVal Crayon As Pen, ByVal Graphique As Graphics)
+        Dim P As Coordonnées
+        Dim X0, Y0, X1, Y1 As Single
+        Dim i As Integer
+
+        For i = 1 To Points.Count
+            P = Déplace(Points(i), Matrice, Nothing)
+            X1 = CSng(H0 + P.X * Echelle)
+            Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
+            If i > 1 Then Graphique.DrawLine(Crayon, X0, Y0, X1, Y1)
+            X0 = X1
+            Y0 = Y1
+        Next
+
+    End Sub
+
+    ''' <summary>
+    ''' A surface or a patch drawn by its Trame: each row (isos U) then each column (isos V) as a
+    ''' polyline, the first and last of each in CrayonContour when TracerContour is set, the others
+    ''' in CrayonIso when TracerIsoU or TracerIsoV is set.
+    ''' </summary>
+    Private Sub DessineTrame(ByVal Trame(,) As Coordonnées, ByVal CrayonIso As Pen, ByVal CrayonContour As Pen, ByVal Graphique As Graphics)
         Dim P As Coordonnées
         Dim X0, Y0, X1, Y1 As Single
         Dim i, j, Nu, Nv As Integer
 
-        If Sélection Then
-            CrayonIso.Color = Color.Red
-            CrayonContour.Color = Color.Red
-        ElseIf Srf.Visible Then
-            CrayonIso.Color = CouleurIsoCarreau
-            CrayonContour.Color = CouleurContourCarreau
-        Else
-            CrayonIso.Color = CouleurEffacé
-            CrayonContour.Color = CouleurEffacé
-        End If
-
-        'Le carreau est tracé par sa trame, comme une surface
-        Nu = UBound(Srf.Trame, 1)
-        Nv = UBound(Srf.Trame, 2)
+        Nu = UBound(Trame, 1)
+        Nv = UBound(Trame, 2)
 
         For i = 0 To Nu
             For j = 0 To Nv
-                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
+                P = Déplace(Trame(i, j), Matrice, Nothing)
                 X1 = CSng(H0 + P.X * Echelle)
                 Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
                 If j > 0 Then
@@ -575,7 +509,7 @@ Partial Public Class Vue
 
         For j = 0 To Nv
             For i = 0 To Nu
-                P = Déplace(Srf.Trame(i, j), Matrice, Nothing)
+                P = Déplace(Trame(i, j), Matrice, Nothing)
                 X1 = CSng(H0 + P.X * Echelle)
                 Y1 = CSng(PictureBox1.Height - (V0 + P.Y * Echelle))
                 If i > 0 Then
@@ -589,9 +523,6 @@ Partial Public Class Vue
                 Y0 = Y1
             Next
         Next
-
-        CrayonIso.Dispose()
-        CrayonContour.Dispose()
 
     End Sub
 
