@@ -54,4 +54,58 @@ Module ModuleVariables
         Next
     End Sub
 
+    ''' <summary>
+    ''' Stores an edited copy (Droite1, Cercle1, CourbeLT1, Bézier1... are structures: an edit
+    ''' changes only the copy) back at its place Iédit in Géométrie, for the sheet and the 3D window
+    ''' alike, each with its own Iédit; an element of another kind there is left alone.
+    ''' </summary>
+    Public Sub RangerEdité(ByVal Edité As Object, ByVal Iédit As Integer)
+        If Iédit > 0 And Iédit <= Géométrie.Count Then
+            If Géométrie(Iédit).GetType Is Edité.GetType Then
+                Géométrie.Remove(Iédit)
+                If Iédit > Géométrie.Count Then Géométrie.Add(Edité) Else Géométrie.Add(Edité, , Iédit)
+                PetitPoucet()
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The part of the element N° Iédit, the one being edited, that Repère finds near the click Où
+    ''' among Parties ("Origine Extrémité Droite", "Centre Cercle"): its name, or "Rien" off the
+    ''' element. Où is left as it is.
+    ''' </summary>
+    Public Function PartieÉditée(ByVal Parties As String, ByVal Où As Coordonnées, ByVal Près As Double, ByVal Iédit As Integer) As String
+        Dim Seule As New Collection
+        Seule.Add(Iédit)
+        Repère(Parties, Où, Près, Nothing, Seule)
+        Return Parties
+    End Function
+
+    ''' <summary>
+    ''' Sets Bout to the end nearer to P of the element N° Rep of Géométrie, of the kind Genre that
+    ''' Repère named: a line's origin or end, an arc's start or end, the first or last point of a
+    ''' curve's locus (those of its net for a Bézier curve). False, Bout unset, for any other kind.
+    ''' </summary>
+    Public Function ExtrémitéProche(ByVal Genre As String, ByVal Rep As Integer, ByVal P As Coordonnées, ByRef Bout As Coordonnées) As Boolean
+        Dim Origine, Extrémité As Coordonnées
+        Select Case Genre
+            Case "Droite"
+                Dim Drt As Droite = CType(Géométrie(Rep), Droite)
+                Origine = Drt.Origine.Coor
+                Extrémité = Drt.Extrémité.Coor
+            Case "Cercle"
+                Dim Crcl As Cercle = CType(Géométrie(Rep), Cercle)
+                Origine = Crcl.PointAlpha(Crcl.Alpha0)
+                Extrémité = Crcl.PointAlpha(Crcl.Alpha1)
+            Case "Courbe de Bézier", "Courbe JaltaRio"
+                Dim Lieu As Collection = Géométrie(Rep).Lieu
+                Origine = Lieu(1)
+                Extrémité = Lieu(Lieu.Count)
+            Case Else
+                Return False
+        End Select
+        If DistPP(Origine, P) <= DistPP(Extrémité, P) Then Bout = Origine Else Bout = Extrémité
+        Return True
+    End Function
+
 End Module

@@ -459,18 +459,12 @@ Partial Public Class Planche
     End Sub
 
     ''' <summary>
-    ''' Stores an edited copy (Droite1, Cercle1, CourbeLT1, Bézier1, Cote1, Texte1, Zone1, Symbole1
-    ''' are structures: an edit changes only the copy) back at its place Iédit in Géométrie, as the
-    ''' drag does in Dessin1_Bougée; an element of another kind there is left alone.
+    ''' Stores an edited copy (Droite1, Cercle1, CourbeLT1, Bézier1, Cote1, Texte1, Zone1, Symbole1)
+    ''' back at its place Iédit in Géométrie, as the drag does in Dessin1_Bougée
+    ''' (ModuleVariables.RangerEdité).
     ''' </summary>
     Private Sub RangerEdité(ByVal Edité As Object)
-        If Iédit > 0 And Iédit <= Géométrie.Count Then
-            If Géométrie(Iédit).GetType Is Edité.GetType Then
-                Géométrie.Remove(Iédit)
-                If Iédit > Géométrie.Count Then Géométrie.Add(Edité) Else Géométrie.Add(Edité, , Iédit)
-                PetitPoucet()
-            End If
-        End If
+        ModuleVariables.RangerEdité(Edité, Iédit)
     End Sub
 
     ''' <summary>
@@ -493,11 +487,7 @@ Partial Public Class Planche
     ''' an end is typed instead (EditeurHV). A click off the line ends its edit: back to "Editer".
     ''' </summary>
     Private Sub EditerDroite(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
-        Dim Seule As New Collection
-        Dim Partie As String = "Origine Extrémité Droite"
-        Dim Clic As Coordonnées = Où
-        Seule.Add(Iédit)
-        Repère(Partie, Clic, Près, Nothing, Seule)
+        Dim Partie As String = PartieÉditée("Origine Extrémité Droite", Où, Près, Iédit)
         Select Case Partie
             Case "Origine"
                 TypEdit = 0
@@ -576,11 +566,7 @@ Partial Public Class Planche
     ''' off the circle ends its edit: back to "Editer".
     ''' </summary>
     Private Sub EditerCercle()
-        Dim Seule As New Collection
-        Dim Partie As String = "Centre Cercle"
-        Dim Clic As Coordonnées = Où
-        Seule.Add(Iédit)
-        Repère(Partie, Clic, Près, Nothing, Seule)
+        Dim Partie As String = PartieÉditée("Centre Cercle", Où, Près, Iédit)
         Select Case Partie
             Case "Centre"
                 TypEdit = 0

@@ -67,31 +67,11 @@ Partial Public Class Planche
     'Point à l'extrémité d'une droite, d'un arc ou d'une courbe : celle qui est la plus proche du clic
     Private Sub PointExtrémité()
         Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
-        Dim Origine, Extrémité As Coordonnées
+        Dim Bout As Coordonnées
         Rep = Repère(Msg, Où, Près, , Dans)
-        Select Case Msg
-            Case "Droite"
-                Dim Drt As Droite = CType(Géométrie(Rep), Droite)
-                Origine = Drt.Origine.Coor
-                Extrémité = Drt.Extrémité.Coor
-            Case "Cercle"
-                Dim Crcl As Cercle = CType(Géométrie(Rep), Cercle)
-                Origine = Crcl.PointAlpha(Crcl.Alpha0)
-                Extrémité = Crcl.PointAlpha(Crcl.Alpha1)
-            Case "Courbe de Bézier", "Courbe JaltaRio"
-                ' The locus of a Bézier curve starts and ends on its net.
-                Dim Lieu As Collection = Géométrie(Rep).Lieu
-                Origine = Lieu(1)
-                Extrémité = Lieu(Lieu.Count)
-            Case Else
-                Exit Sub
-        End Select
         ' Repère has left Où on the element, under the click.
-        If DistPP(Origine, Où) <= DistPP(Extrémité, Où) Then
-            Géométrie.Add(New Point3D(Origine))
-        Else
-            Géométrie.Add(New Point3D(Extrémité))
-        End If
+        If Not ExtrémitéProche(Msg, Rep, Où, Bout) Then Exit Sub
+        Géométrie.Add(New Point3D(Bout))
         PetitPoucet()
         Me.Refresh()
     End Sub

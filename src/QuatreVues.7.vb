@@ -180,16 +180,8 @@ Partial Public Class QuatreVues
 
     'MENU_CREATION  --------------DROITE PARALLELE -------------------
     Private Sub DroiteParallèle(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim Msg As String = "Droite"
         ' The line comes first and waits in Droite1, then the point the parallel passes through.
-        If Not Droite1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Droite" Then
-                Droite1 = CType(Géométrie(Rep), Droite)
-                Voir(Droite1)
-            End If
-            Exit Sub
-        End If
+        If Not Droite1Prise() Then Exit Sub
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         ' The parallel has the same length, with its middle on the point.
         Géométrie.Add(DroitePara(Droite1, Point1))

@@ -72,17 +72,9 @@ Partial Public Class QuatreVues
 
     'MENU_CREATION -------- Plan par un point / droite----------------
     Private Sub PlanPointDroite(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim Msg As String = "Droite"
         ' The line comes first and waits in Droite1: it gives the normal. The point then fixes
         ' the plane.
-        If Not Droite1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Droite" Then
-                Droite1 = CType(Géométrie(Rep), Droite)
-                Voir(Droite1)
-            End If
-            Exit Sub
-        End If
+        If Not Droite1Prise() Then Exit Sub
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         Géométrie.Add(New Plan(Point1.Coor, New Vecteur(Droite1.Pt0, Droite1.Pt1)))
         Droite1 = New Droite
@@ -95,16 +87,7 @@ Partial Public Class QuatreVues
         Dim Pln As Plan
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         ' The first two points wait in Point2 and Point3.
-        If Not Point2.Visible Then
-            Point2 = Point1
-            Voir(Point2)
-            Exit Sub
-        End If
-        If Not Point3.Visible Then
-            Point3 = Point1
-            Voir(Point3)
-            Exit Sub
-        End If
+        If Not Points2Et3Pris() Then Exit Sub
         ' Aligned or repeated points make a hidden plane, which is not kept.
         Pln = New Plan(Point2.Coor, Point3.Coor, Point1.Coor)
         If Pln.Visible Then
@@ -130,16 +113,8 @@ Partial Public Class QuatreVues
 
     'Plan parallèle
     Private Sub PlanParallèle(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim Msg As String = "Plan"
         ' The plane comes first and waits in Plan1, then the point the parallel passes through.
-        If Not Plan1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Plan" Then
-                Plan1 = CType(Géométrie(Rep), Plan)
-                Voir(Plan1)
-            End If
-            Exit Sub
-        End If
+        If Not Plan1Pris() Then Exit Sub
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         Géométrie.Add(New Plan(Point1.Coor, New Vecteur(Plan1.a, Plan1.b, Plan1.c)))
         Plan1 = New Plan
@@ -371,6 +346,55 @@ Partial Public Class QuatreVues
         Return True
     End Function
 
+    ''' <summary>
+    ''' True when the line a tool starts from is already in Droite1 (Visible). Otherwise the click
+    ''' picks it, if it is on a line, and the result is False: the click is spent.
+    ''' </summary>
+    Private Function Droite1Prise() As Boolean
+        Dim Msg As String = "Droite"
+        If Droite1.Visible Then Return True
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Droite" Then
+            Droite1 = CType(Géométrie(Rep), Droite)
+            Voir(Droite1)
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' True when the plane a tool starts from is already in Plan1 (Visible); otherwise the click
+    ''' picks it, as Droite1Prise does a line.
+    ''' </summary>
+    Private Function Plan1Pris() As Boolean
+        Dim Msg As String = "Plan"
+        If Plan1.Visible Then Return True
+        Rep = Repère(Msg, Où, Près, , Dans)
+        If Msg = "Plan" Then
+            Plan1 = CType(Géométrie(Rep), Plan)
+            Voir(Plan1)
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' True when the first two points of a three-point tool wait in Point2 and Point3, Point1 (just
+    ''' picked) being the third. Otherwise Point1 goes to the first of them still free, shown, and
+    ''' the result is False: the click is spent.
+    ''' </summary>
+    Private Function Points2Et3Pris() As Boolean
+        If Not Point2.Visible Then
+            Point2 = Point1
+            Voir(Point2)
+            Return False
+        End If
+        If Not Point3.Visible Then
+            Point3 = Point1
+            Voir(Point3)
+            Return False
+        End If
+        Return True
+    End Function
+
     'Ajoute un point à la géométrie
     Private Sub PointPointage(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
         Dim I As Integer
@@ -473,31 +497,11 @@ Partial Public Class QuatreVues
     'MENU_CREATION  --------------POINT EXTREMITE -------------------
     Private Sub PointExtrémité()
         Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
-        Dim Origine, Extrémité As Coordonnées
+        Dim Bout As Coordonnées
         Rep = Repère(Msg, Où, Près, , Dans)
-        Select Case Msg
-            Case "Droite"
-                Dim Drt As Droite = CType(Géométrie(Rep), Droite)
-                Origine = Drt.Origine.Coor
-                Extrémité = Drt.Extrémité.Coor
-            Case "Cercle"
-                Dim Crcl As Cercle = CType(Géométrie(Rep), Cercle)
-                Origine = Crcl.PointU(0)
-                Extrémité = Crcl.PointU(1)
-            Case "Courbe de Bézier", "Courbe JaltaRio"
-                ' The first and last points of the locus are those of the net for a Bézier curve.
-                Dim Lieu As Collection = Géométrie(Rep).Lieu
-                Origine = Lieu(1)
-                Extrémité = Lieu(Lieu.Count)
-            Case Else
-                Exit Sub
-        End Select
         ' Repère leaves Où on the element, under the click: the end nearer to it is kept.
-        If DistPP(Origine, Où) <= DistPP(Extrémité, Où) Then
-            Géométrie.Add(New Point3D(Origine))
-        Else
-            Géométrie.Add(New Point3D(Extrémité))
-        End If
+        If Not ExtrémitéProche(Msg, Rep, Où, Bout) Then Exit Sub
+        Géométrie.Add(New Point3D(Bout))
         PetitPoucet()
         Me.Refresh()
     End Sub
@@ -603,16 +607,8 @@ Partial Public Class QuatreVues
 
     'MENU_CREATION  --------------POINT DANS UN PLAN -------------------
     Private Sub PointSurPlan()
-        Dim Msg As String = "Plan"
         ' The plane comes first and waits in Plan1.
-        If Not Plan1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Plan" Then
-                Plan1 = CType(Géométrie(Rep), Plan)
-                Voir(Plan1)
-            End If
-            Exit Sub
-        End If
+        If Not Plan1Pris() Then Exit Sub
         ' The next click gives the point of the plane under it in the clicked view, where the
         ' sight line meets the plane. A plane seen edge on gives none.
         Dim Ligne As Droite = LigneDeVisée()
@@ -680,7 +676,6 @@ Partial Public Class QuatreVues
 
     'MENU_CREATION  --------------COURBE HELICE -------------------
     Private Sub CourbeHélice(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim Msg As String = "Droite"
         Dim LungEd As EditeurLongueur
         Dim EdVal As EditeurValeur
         Dim Pas As Double
@@ -688,14 +683,7 @@ Partial Public Class QuatreVues
         Dim Hélice As CourbeLT
 
         ' The axis comes first and waits in Droite1, then the point the helix starts from.
-        If Not Droite1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Droite" Then
-                Droite1 = CType(Géométrie(Rep), Droite)
-                Voir(Droite1)
-            End If
-            Exit Sub
-        End If
+        If Not Droite1Prise() Then Exit Sub
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         Voir(Point1)
 
@@ -779,16 +767,8 @@ Partial Public Class QuatreVues
 
     'MENU_CREATION  --------------CERCLE AXE + POINT -------------------
     Private Sub CercleAxePoint(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim Msg As String = "Droite"
         ' The axis comes first and waits in Droite1, then a point of the circle.
-        If Not Droite1.Visible Then
-            Rep = Repère(Msg, Où, Près, , Dans)
-            If Msg = "Droite" Then
-                Droite1 = CType(Géométrie(Rep), Droite)
-                Voir(Droite1)
-            End If
-            Exit Sub
-        End If
+        If Not Droite1Prise() Then Exit Sub
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         ' The centre is the foot of the point on the axis and the radius its distance to the axis,
         ' so a point on the axis gives no circle.
@@ -806,16 +786,7 @@ Partial Public Class QuatreVues
     Private Sub Cercle3Points(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         ' The first two points wait in Point2 and Point3.
-        If Not Point2.Visible Then
-            Point2 = Point1
-            Voir(Point2)
-            Exit Sub
-        End If
-        If Not Point3.Visible Then
-            Point3 = Point1
-            Voir(Point3)
-            Exit Sub
-        End If
+        If Not Points2Et3Pris() Then Exit Sub
         ' This constructor leaves the circle hidden, and its radius at 0 when the points are not
         ' distinct or are aligned, which it tells the user.
         Cercle1 = New Cercle(Point2, Point3, Point1)
@@ -1029,6 +1000,20 @@ Partial Public Class QuatreVues
         End If
     End Function
 
+    ''' <summary>
+    ''' Stores the surface through the generatrices when they make one (Surface.Valider); Surface1
+    ''' is left empty either way.
+    ''' </summary>
+    Private Sub AjouterSurface(ByVal Génératrices As Collection)
+        Surface1 = New Surface(Génératrices)
+        If Surface1.Valider() Then
+            Surface1.Visible = True
+            Géométrie.Add(Surface1)
+            PetitPoucet()
+        End If
+        Surface1 = New Surface(New Collection)
+    End Sub
+
     'MENU_GEOMETRIE -------- TUYAU --------------------
     Private Sub Tuyau()
         Dim Msg As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
@@ -1078,13 +1063,7 @@ Partial Public Class QuatreVues
                 Précédente = Section
             End If
         Next
-        Surface1 = New Surface(Génératrices)
-        If Surface1.Valider() Then
-            Surface1.Visible = True
-            Géométrie.Add(Surface1)
-            PetitPoucet()
-        End If
-        Surface1 = New Surface(New Collection)
+        AjouterSurface(Génératrices)
         EntitésSélectionnées = New Collection
         Me.Refresh()
     End Sub
@@ -1117,13 +1096,7 @@ Partial Public Class QuatreVues
             Rotation = New Déplacement(Droite1, K * Math.PI / 6)
             Génératrices.Add(Monter(Géométrie(Rep), Rotation.Matrice, Rotation.Vecteur))
         Next
-        Surface1 = New Surface(Génératrices)
-        If Surface1.Valider() Then
-            Surface1.Visible = True
-            Géométrie.Add(Surface1)
-            PetitPoucet()
-        End If
-        Surface1 = New Surface(New Collection)
+        AjouterSurface(Génératrices)
         Droite1 = New Droite
         Sauf = New Collection
         EntitésSélectionnées = New Collection
@@ -1158,13 +1131,7 @@ Partial Public Class QuatreVues
         For Each P In Chemin
             Génératrices.Add(Monter(Géométrie(Rep), Translation, New Vecteur(Départ, P)))
         Next
-        Surface1 = New Surface(Génératrices)
-        If Surface1.Valider() Then
-            Surface1.Visible = True
-            Géométrie.Add(Surface1)
-            PetitPoucet()
-        End If
-        Surface1 = New Surface(New Collection)
+        AjouterSurface(Génératrices)
         Elément1 = Nothing
         Sauf = New Collection
         EntitésSélectionnées = New Collection

@@ -141,18 +141,24 @@ Partial Public Class QuatreVues
     End Sub
 
     ''' <summary>
-    ''' Stores an edited copy (Droite1, Cercle1, CourbeLT1, Bézier1 are structures: an edit changes
-    ''' only the copy) back at its place Iédit in Géométrie; an element of another kind there is left
-    ''' alone.
+    ''' Stores an edited copy (Droite1, Cercle1, CourbeLT1, Bézier1) back at its place Iédit in
+    ''' Géométrie (ModuleVariables.RangerEdité).
     ''' </summary>
     Private Sub RangerEdité(ByVal Edité As Object)
-        If Iédit > 0 And Iédit <= Géométrie.Count Then
-            If Géométrie(Iédit).GetType Is Edité.GetType Then
-                Géométrie.Remove(Iédit)
-                If Iédit > Géométrie.Count Then Géométrie.Add(Edité) Else Géométrie.Add(Edité, , Iédit)
-                PetitPoucet()
-            End If
-        End If
+        ModuleVariables.RangerEdité(Edité, Iédit)
+    End Sub
+
+    ''' <summary>
+    ''' A click off the element being edited ends its edit: the copy is stored back at Iédit, the
+    ''' selection is cleared and the window goes back to "Editer".
+    ''' </summary>
+    Private Sub FinÉdition(ByVal Edité As Object)
+        RangerEdité(Edité)
+        EntitésSélectionnées = New Collection
+        Me.Refresh()
+        Mode = "Editer"
+        Me.ContextMenu = Nothing
+        AfficheInfoBulle("Sélectionner un élément géométrique à modifier" & Chr(13) & "Droite Cercle Courbe")
     End Sub
 
     ''' <summary>
@@ -162,11 +168,7 @@ Partial Public Class QuatreVues
     ''' end is typed instead (EditeurPoint). A click off the line ends its edit: back to "Editer".
     ''' </summary>
     Private Sub EditerDroite()
-        Dim Seule As New Collection
-        Dim Partie As String = "Origine Extrémité Droite"
-        Dim Clic As Coordonnées = Où
-        Seule.Add(Iédit)
-        Repère(Partie, Clic, Près, Nothing, Seule)
+        Dim Partie As String = PartieÉditée("Origine Extrémité Droite", Où, Près, Iédit)
         Select Case Partie
             Case "Origine"
                 TypEdit = 0
@@ -175,12 +177,7 @@ Partial Public Class QuatreVues
             Case "Droite"
                 TypEdit = 2
             Case Else
-                RangerEdité(Droite1)
-                EntitésSélectionnées = New Collection
-                Me.Refresh()
-                Mode = "Editer"
-                Me.ContextMenu = Nothing
-                AfficheInfoBulle("Sélectionner un élément géométrique à modifier" & Chr(13) & "Droite Cercle Courbe")
+                FinÉdition(Droite1)
                 Exit Sub
         End Select
         If Shift And TypEdit < 2 Then
@@ -222,11 +219,7 @@ Partial Public Class QuatreVues
         Droite1.u0 = 0
         Droite1.u1 = 1
         Droite1.Pt0 = Point1.Coor
-        RangerEdité(Droite1)
-        EntitésSélectionnées = New Collection
-        Voir(Droite1)
-        Mode = "Editer Droite"
-        AfficheInfoBulle("Sélectionner un élément de la droite à modifier" & Chr(13) & "Shift = valeurs numériques")
+        DroiteEditée()
     End Sub
 
     ''' <summary>
@@ -238,6 +231,14 @@ Partial Public Class QuatreVues
         Droite1.u0 = 0
         Droite1.u1 = 1
         Droite1.Pt1 = Point1.Coor
+        DroiteEditée()
+    End Sub
+
+    ''' <summary>
+    ''' The edited line, given a new origin or end, is stored at Iédit and shown; back to "Editer
+    ''' Droite".
+    ''' </summary>
+    Private Sub DroiteEditée()
         RangerEdité(Droite1)
         EntitésSélectionnées = New Collection
         Voir(Droite1)
@@ -253,23 +254,14 @@ Partial Public Class QuatreVues
     ''' "Editer".
     ''' </summary>
     Private Sub EditerCercle()
-        Dim Seule As New Collection
-        Dim Partie As String = "Centre Cercle"
-        Dim Clic As Coordonnées = Où
-        Seule.Add(Iédit)
-        Repère(Partie, Clic, Près, Nothing, Seule)
+        Dim Partie As String = PartieÉditée("Centre Cercle", Où, Près, Iédit)
         Select Case Partie
             Case "Centre"
                 TypEdit = 0
             Case "Cercle"
                 TypEdit = 1
             Case Else
-                RangerEdité(Cercle1)
-                EntitésSélectionnées = New Collection
-                Me.Refresh()
-                Mode = "Editer"
-                Me.ContextMenu = Nothing
-                AfficheInfoBulle("Sélectionner un élément géométrique à modifier" & Chr(13) & "Droite Cercle Courbe")
+                FinÉdition(Cercle1)
                 Exit Sub
         End Select
         If Shift Then
@@ -311,12 +303,7 @@ Partial Public Class QuatreVues
     Private Sub EditerCentre(ByVal Vue As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
         If Not PointageOK(Vue, X, Y, Z) Then Exit Sub
         Cercle1.Vecteur = New Vecteur(Point1.X, Point1.Y, Point1.Z)
-        Cercle1.Valider(36)
-        RangerEdité(Cercle1)
-        EntitésSélectionnées = New Collection
-        Voir(Cercle1)
-        Mode = "Editer Cercle"
-        AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & Chr(13) & "Shift = valeurs numériques")
+        CercleEdité()
     End Sub
 
     ''' <summary>
@@ -330,12 +317,7 @@ Partial Public Class QuatreVues
         Rep = Repère(Msg, Où, Près, Nothing, Dans)
         If Msg = "Rien" Then Exit Sub
         Cercle1.Alpha0 = Cercle1.AlphaPoint(Où)
-        Cercle1.Valider(36)
-        RangerEdité(Cercle1)
-        EntitésSélectionnées = New Collection
-        Voir(Cercle1)
-        Mode = "Editer Cercle"
-        AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & Chr(13) & "Shift = valeurs numériques")
+        CercleEdité()
     End Sub
 
     ''' <summary>
@@ -347,6 +329,14 @@ Partial Public Class QuatreVues
         Rep = Repère(Msg, Où, Près, Nothing, Dans)
         If Msg = "Rien" Then Exit Sub
         Cercle1.Alpha1 = Cercle1.AlphaPoint(Où)
+        CercleEdité()
+    End Sub
+
+    ''' <summary>
+    ''' The edited circle, given a new centre, start or end, is validated, stored at Iédit and
+    ''' shown; back to "Editer Cercle".
+    ''' </summary>
+    Private Sub CercleEdité()
         Cercle1.Valider(36)
         RangerEdité(Cercle1)
         EntitésSélectionnées = New Collection
