@@ -26,10 +26,7 @@ Public Class DemarrageTests
 
     <Fact>
     Public Sub Espace3DOuvreLesQuatreVues()
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreEspace3D.PerformClick()
-        Application.DoEvents()
-        Dim Q As QuatreVues = Assert.Single(Filles(Of QuatreVues)(Fm))
+        Dim Q As QuatreVues = Espace3D()
         Assert.True(Echelle > 0)
         'Le repère des axes : l'axe X de la vue de face part de l'origine vers la droite.
         Dim V As Vue = Q.VueF

@@ -8,10 +8,7 @@ Public Class Espace3DCreationTests
 
     'L'espace 3D ouvert comme le fait le programme.
     Public Sub New()
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreEspace3D.PerformClick()
-        Application.DoEvents()
-        Q = Assert.Single(Filles(Of QuatreVues)(Fm))
+        Q = Espace3D()
     End Sub
 
 #Region "Issue 10 : points, droites, cercles, plans"
@@ -54,7 +51,7 @@ Public Class Espace3DCreationTests
     <Fact>
     Public Sub MilieuCentreExtrémitéEtProjection()
         Ajouter(Segment(0, 0, 0, 40, 0, 0))
-        Ajouter(New Cercle(Segment(-50, -50, 0, -50, -50, 10), New Point3D(-30, -50, 0)))
+        Ajouter(CercleZ(-50, -50, 20))
         Ajouter(New Point3D(20, 30, 10))
         Outil(Q.MnuPointMilieu)
         Viser(Q.VueD, 30, 0, 0)
@@ -134,7 +131,7 @@ Public Class Espace3DCreationTests
 
     <Fact>
     Public Sub DroiteTangenteEtIntersectionDeDeuxPlans()
-        Ajouter(New Cercle(Segment(50, 50, 0, 50, 50, 10), New Point3D(70, 50, 0)))
+        Ajouter(CercleZ(50, 50, 20))
         Ajouter(New Plan(New Coordonnées(0, 0, 40), New Vecteur(0, 0, 1)))
         Ajouter(New Plan(New Coordonnées(-70, 0, 0), New Vecteur(1, 0, 0)))
         'Tangente au cercle là où il est cliqué : parallèle à Y en (70, 50, 0).
@@ -175,15 +172,11 @@ Public Class Espace3DCreationTests
         Egal(New Coordonnées(80, 0, 0), C.Centre.Coor, 0.000001)
         Assert.Equal(20, C.Rayon, 6)
         'Trois points alignés (le deuxième pris au centre du cercle) : un message, pas de cercle.
-        Dim Message As String = Nothing
-        AuxDialogues(Sub(F As Form)
-                         Message = F.Text
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
-        Viser(Q.VueD, 60, 0, 0)
-        Viser(Q.VueD, 80, 0, 0)
-        Viser(Q.VueD, 100, 0, 0)
-        Assert.Equal("ATTENTION", Message)
+        Assert.Equal({"ATTENTION"}, Titres(Sub()
+                                               Viser(Q.VueD, 60, 0, 0)
+                                               Viser(Q.VueD, 80, 0, 0)
+                                               Viser(Q.VueD, 100, 0, 0)
+                                           End Sub, DialogResult.OK))
         Assert.Equal(7, Géométrie.Count)
     End Sub
 
@@ -286,14 +279,7 @@ Public Class Espace3DCreationTests
         Ajouter(New Point3D(20, 0, 0))
         Outil(Q.MnuCourbeHélice)
         Viser(Q.VueF, 0, 0, 30)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 10
-                         F.DialogResult = DialogResult.OK
-                     End Sub,
-                     Sub(F As Form)
-                         CType(F, EditeurValeur).Nombre = 2
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(10), Taper(Of EditeurValeur)(2))
         Viser(Q.VueD, 20, 0, 0)
         Dim H As CourbeLT = Dernier()
         Assert.Equal(3, Géométrie.Count)
@@ -339,10 +325,7 @@ Public Class Espace3DCreationTests
         Ajouter(Segment(60, -60, 0, 60, -60, 40))
         'Tuyau : la courbe et le diamètre, un cercle à chaque point de la courbe, de même axe qu'elle.
         Outil(Q.MnuSurfaceTuyau)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 10
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(10))
         Viser(Q.VueF, 20, 0, 20)
         Dim S As Surface = Dernier()
         Assert.True(S.Visible)
@@ -385,12 +368,12 @@ Public Class Espace3DCreationTests
         Assert.Equal(8, Géométrie.Count)
         'Iso U et iso V : la valeur du paramètre est demandée.
         Outil(Q.MnuCourbeIsoU)
-        AuxDialogues(Valeur(0.5))
+        AuxDialogues(Taper(Of EditeurValeur)(0.5))
         Viser(Q.VueD, -40, 0, 0)
         Dim C As CourbeLT = Dernier()
         Egal(New Coordonnées(0, -40, 30), C.Lieu(1), 1)
         Outil(Q.MnuCourbeIsoV)
-        AuxDialogues(Valeur(0))
+        AuxDialogues(Taper(Of EditeurValeur)(0))
         Viser(Q.VueD, -40, 0, 0)
         C = Dernier()
         Egal(New Coordonnées(-40, -40, 0), C.Lieu(1), 1)
@@ -453,51 +436,10 @@ Public Class Espace3DCreationTests
         Abonnés.DynamicInvoke(X, Y, Z)
     End Sub
 
-    'Choisit un outil comme l'utilisateur : son menu s'ouvre (Popup, qui remet l'outil à zéro), puis l'article est cliqué.
-    Private Sub Outil(ByVal Article As MenuItem)
-        Déclencher(Article.Parent, "OnPopup", EventArgs.Empty)
-        Article.PerformClick()
-    End Sub
-
-    'Clique la vue au pixel où elle montre (X, Y, Z) : l'inverse de Vue, qui prend (e.X − H0, Hauteur − (e.Y + V0), 0), le Replace par sa Matrice puis le divise par Echelle.
-    Private Sub Viser(ByVal V As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim P As Coordonnées = Déplace(New Coordonnées(X, Y, Z), V.Matrice)
-        Cliquer(V.PictureBox1, CInt(V.H0 + P.X * Echelle), CInt(V.PictureBox1.Height - (V.V0 + P.Y * Echelle)))
-    End Sub
-
     'Un point placé de face (X, Z) puis de dessus (Y).
     Private Sub Placer(ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
         Viser(Q.VueF, X, Y, Z)
         Viser(Q.VueD, X, Y, Z)
-    End Sub
-
-    Private Sub Ajouter(ByVal E As Object)
-        E.Visible = True
-        Géométrie.Add(E)
-    End Sub
-
-    Private Function Segment(ByVal X0 As Double, ByVal Y0 As Double, ByVal Z0 As Double, ByVal X1 As Double, ByVal Y1 As Double, ByVal Z1 As Double) As Droite
-        Segment = New Droite(0, 1)
-        Segment.Pt0 = New Coordonnées(X0, Y0, Z0)
-        Segment.Pt1 = New Coordonnées(X1, Y1, Z1)
-    End Function
-
-    'Les coordonnées données trois par trois.
-    Private Function Points(ByVal ParamArray C() As Double) As Collection
-        Points = New Collection
-        For I As Integer = 0 To C.Length - 1 Step 3
-            Points.Add(New Coordonnées(C(I), C(I + 1), C(I + 2)))
-        Next
-    End Function
-
-    Private Function Dernier() As Object
-        Return Géométrie(Géométrie.Count)
-    End Function
-
-    'Égaux à la précision d'un clic (un pixel), ou à celle donnée.
-    Private Sub Egal(ByVal Attendu As Coordonnées, ByVal Obtenu As Coordonnées, Optional ByVal Précision As Double = -1)
-        If Précision < 0 Then Précision = 1.5 / Echelle
-        Assert.True(DistPP(Attendu, Obtenu) <= Précision, String.Format("attendu ({0}; {1}; {2}), obtenu ({3}; {4}; {5})", Attendu.X, Attendu.Y, Attendu.Z, Obtenu.X, Obtenu.Y, Obtenu.Z))
     End Sub
 
     'Un plan de cette normale (au signe près) passant par ce point.
@@ -506,14 +448,6 @@ Public Class Espace3DCreationTests
         Egal(New Coordonnées(Normale.X, Normale.Y, Normale.Z), New Coordonnées(Signe * Pln.a, Signe * Pln.b, Signe * Pln.c), 0.000001)
         Assert.True(Math.Abs(Pln.a * Point.X + Pln.b * Point.Y + Pln.c * Point.Z - Pln.D) <= Précision)
     End Sub
-
-    'Répond à l'éditeur de valeur.
-    Private Function Valeur(ByVal Nombre As Double) As Action(Of Form)
-        Return Sub(F As Form)
-                   CType(F, EditeurValeur).Nombre = Nombre
-                   F.DialogResult = DialogResult.OK
-               End Sub
-    End Function
 
     'Répond à une boîte de saisie (InputBox) : son texte, puis OK.
     Private Function Saisie(ByVal Texte As String) As Action(Of Form)

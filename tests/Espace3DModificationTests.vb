@@ -2,14 +2,14 @@ Option Strict Off
 
 'Les outils de modification de l'espace 3D : déplacements, édition, copier/coller, vues, nouveau dessin dans un plan.
 'Vue de face (VueF) : X en largeur, Z en hauteur ; vue de dessus (VueD) : X et Y.
+'Les positions se vérifient à une demi-unité près (Egal(..., 0.5)) : les clics reprennent des points existants.
 Public Class Espace3DModificationTests
 
-    Private Fm As FeuilleMère
     Private Q As QuatreVues
 
     'L'espace 3D ouvert comme le fait le programme ; la copie des déplacements est active, comme au démarrage.
     Public Sub New()
-        Ouvrir()
+        Q = Espace3D()
         Copie = True
     End Sub
 
@@ -30,13 +30,13 @@ Public Class Espace3DModificationTests
         'Avec copie : la droite déplacée s'ajoute, l'originale reste.
         Viser(Q.VueD, 20, 0, 0)
         Assert.Equal(5, Géométrie.Count)
-        Egal(New Coordonnées(10, 20, 0), Géométrie(5).Pt0)
-        Egal(New Coordonnées(0, 0, 0), Géométrie(1).Pt0)
+        Egal(New Coordonnées(10, 20, 0), Géométrie(5).Pt0, 0.5)
+        Egal(New Coordonnées(0, 0, 0), Géométrie(1).Pt0, 0.5)
         'Sans copie : le cercle est remplacé à sa place.
         Outil(Q.MnuDepCopie)
         Viser(Q.VueD, -30, -50, 0)
         Assert.Equal(5, Géométrie.Count)
-        Egal(New Coordonnées(-40, -30, 0), Géométrie(2).Centre.Coor)
+        Egal(New Coordonnées(-40, -30, 0), Géométrie(2).Centre.Coor, 0.5)
         Assert.Equal(20, Géométrie(2).Rayon, 6)
     End Sub
 
@@ -49,22 +49,19 @@ Public Class Espace3DModificationTests
         Outil(Q.MnuDepCopie)
         'Rotation : l'axe (vertical, vu de face), puis l'angle.
         Outil(Q.MnuDepRotation)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurAngle).Nombre = Math.PI / 2
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurAngle)(Math.PI / 2))
         Viser(Q.VueF, -60, 0, 20)
         Assert.Equal("Rotation", Déplacement1.Typ)
         'Un quart de tour autour de l'axe x = -60, y = 0 : (0, 0) va en (-60, 60) et (40, 0) en (-60, 100).
         Viser(Q.VueD, 20, 0, 0)
-        Egal(New Coordonnées(-60, 60, 0), Géométrie(1).Pt0)
-        Egal(New Coordonnées(-60, 100, 0), Géométrie(1).Pt1)
+        Egal(New Coordonnées(-60, 60, 0), Géométrie(1).Pt0, 0.5)
+        Egal(New Coordonnées(-60, 100, 0), Géométrie(1).Pt1, 0.5)
         'Symétrie par le plan x = 70, appliquée au cercle.
         Outil(Q.MnuDepSymétrie)
         Viser(Q.VueD, 70, 20, 0)
         Assert.Equal("Symétrie", Déplacement1.Typ)
         Viser(Q.VueD, 10, -60, 0)
-        Egal(New Coordonnées(140, -60, 0), Géométrie(4).Centre.Coor)
+        Egal(New Coordonnées(140, -60, 0), Géométrie(4).Centre.Coor, 0.5)
         Assert.Equal(10, Géométrie(4).Rayon, 6)
         'Annuler l'angle ne définit rien.
         Outil(Q.MnuDepRotation)
@@ -90,18 +87,15 @@ Public Class Espace3DModificationTests
         Viser(Q.VueD, 40, 50, 0)
         Assert.Equal("Balancement", Déplacement1.Typ)
         Viser(Q.VueD, 30, 0, 0)
-        Egal(New Coordonnées(50, 50, 0), Géométrie(1).Pt0)
-        Egal(New Coordonnées(50, 90, 0), Géométrie(1).Pt1)
+        Egal(New Coordonnées(50, 50, 0), Géométrie(1).Pt0, 0.5)
+        Egal(New Coordonnées(50, 90, 0), Géométrie(1).Pt1, 0.5)
         'Homothétie de centre (-50,-40,0) et de rapport 2 : le rayon double.
         Ajouter(New Point3D(-50, -40, 0))
         Outil(Q.MnuDepHomothétie)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurValeur).Nombre = 2
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurValeur)(2))
         Viser(Q.VueD, -50, -40, 0)
         Viser(Q.VueD, -60, -50, 0)
-        Egal(New Coordonnées(-50, -60, 0), Géométrie(2).Centre.Coor)
+        Egal(New Coordonnées(-50, -60, 0), Géométrie(2).Centre.Coor, 0.5)
         Assert.Equal(20, Géométrie(2).Rayon, 6)
         'Des points alignés ne définissent pas de balancement.
         Outil(Q.MnuDepBalancement)
@@ -127,6 +121,7 @@ Public Class Espace3DModificationTests
         AuxDialogues(Sub(F As Form) CType(F, ListeDéplacements).ComboBox1.SelectedIndex = 1)
         Outil(Q.MnuDepActiver)
         Assert.Equal("Dix", Déplacement1.Nom)
+        Assert.Equal("Déplacer", Mode)
         'Suite : « Dix » puis « Quart », dans l'ordre cochés ; (0,0) → (10,0) → (0,10).
         AuxDialogues(Sub(F As Form)
                          Dim S As SuiteDéplacements = F
@@ -137,13 +132,13 @@ Public Class Espace3DModificationTests
         Outil(Q.MnuDepSuite)
         Assert.Equal("Suite", Déplacement1.Typ)
         Viser(Q.VueD, 20, 0, 0)
-        Egal(New Coordonnées(0, 10, 0), Géométrie(1).Pt0)
-        Egal(New Coordonnées(0, 50, 0), Géométrie(1).Pt1)
+        Egal(New Coordonnées(0, 10, 0), Géométrie(1).Pt0, 0.5)
+        Egal(New Coordonnées(0, 50, 0), Géométrie(1).Pt1, 0.5)
         'L'inverse ramène la droite.
         Outil(Q.MnuDepInverse)
         Viser(Q.VueD, 0, 30, 0)
-        Egal(New Coordonnées(0, 0, 0), Géométrie(1).Pt0)
-        Egal(New Coordonnées(40, 0, 0), Géométrie(1).Pt1)
+        Egal(New Coordonnées(0, 0, 0), Géométrie(1).Pt0, 0.5)
+        Egal(New Coordonnées(40, 0, 0), Géométrie(1).Pt1, 0.5)
         Assert.Equal(4, Déplacements.Count)
     End Sub
 
@@ -162,13 +157,13 @@ Public Class Espace3DModificationTests
         'L'origine glissée dans la vue de dessus : X et Y suivent, Z reste.
         Glisser(Q.VueD, New Coordonnées(0, 0, 0), New Coordonnées(-10, 5, 0))
         Assert.Equal("Editer Droite", Mode)
-        Egal(New Coordonnées(-10, 5, 0), Géométrie(2).Pt0)
+        Egal(New Coordonnées(-10, 5, 0), Géométrie(2).Pt0, 0.5)
         'L'extrémité prise sur un point, par le menu.
         Outil(Q.MnuModifDroiteExtrémité)
         Viser(Q.VueD, 30, 30, 0)
-        Egal(New Coordonnées(30, 30, 30), Géométrie(2).Pt1)
+        Egal(New Coordonnées(30, 30, 30), Géométrie(2).Pt1, 0.5)
         Outil(Q.MnuModifDroiteSens)
-        Egal(New Coordonnées(30, 30, 30), Géométrie(2).Pt0)
+        Egal(New Coordonnées(30, 30, 30), Géométrie(2).Pt0, 0.5)
         'Un clic hors de la droite termine son édition.
         Viser(Q.VueD, -80, -80, 0)
         Assert.Equal("Editer", Mode)
@@ -184,36 +179,29 @@ Public Class Espace3DModificationTests
         Assert.Equal("Editer Cercle", Mode)
         Assert.Same(Q.MenuModifCercle, Q.ContextMenu)
         Glisser(Q.VueD, New Coordonnées(0, 0, 0), New Coordonnées(10, 5, 0))
-        Egal(New Coordonnées(10, 5, 0), Géométrie(1).Centre.Coor)
+        Egal(New Coordonnées(10, 5, 0), Géométrie(1).Centre.Coor, 0.5)
         'Le rayon tapé.
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 30
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(30))
         Outil(Q.MnuModifCercleRayon)
         Assert.Equal(30, Géométrie(1).Rayon, 6)
         'Le centre pris sur un point.
         Outil(Q.MnuModifCercleCentre)
         Viser(Q.VueD, 60, 60, 0)
-        Egal(New Coordonnées(60, 60, 0), Géométrie(1).Centre.Coor)
+        Egal(New Coordonnées(60, 60, 0), Géométrie(1).Centre.Coor, 0.5)
         'Origine puis extrémité, cliquées sur le cercle : l'arc va de l'une à l'autre.
         Outil(Q.MnuModifCercleOrigine)
         Viser(Q.VueD, 90, 60, 0)
         Outil(Q.MnuModifCercleExtrémité)
         Viser(Q.VueD, 60, 30, 0)
         Dim C As Cercle = Géométrie(1)
-        Egal(New Coordonnées(90, 60, 0), C.PointAlpha(C.Alpha0))
-        Egal(New Coordonnées(60, 30, 0), C.PointAlpha(C.Alpha1))
+        Egal(New Coordonnées(90, 60, 0), C.PointAlpha(C.Alpha0), 0.5)
+        Egal(New Coordonnées(60, 30, 0), C.PointAlpha(C.Alpha1), 0.5)
         Assert.Equal("Editer Cercle", Mode)
     End Sub
 
     <Fact>
     Public Sub UnPointDeCourbeSeGlisseOuSeRemplace()
-        Dim Réseau As New Collection
-        For Each P As Double() In {New Double() {0, 0}, New Double() {20, 30}, New Double() {40, 0}}
-            Réseau.Add(New Coordonnées(P(0), P(1), 0))
-        Next
-        Dim Bz As New Bézier(Réseau)
+        Dim Bz As New Bézier(Points(0, 0, 0, 20, 30, 0, 40, 0, 0))
         Bz.Valider()
         Ajouter(Bz)
         Ajouter(New Point3D(20, -30, 0))
@@ -223,19 +211,15 @@ Public Class Espace3DModificationTests
         'Le point de contrôle 2 glissé : le réseau et la courbe rangés changent.
         Glisser(Q.VueD, New Coordonnées(20, 30, 0), New Coordonnées(20, 40, 0))
         Assert.Equal("Editer Courbe Bézier", Mode)
-        Egal(New Coordonnées(20, 40, 0), Géométrie(1).Réseau(2))
-        Egal(New Coordonnées(20, 20, 0), Géométrie(1).PointU(0.5))
+        Egal(New Coordonnées(20, 40, 0), Géométrie(1).Réseau(2), 0.5)
+        Egal(New Coordonnées(20, 20, 0), Géométrie(1).PointU(0.5), 0.5)
         'Puis remplacé par un point, par le menu (le point nommé est le plus proche du dernier clic).
         Outil(Q.MnuModifBézierRemplacer)
         Viser(Q.VueD, 20, -30, 0)
-        Egal(New Coordonnées(20, -30, 0), Géométrie(1).Réseau(2))
+        Egal(New Coordonnées(20, -30, 0), Géométrie(1).Réseau(2), 0.5)
         'La courbe MiCô : glisser un point, puis le remplacer.
         Géométrie = New Collection
-        Dim Lieu As New Collection
-        For Each P As Double() In {New Double() {0, 0}, New Double() {20, 30}, New Double() {40, 0}}
-            Lieu.Add(New Coordonnées(P(0), P(1), 0))
-        Next
-        Dim Lt As New CourbeLT(Lieu)
+        Dim Lt As New CourbeLT(Points(0, 0, 0, 20, 30, 0, 40, 0, 0))
         Lt.Tangenter()
         Lt.Valider()
         Ajouter(Lt)
@@ -246,10 +230,10 @@ Public Class Espace3DModificationTests
         Assert.Same(Q.MenuModifCourbeMiCôSurf, Q.ContextMenu)
         Glisser(Q.VueD, New Coordonnées(20, 30, 0), New Coordonnées(20, 40, 0))
         Assert.Equal("Editer Courbe JaltaRio", Mode)
-        Egal(New Coordonnées(20, 40, 0), Géométrie(1).Lieu(2))
+        Egal(New Coordonnées(20, 40, 0), Géométrie(1).Lieu(2), 0.5)
         Outil(Q.MnuModifCourbeMiCôSurfPoint)
         Viser(Q.VueD, 20, -30, 0)
-        Egal(New Coordonnées(20, -30, 0), Géométrie(1).Lieu(2))
+        Egal(New Coordonnées(20, -30, 0), Géométrie(1).Lieu(2), 0.5)
         Assert.Equal(2, Géométrie.Count)
     End Sub
 
@@ -269,11 +253,11 @@ Public Class Espace3DModificationTests
         Outil(Q.MnuColler)
         Assert.Equal(1, Géométrie.Count)
         'Un nouveau projet reçoit la droite.
-        Ouvrir()
+        Q = Espace3D()
         Assert.True(Clipboard.ContainsData("CopieAcoller"))
         Outil(Q.MnuColler)
         Dim D As Droite = Assert.Single(Géométrie)
-        Egal(New Coordonnées(40, 0, 0), D.Pt1)
+        Egal(New Coordonnées(40, 0, 0), D.Pt1, 0.5)
     End Sub
 
     <Fact>
@@ -350,10 +334,10 @@ Public Class Espace3DModificationTests
     <Fact>
     Public Sub UnNouveauDessinSePoseDansLePlanCliqué()
         Ajouter(New Plan(New Coordonnées(0, 0, 10), New Vecteur(1, 0, 1)))
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
+        Fmère.MnuFenêtreNouveauDessin2D.PerformClick()
         Assert.Equal("MiCôPlan", Mode)
         Viser(Q.VueF, 0, 0, 10)
-        Dim P As Planche = Assert.Single(Filles(Of Planche)(Fm))
+        Dim P As Planche = Assert.Single(Filles(Of Planche)(Fmère))
         For Each C As Coordonnées In {New Coordonnées(0, 0, 10), New Coordonnées(10, 0, 0), New Coordonnées(3, 50, 7)}
             Assert.Equal(P.Dessin1.Profondeur, Déplace(C, P.Dessin1.Matrice).Z, 6)
         Next
@@ -363,34 +347,9 @@ Public Class Espace3DModificationTests
 
 #Region "Aides"
 
-    Private Sub Ouvrir()
-        Fm = NouvelleFenêtre()
-        Fm.MnuFenêtreEspace3D.PerformClick()
-        Application.DoEvents()
-        Q = Assert.Single(Filles(Of QuatreVues)(Fm))
-    End Sub
-
-    'Choisit un outil comme l'utilisateur : son menu s'ouvre (Select d'un menu de la barre, Popup d'un menu contextuel), puis l'article est cliqué.
-    Private Sub Outil(ByVal Article As MenuItem)
-        If TypeOf Article.Parent Is MenuItem Then Déclencher(Article.Parent, "OnSelect", EventArgs.Empty)
-        If TypeOf Article.Parent Is ContextMenu Then Déclencher(Article.Parent, "OnPopup", EventArgs.Empty)
-        Article.PerformClick()
-    End Sub
-
     Private Function Vues() As Vue()
         Return New Vue() {Q.VueF, Q.VueG, Q.VueD, Q.VueP}
     End Function
-
-    'Le pixel où la vue montre un point : l'inverse de Vue, qui prend (e.X − H0, Hauteur − (e.Y + V0), 0), le Replace par sa Matrice puis le divise par Echelle.
-    Private Function Pixel(ByVal V As Vue, ByVal P As Coordonnées) As Point
-        Dim E As Coordonnées = Déplace(P, V.Matrice)
-        Return New Point(CInt(V.H0 + E.X * Echelle), CInt(V.PictureBox1.Height - (V.V0 + E.Y * Echelle)))
-    End Function
-
-    Private Sub Viser(ByVal V As Vue, ByVal X As Double, ByVal Y As Double, ByVal Z As Double)
-        Dim Px As Point = Pixel(V, New Coordonnées(X, Y, Z))
-        Cliquer(V.PictureBox1, Px.X, Px.Y)
-    End Sub
 
     'Bouton gauche enfoncé en A, glissé jusqu'en B, relâché.
     Private Sub Glisser(ByVal V As Vue, ByVal A As Coordonnées, ByVal B As Coordonnées)
@@ -399,27 +358,6 @@ Public Class Espace3DModificationTests
         Cliquer(V.PictureBox1, Pa.X, Pa.Y)
         Déclencher(V.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, Pb.X, Pb.Y, 0))
         Déclencher(V.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, Pb.X, Pb.Y, 0))
-    End Sub
-
-    Private Sub Ajouter(ByVal E As Object)
-        E.Visible = True
-        Géométrie.Add(E)
-    End Sub
-
-    Private Function Segment(ByVal X0 As Double, ByVal Y0 As Double, ByVal Z0 As Double, ByVal X1 As Double, ByVal Y1 As Double, ByVal Z1 As Double) As Droite
-        Segment = New Droite(0, 1)
-        Segment.Pt0 = New Coordonnées(X0, Y0, Z0)
-        Segment.Pt1 = New Coordonnées(X1, Y1, Z1)
-    End Function
-
-    'Un cercle horizontal (d'axe Z) de centre (X, Y, 0).
-    Private Function CercleZ(ByVal X As Double, ByVal Y As Double, ByVal R As Double) As Cercle
-        Return New Cercle(Segment(X, Y, 0, X, Y, 10), New Point3D(X + R, Y, 0))
-    End Function
-
-    'Deux positions égales à une demi-unité près : un clic tombe sur un pixel entier.
-    Private Sub Egal(ByVal Attendu As Coordonnées, ByVal Obtenu As Coordonnées)
-        Assert.True(DistPP(Attendu, Obtenu) < 0.5, String.Format("attendu ({0}; {1}; {2}), obtenu ({3}; {4}; {5})", Attendu.X, Attendu.Y, Attendu.Z, Obtenu.X, Obtenu.Y, Obtenu.Z))
     End Sub
 
 #End Region

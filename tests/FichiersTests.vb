@@ -22,15 +22,12 @@ Public Class FichiersTests
     <Fact>
     Public Sub UnDessinEnregistréSeRouvreÀLIdentique()
         Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Dim P2 As Planche = Filles(Of Planche)(Fm)(1)
+        NouvellePlanche(Fm)
+        Dim P2 As Planche = NouvellePlanche(Fm)
         P2.Dessin1.Titre = "Coupe AA"
         P2.Dessin1.Matrice = New Double(,) {{0, 1, 0}, {0, 0, 1}, {1, 0, 0}}
         P2.Dessin1.EchDessin = 0.5
-        Fm.MnuFenêtreEspace3D.PerformClick()
-        Application.DoEvents()
-        Dim Q As QuatreVues = Filles(Of QuatreVues)(Fm)(0)
+        Dim Q As QuatreVues = Espace3D(Fm)
         Q.VueP.Matrice = New Double(,) {{0.8, 0, 0.6}, {0, 1, 0}, {-0.6, 0, 0.8}}
         ChaqueSorteDElément(CStr(P2.Tag))
         Dim Sortes As String = SortesDe(Géométrie)
@@ -214,9 +211,7 @@ Public Class FichiersTests
     'Dans un dessin neuf, un trait pointillé ou mixte se dessine.
     <Fact>
     Public Sub LesTraitsPointillésEtMixtesSeDessinentDansUnDessinNeuf()
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Dim P As Planche = Filles(Of Planche)(Fm)(0)
+        Dim P As Planche = NouvellePlanche()
         Dim Vide As Integer = PixelsTracés(P.Dessin1.PictureBox1, CouleurPapier)
         For Each Style As Single() In {StylePointillé, StyleMixte}
             Dim D As New Droite(0, 1) With {.Style = Style}
@@ -293,23 +288,6 @@ Public Class FichiersTests
         Assert.Equal("dernier", Fm.Text)
     End Sub
 
-    'Activer un déplacement, dans l'espace 3D, ouvre la liste sur le dernier choisi et prend celui que l'on choisit.
-    <Fact>
-    Public Sub ActiverUnDéplacementOuvreLaListe()
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Dim Axe As New Droite(0, 1)
-        Axe.Pt1 = New Coordonnées(0, 0, 1)
-        Déplacements.Add(New Déplacement(Axe, Pi / 2) With {.Nom = "Quart"})
-        Déplacements.Add(New Déplacement(Axe, Pi) With {.Nom = "Demi"})
-        Fm.MnuFenêtreEspace3D.PerformClick()
-        Application.DoEvents()
-        Dim Q As QuatreVues = Filles(Of QuatreVues)(Fm)(0)
-        AuxDialogues(Sub(F As Form) CType(F, ListeDéplacements).ComboBox1.SelectedIndex = 1)
-        Q.MnuDepActiver.PerformClick()
-        Assert.Equal("Demi", Déplacement1.Nom)
-        Assert.Equal("Déplacer", Mode)
-    End Sub
-
     '---- Aides ----
 
     Private Shared Sub EffacerRéglages()
@@ -348,26 +326,6 @@ Public Class FichiersTests
                End Sub
     End Function
 
-    'Répond Réponse à chaque boîte modale ouverte pendant Action et rend leurs titres dans l'ordre.
-    Private Shared Function Titres(ByVal Action As Action, ByVal Réponse As DialogResult) As String()
-        Dim L As New List(Of String), Vues As New List(Of Form)
-        Dim H As EventHandler = Sub(s, e)
-                                    For Each F As Form In Application.OpenForms
-                                        If F.Modal AndAlso F.Visible AndAlso Not Vues.Contains(F) Then
-                                            Vues.Add(F) : L.Add(F.Text) : F.DialogResult = Réponse
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        AddHandler Application.Idle, H
-        Try
-            Action()
-        Finally
-            RemoveHandler Application.Idle, H
-        End Try
-        Return L.ToArray
-    End Function
-
     'Les fichiers du menu Récents, tels qu'il les montre quand il s'ouvre.
     Private Shared Function Récents(ByVal Fm As FeuilleMère) As String()
         Dim L As New List(Of String)
@@ -398,23 +356,12 @@ Public Class FichiersTests
 
     'Un élément de chaque sorte ; les cotes, textes, zones et symboles sur la planche Tg.
     Private Shared Sub ChaqueSorteDElément(ByVal Tg As String)
-        Dim D As New Droite(0, 1) With {.Lien = 3}
-        D.Pt0 = New Coordonnées(-80, 50, 0) : D.Pt1 = New Coordonnées(80, 50, 10)
-        Dim Axe As New Droite(0, 1)
-        Axe.Pt1 = New Coordonnées(0, 1, 0)
-        Dim Points As New Collection
-        Points.Add(New Coordonnées(-60, -40, 0)) : Points.Add(New Coordonnées(0, -70, 5)) : Points.Add(New Coordonnées(60, -40, 0))
-        Dim G2 As New Droite(0, 1)
-        G2.Pt0 = New Coordonnées(-40, 30, 40) : G2.Pt1 = New Coordonnées(40, 30, 40)
-        Dim Gén As New Collection
-        Gén.Add(D) : Gén.Add(G2)
-        Dim S As New Surface(Gén) With {.Visible = True}
+        Dim D As Droite = Segment(-80, 50, 0, 80, 50, 10)
+        D.Lien = 3
+        Dim Pts As Collection = Points(-60, -40, 0, 0, -70, 5, 60, -40, 0)
+        Dim S As New Surface(New Collection From {D, Segment(-40, 30, 40, 40, 30, 40)}) With {.Visible = True}
         S.Valider()
-        Dim R1 As New Collection, R2 As New Collection, Rs As New Collection
-        R1.Add(New Coordonnées(-50, -20, 60)) : R1.Add(New Coordonnées(50, -20, 60))
-        R2.Add(New Coordonnées(-50, 20, 70)) : R2.Add(New Coordonnées(50, 20, 70))
-        Rs.Add(R1) : Rs.Add(R2)
-        Dim SB As New SurfaceBézier(Rs) With {.Visible = True}
+        Dim SB As New SurfaceBézier(New Collection From {Points(-50, -20, 60, 50, -20, 60), Points(-50, 20, 70, 50, 20, 70)}) With {.Visible = True}
         SB.Valider()
         Dim Contour As New Collection
         Contour.Add(New Point3D(-90, -90, 0)) : Contour.Add(New Point3D(-70, -90, 0)) : Contour.Add(New Point3D(-70, -70, 0))
@@ -424,8 +371,8 @@ Public Class FichiersTests
         Sym.Géométrie.Add(D) : Sym.Géométrie.Add(Z)
         Sym.LienPrincipal.Add(True) : Sym.LienPrincipal.Add(New Coordonnées(1, 2, 3)) : Sym.LienPrincipal.Add(D)
         Sym.LienRéférent.Add(New Point3D(4, 5, 6))
-        For Each E As Object In New Object() {New Point3D(10, 20, 30), D, New Cercle(Axe, New Point3D(25, 0, 0)),
-                New Bézier(Points) With {.Visible = True}, New CourbeLT(Points) With {.Visible = True}, S, SB,
+        For Each E As Object In New Object() {New Point3D(10, 20, 30), D, New Cercle(Segment(0, 0, 0, 0, 1, 0), New Point3D(25, 0, 0)),
+                New Bézier(Pts) With {.Visible = True}, New CourbeLT(Pts) With {.Visible = True}, S, SB,
                 New Plan(New Coordonnées(0, 0, 0), New Vecteur(0, 1, 0)),
                 New Cote With {.Type = 11, .PointA = New Point3D(-80, 50, 0), .PointB = New Point3D(80, 50, 0),
                                .PointCote = New Point3D(0, 60, 0), .PointTexte = New Point3D(0, 60, 0),

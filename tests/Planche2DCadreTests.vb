@@ -3,24 +3,6 @@ Option Strict Off
 'La planche 2D : barre d'outils, touches, pointeur et édition.
 Public Class Planche2DCadreTests
 
-    Private Shared Function NouvellePlanche() As Planche
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Application.DoEvents()
-        Return Filles(Of Planche)(Fm)(0)
-    End Function
-
-    'Le pixel du point (H, V) de la planche.
-    Private Shared Function Pixel(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As Point
-        Dim D As Dessin = P.Dessin1
-        Return New Point(CInt(H * D.RapportGlobal + D.H0 + D.dH), CInt(D.V0 - (V * D.RapportGlobal + D.dV)))
-    End Function
-
-    Private Shared Sub Clic(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
-        Dim Px As Point = Pixel(P, H, V)
-        Cliquer(P.Dessin1.PictureBox1, Px.X, Px.Y)
-    End Sub
-
     <Fact>
     Public Sub ChaqueBoutonChoisitSonModeEtSonMenu()
         Dim P As Planche = NouvellePlanche()
@@ -57,9 +39,7 @@ Public Class Planche2DCadreTests
         Assert.Equal(25, Déplace(D.Pt0, P.Dessin1.Matrice).Y, 6)
         'Une courbe en cours : Echap l'abandonne, Entrée n'ajoute alors rien.
         Dim N As Integer = Géométrie.Count
-        For Each B As ToolBarButton In P.BarreOutils.Buttons
-            If CStr(B.Tag) = "COURBE" Then Déclencher(P.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(B))
-        Next
+        Bouton(P, "COURBE")
         Clic(P, 0, 0) : Clic(P, 30, 20) : Clic(P, 60, 0)
         Assert.Equal(3, CourbeLT1.Lieu.Count)
         Touche(P, Keys.Escape)
@@ -76,12 +56,8 @@ Public Class Planche2DCadreTests
         Dim D0 As Dessin = P.Dessin1
         Assert.Equal(Format((Px.X - D0.H0 - D0.dH) / D0.RapportGlobal / Unité, FormatCote) & vbCrLf &
                      Format((D0.V0 - Px.Y - D0.dV) / D0.RapportGlobal / Unité, FormatCote), P.HV.Text)
-        Dim D As New Droite(0, 1)
-        D.Pt0 = Replace(New Coordonnées(-50, 0, P.Dessin1.Profondeur), P.Dessin1.Matrice)
-        D.Pt1 = Replace(New Coordonnées(50, 0, P.Dessin1.Profondeur), P.Dessin1.Matrice)
         Géométrie.Add(New Point3D(0, 0, 0))
-        Géométrie.Add(D)
-        P.Dessin1.Refresh()
+        Ligne(P, -50, 0, 50, 0)
         P.MnuModifierEditer.PerformClick()
         Clic(P, 20, 0)
         Assert.Equal("Editer Droite", Mode)

@@ -3,58 +3,6 @@ Option Strict Off
 'La planche 2D : cotes, textes, symboles, hachures, zones, centre de gravité ; segmenter, limiter, raccorder.
 Public Class Planche2DCotationTests
 
-    Private Shared Function NouvellePlanche() As Planche
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Application.DoEvents()
-        Return Filles(Of Planche)(Fm)(0)
-    End Function
-
-    'Le point de l'espace qui est en (H, V) sur la planche.
-    Private Shared Function Espace(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As Coordonnées
-        Return Replace(New Coordonnées(H, V, P.Dessin1.Profondeur), P.Dessin1.Matrice)
-    End Function
-
-    'Le pixel du point (H, V) de la planche, comme Dessin le calcule.
-    Private Shared Function Pixel(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As MouseEventArgs
-        Dim D As Dessin = P.Dessin1
-        Return New MouseEventArgs(MouseButtons.Left, 1, CInt(H * D.RapportGlobal + D.H0 + D.dH), CInt(D.V0 - (V * D.RapportGlobal + D.dV)), 0)
-    End Function
-
-    'Un clic en (H, V) : bouton enfoncé, puis relâché sans bouger.
-    Private Shared Sub Clic(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
-        Glisser(P, H, V, H, V)
-    End Sub
-
-    'Bouton enfoncé en (H0, V0), pointeur amené en (H1, V1), bouton relâché.
-    Private Shared Sub Glisser(ByVal P As Planche, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double)
-        Déclencher(P.Dessin1.PictureBox1, "OnMouseDown", Pixel(P, H0, V0))
-        If H1 <> H0 Or V1 <> V0 Then Déclencher(P.Dessin1.PictureBox1, "OnMouseMove", Pixel(P, H1, V1))
-        Déclencher(P.Dessin1.PictureBox1, "OnMouseUp", Pixel(P, H1, V1))
-        'La planche redessinée, comme l'écran entre deux clics (Dans suit les éléments ajoutés).
-        P.Dessin1.Refresh()
-    End Sub
-
-    Private Shared Sub Bouton(ByVal P As Planche, ByVal Tag As String)
-        For Each B As ToolBarButton In P.BarreOutils.Buttons
-            If CStr(B.Tag) = Tag Then Déclencher(P.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(B))
-        Next
-    End Sub
-
-    'Un outil du menu Modifier, ouvert comme par la souris.
-    Private Shared Sub Modifier(ByVal P As Planche, ByVal Outil As MenuItem)
-        Déclencher(P.MnuModifier, "OnSelect", EventArgs.Empty)
-        Outil.PerformClick()
-    End Sub
-
-    Private Shared Function Segment(ByVal P As Planche, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double) As Droite
-        Dim D As New Droite(0, 1)
-        D.Pt0 = Espace(P, H0, V0)
-        D.Pt1 = Espace(P, H1, V1)
-        Géométrie.Add(D)
-        Return D
-    End Function
-
     'Les deux bouts d'une droite, vus sur la planche.
     Private Shared Function Bouts(ByVal P As Planche, ByVal D As Droite) As PointF()
         Dim A As Coordonnées = Déplace(D.Origine.Coor, P.Dessin1.Matrice), B As Coordonnées = Déplace(D.Extrémité.Coor, P.Dessin1.Matrice)
@@ -64,15 +12,11 @@ Public Class Planche2DCotationTests
     <Fact>
     Public Sub LesCotesMesurentDeuxPointsUnCercleEtUnAngle()
         Dim P As Planche = NouvellePlanche()
-        Géométrie.Add(New Point3D(Espace(P, 10, 10)))
-        Géométrie.Add(New Point3D(Espace(P, 40, 50)))
-        Dim Axe As New Droite(0, 1)
-        Axe.Pt0 = Espace(P, 100, 0)
-        Axe.Pt1 = Replace(New Coordonnées(100, 0, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
-        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, 120, 0))))
-        Segment(P, 0, -60, 100, -60)
-        Segment(P, 0, -60, 60, 0)
-        P.Dessin1.Refresh()
+        Géométrie.Add(New Point3D(PointEn(P, 10, 10)))
+        Géométrie.Add(New Point3D(PointEn(P, 40, 50)))
+        Rond(P, 100, 0, 20)
+        Ligne(P, 0, -60, 100, -60)
+        Ligne(P, 0, -60, 60, 0)
         Bouton(P, "COTE")
         'Entre deux points, horizontale, verticale puis oblique : le menu choisit le sens avant le clic qui place la cote.
         For Each Sens As Object() In {New Object() {P.MnuCoteHorizontale, 11, 30.0}, New Object() {P.MnuCoteVerticale, 12, 40.0}, New Object() {P.MnuCoteOblique, 1, 50.0}}
@@ -81,7 +25,7 @@ Public Class Planche2DCotationTests
             Assert.True(P.MnuCoteHorizontale.Visible)
             CType(Sens(0), MenuItem).PerformClick()
             Clic(P, 25, 70)
-            Dim Ct As Cote = Assert.IsType(Of Cote)(Géométrie(Géométrie.Count))
+            Dim Ct As Cote = Dernier(Of Cote)()
             Assert.Equal(CByte(Sens(1)), Ct.Type)
             Assert.Equal(CDbl(Sens(2)), Ct.Valeur, 6)
             Assert.Equal(25, Ct.PointCote.X, 1.0)
@@ -125,7 +69,7 @@ Public Class Planche2DCotationTests
                      End Sub)
         'Le texte est écrit au clic et suit le pointeur tant que le bouton reste enfoncé.
         Glisser(P, 20, 80, 30, 90)
-        Dim T As Texte = Assert.IsType(Of Texte)(Géométrie(Géométrie.Count))
+        Dim T As Texte = Dernier(Of Texte)()
         Assert.Equal("Vue de ''face''", T.Chaine)
         Assert.Equal(30, T.Position.X, 1.0)
         Assert.Equal(90, T.Position.Y, 1.0)
@@ -136,9 +80,8 @@ Public Class Planche2DCotationTests
         Dim Ct As New Cote With {.Type = 11, .PointA = New Point3D(-80, 0, 0), .PointB = New Point3D(-20, 0, 0), .PointCote = New Point3D(-50, 20, 0),
                                  .PointTexte = New Point3D(-50, 20, 0), .Valeur = 60, .Format = "0", .Visible = True, .Tag = CStr(P.Tag)}
         Géométrie.Add(Ct)
-        Géométrie.Add(New Point3D(Espace(P, 60, -60)))
-        P.Dessin1.Refresh()
-        Modifier(P, P.MnuModifierEditer)
+        Géométrie.Add(New Point3D(PointEn(P, 60, -60)))
+        Outil(P.MnuModifierEditer)
         Clic(P, 30, 90)
         Assert.Equal("Editer texte", Mode)
         Glisser(P, 31, 89, -40, 60)
@@ -177,7 +120,7 @@ Public Class Planche2DCotationTests
                      End Sub)
         Clic(P, 40, -30)
         Assert.Equal({"Vanne"}, Noms)
-        Dim Sb As Symbole = Assert.IsType(Of Symbole)(Géométrie(Géométrie.Count))
+        Dim Sb As Symbole = Dernier(Of Symbole)()
         Assert.Equal("Vanne", Sb.Nom)
         Assert.Equal(1, Sb.Géométrie.Count)
         Assert.NotSame(Modèle.Géométrie, Sb.Géométrie)
@@ -195,8 +138,7 @@ Public Class Planche2DCotationTests
     <Fact>
     Public Sub UnContourFerméDevientZoneDonneSonCentreDeGravitéEtSeHachure()
         Dim P As Planche = NouvellePlanche()
-        Segment(P, 10, 10, 70, 10) : Segment(P, 70, 10, 70, 50) : Segment(P, 70, 50, 10, 50) : Segment(P, 10, 50, 10, 10)
-        P.Dessin1.Refresh()
+        Ligne(P, 10, 10, 70, 10) : Ligne(P, 70, 10, 70, 50) : Ligne(P, 70, 50, 10, 50) : Ligne(P, 10, 50, 10, 10)
         Dim Contourer As Action = Sub()
                                       Clic(P, 40, 10) : Clic(P, 70, 30) : Clic(P, 40, 50) : Clic(P, 10, 30)
                                       Touche(P, Keys.Enter)
@@ -246,12 +188,8 @@ Public Class Planche2DCotationTests
             Assert.Equal(3 / P.Dessin1.EchDessin, Ecarts(I) - Ecarts(I - 1), 0.001)
         Next
         'Un disque hachuré de traits verticaux (un angle qu'aucun bouton du dialogue ne change) : chaque trait va d'un bord à l'autre.
-        Dim Axe As New Droite(0, 1)
-        Axe.Pt0 = Espace(P, 110, 30)
-        Axe.Pt1 = Replace(New Coordonnées(110, 30, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
-        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, 125, 30))))
+        Rond(P, 110, 30, 15)
         Dim N As Integer = Géométrie.Count
-        P.Dessin1.Refresh()
         AngleHachures = Math.PI / 2
         AuxDialogues(Sub(F As Form)
                          'Aucun angle coché : l'angle en cours est gardé.
@@ -263,7 +201,6 @@ Public Class Planche2DCotationTests
                      End Sub, Fermer(DialogResult.OK))
         Clic(P, 110, 45)
         Touche(P, Keys.Enter)
-        AngleHachures = Math.PI / 4
         Assert.InRange(Géométrie.Count - N, 8, 10)
         For I As Integer = N + 1 To Géométrie.Count
             Dim B As PointF() = Bouts(P, Géométrie(I))
@@ -277,30 +214,26 @@ Public Class Planche2DCotationTests
     <Fact>
     Public Sub UneDroiteSeCoupeSeLimiteEtSeRaccorde()
         Dim P As Planche = NouvellePlanche()
-        Segment(P, -80, -40, -20, -40)
-        Géométrie.Add(New Point3D(Espace(P, -50, -40)))
-        Segment(P, 0, -40, 60, -40)
-        Segment(P, 40, -70, 40, -10)
-        Segment(P, 100, -80, 160, -80)
-        Segment(P, 100, -80, 100, -20)
-        P.Dessin1.Refresh()
+        Ligne(P, -80, -40, -20, -40)
+        Géométrie.Add(New Point3D(PointEn(P, -50, -40)))
+        Ligne(P, 0, -40, 60, -40)
+        Ligne(P, 40, -70, 40, -10)
+        Ligne(P, 100, -80, 160, -80)
+        Ligne(P, 100, -80, 100, -20)
         'Coupée au point : deux droites, celle du premier clic à sa place.
-        Modifier(P, P.MnuModifierSegmenter)
+        Outil(P.MnuModifierSegmenter)
         Clic(P, -70, -40)
         Clic(P, -50, -40)
         Assert.Equal(New PointF() {New PointF(-80, -40), New PointF(-50, -40)}, Bouts(P, Géométrie(1)))
         Assert.Equal(New PointF() {New PointF(-50, -40), New PointF(-20, -40)}, Bouts(P, Géométrie(7)))
         'Limitée à la droite qui la croise, du côté cliqué.
-        Modifier(P, P.MnuModifierLimiter)
+        Outil(P.MnuModifierLimiter)
         Clic(P, 10, -40)
         Clic(P, 40, -20)
         Assert.Equal(New PointF() {New PointF(0, -40), New PointF(40, -40)}, Bouts(P, Géométrie(3)))
         'Deux droites raccordées par un arc du rayon tapé.
-        Modifier(P, P.MnuModifierRaccorder)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 10
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        Outil(P.MnuModifierRaccorder)
+        AuxDialogues(Taper(Of EditeurLongueur)(10))
         Clic(P, 140, -80)
         Clic(P, 100, -40)
         Assert.Equal(New PointF() {New PointF(110, -80), New PointF(160, -80)}, Bouts(P, Géométrie(5)))

@@ -3,69 +3,9 @@ Option Strict Off
 'Les outils de création de la planche 2D (points, droites, cercles, courbes), par des clics sur la planche.
 Public Class Planche2DCreationTests
 
-    Private Shared Function NouvellePlanche() As Planche
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Application.DoEvents()
-        Return Filles(Of Planche)(Fm)(0)
-    End Function
-
-    'Le point de l'espace qui est en (H, V) sur la planche.
-    Private Shared Function Espace(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As Coordonnées
-        Return Replace(New Coordonnées(H, V, P.Dessin1.Profondeur), P.Dessin1.Matrice)
-    End Function
-
-    'Une droite, un cercle (centre, rayon) ou un point de la planche, déjà dessinés.
-    Private Shared Function Segment(ByVal P As Planche, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double) As Droite
-        Segment = New Droite(0, 1)
-        Segment.Pt0 = Espace(P, H0, V0)
-        Segment.Pt1 = Espace(P, H1, V1)
-        Géométrie.Add(Segment)
-    End Function
-
-    Private Shared Function Rond(ByVal P As Planche, ByVal H As Double, ByVal V As Double, ByVal R As Double) As Cercle
-        Dim Axe As New Droite(0, 1)
-        Axe.Pt0 = Espace(P, H, V)
-        Axe.Pt1 = Replace(New Coordonnées(H, V, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
-        Rond = New Cercle(Axe, New Point3D(Axe.Pt0), R)
-        Géométrie.Add(Rond)
-    End Function
-
+    'Un point de la planche, déjà dessiné.
     Private Shared Sub Pointé(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
-        Géométrie.Add(New Point3D(Espace(P, H, V)))
-    End Sub
-
-    'Choisit un outil comme l'utilisateur : son menu contextuel s'ouvre (Popup remet l'outil à zéro), puis l'article est cliqué.
-    Private Shared Sub Outil(ByVal Article As MenuItem)
-        GetType(ContextMenu).GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Article.Parent, New Object() {EventArgs.Empty})
-        Article.PerformClick()
-    End Sub
-
-    'Un clic gauche sur la planche au pixel du point (H, V) de la planche, une fois le dessin à jour.
-    Private Shared Sub Clic(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
-        Dim D As Dessin = P.Dessin1
-        D.Refresh()
-        Cliquer(D.PictureBox1, CInt(H * D.RapportGlobal + D.H0 + D.dH), CInt(D.V0 - (V * D.RapportGlobal + D.dV)))
-    End Sub
-
-    'Une touche enfoncée sur la planche.
-    Private Shared Sub Touche(ByVal P As Planche, ByVal Touches As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P, New Object() {New KeyEventArgs(Touches)})
-    End Sub
-
-    'Le dernier élément de la géométrie, de ce type.
-    Private Shared Function Dernier(Of T)() As T
-        Assert.IsType(Of T)(Géométrie(Géométrie.Count))
-        Return Géométrie(Géométrie.Count)
-    End Function
-
-    'Vérifie qu'un point de l'espace est en (H, V) sur la planche, à deux pixels près (les clics tombent sur des pixels).
-    Private Shared Sub EstEn(ByVal P As Planche, ByVal H As Double, ByVal V As Double, ByVal C As Coordonnées)
-        Dim F As Coordonnées = Déplace(C, P.Dessin1.Matrice)
-        Dim Pixel As Double = 2 / P.Dessin1.RapportGlobal
-        Assert.Equal(H, F.X, Pixel)
-        Assert.Equal(V, F.Y, Pixel)
-        Assert.Equal(P.Dessin1.Profondeur, F.Z, 0.000001)
+        Géométrie.Add(New Point3D(PointEn(P, H, V)))
     End Sub
 
     <Fact>
@@ -96,7 +36,7 @@ Public Class Planche2DCreationTests
     <Fact>
     Public Sub UnPointAuMilieuAuCentreALExtrémitéOuProjeté()
         Dim P As Planche = NouvellePlanche()
-        Segment(P, -40, 0, 40, 0)
+        Ligne(P, -40, 0, 40, 0)
         Rond(P, 0, 50, 20)
         Pointé(P, 10, -30)
         Outil(P.MnuPointMilieu)
@@ -120,7 +60,7 @@ Public Class Planche2DCreationTests
     <Fact>
     Public Sub UnElémentDAutreSorteOuUnClicDansLeVideNAjouteRien()
         Dim P As Planche = NouvellePlanche()
-        Segment(P, -40, 0, 40, 0)
+        Ligne(P, -40, 0, 40, 0)
         Rond(P, 0, 50, 20)
         Outil(P.MnuPointMilieu)
         Clic(P, 20, 50)
@@ -175,11 +115,8 @@ Public Class Planche2DCreationTests
     <Fact>
     Public Sub UneParallèleADistanceTapéeAvecShift()
         Dim P As Planche = NouvellePlanche()
-        Dim L As Droite = Segment(P, -40, 0, 40, 0)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 12
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        Dim L As Droite = Ligne(P, -40, 0, 40, 0)
+        AuxDialogues(Taper(Of EditeurLongueur)(12))
         Outil(P.MnuDroiteParallèle)
         Clic(P, 10, 0)
         Touche(P, Keys.Shift Or Keys.ShiftKey)
@@ -192,8 +129,8 @@ Public Class Planche2DCreationTests
     <Fact>
     Public Sub UneBissectriceEtDesTangentes()
         Dim P As Planche = NouvellePlanche()
-        Segment(P, -80, 0, 0, 0)
-        Segment(P, -80, -80, -80, 0)
+        Ligne(P, -80, 0, 0, 0)
+        Ligne(P, -80, -80, -80, 0)
         'Les deux clics sont dans l'angle droit : la bissectrice part du sommet vers eux, à 45°.
         Outil(P.MnuDroiteBissectrice)
         Clic(P, -40, 0)
@@ -239,10 +176,7 @@ Public Class Planche2DCreationTests
         EstEn(P, 0, 0, C.Centre.Coor)
         Assert.Equal(30, C.Rayon, 2 / P.Dessin1.RapportGlobal)
 
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 15
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(15))
         Outil(P.MnuCercleCentreRayon)
         Clic(P, 80, 40)
         C = Dernier(Of Cercle)()
@@ -265,15 +199,11 @@ Public Class Planche2DCreationTests
         Assert.True(C.Visible)
         Assert.Equal(4, Géométrie.Count)
         'Trois points alignés : le programme le dit et n'ajoute rien.
-        Dim Averti As Boolean
-        AuxDialogues(Sub(F As Form)
-                         Averti = True
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
-        Clic(P, -80, 80)
-        Clic(P, -60, 80)
-        Clic(P, -40, 80)
-        Assert.True(Averti)
+        Assert.Single(Titres(Sub()
+                                 Clic(P, -80, 80)
+                                 Clic(P, -60, 80)
+                                 Clic(P, -40, 80)
+                             End Sub, DialogResult.OK))
         Assert.Equal(4, Géométrie.Count)
     End Sub
 
@@ -281,9 +211,9 @@ Public Class Planche2DCreationTests
     Public Sub DesCerclesTangentsATroisDroitesEtADeuxEléments()
         Dim P As Planche = NouvellePlanche()
         'Le triangle rectangle (0,0) (60,0) (0,80) : son cercle inscrit a pour centre (20,20) et rayon 20.
-        Segment(P, -100, 0, 80, 0)
-        Segment(P, 0, -20, 0, 100)
-        Segment(P, 75, -20, -15, 100)
+        Ligne(P, -100, 0, 80, 0)
+        Ligne(P, 0, -20, 0, 100)
+        Ligne(P, 75, -20, -15, 100)
         Outil(P.MnuCercleTangent3droites)
         Assert.Equal("Cercle tangent 3 Droites", Mode)
         Clic(P, 30, 0)
@@ -294,10 +224,7 @@ Public Class Planche2DCreationTests
         Assert.Equal(20, C.Rayon, 0.001)
 
         'Deux droites et un rayon : le cercle dans l'angle des clics.
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 5
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(5))
         Outil(P.MnuCercleTangent)
         Clic(P, -10, 0)
         Clic(P, 0, -10)
@@ -306,10 +233,7 @@ Public Class Planche2DCreationTests
         Assert.Equal(5, C.Rayon, 0.001)
         'Une droite et un cercle : le cercle de rayon 10 touche les deux.
         Dim Rd As Cercle = Rond(P, -60, 30, 15)
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 10
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(10))
         Clic(P, -60, 0)
         Clic(P, -60, 15)
         C = Dernier(Of Cercle)()
@@ -352,10 +276,7 @@ Public Class Planche2DCreationTests
         Assert.Equal(2, Dernier(Of CourbeLT).Lieu.Count)
 
         'La parallèle : la courbe, puis le côté ; la distance vient de l'éditeur.
-        AuxDialogues(Sub(F As Form)
-                         CType(F, EditeurLongueur).Nombre = 6
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Taper(Of EditeurLongueur)(6))
         Outil(P.MnuCourbeParallèle)
         Clic(P, 50, 40)
         Clic(P, 50, 20)
@@ -364,7 +285,7 @@ Public Class Planche2DCreationTests
         For Each Pt As Coordonnées In Par.Lieu
             Assert.Equal(6, DistPtElément(Pt, Crb), 0.3)
         Next
-        Assert.True(DistPtElément(Espace(P, 50, 20), Par) < DistPtElément(Espace(P, 50, 60), Par))
+        Assert.True(DistPtElément(PointEn(P, 50, 20), Par) < DistPtElément(PointEn(P, 50, 60), Par))
         Assert.Equal(4, Géométrie.Count)
     End Sub
 

@@ -3,79 +3,25 @@ Option Strict Off
 'La planche 2D : déplacements, éditions, copier-coller, import 3D, figures et effacement, par des clics sur la planche.
 Public Class Planche2DModificationTests
 
-    Private Shared Function NouvellePlanche() As Planche
-        Dim Fm As FeuilleMère = NouvelleFenêtre()
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Application.DoEvents()
-        Return Filles(Of Planche)(Fm)(0)
-    End Function
-
-    'Le point de l'espace qui est en (H, V) sur la planche, et l'inverse.
-    Private Shared Function Espace(ByVal P As Planche, ByVal H As Double, ByVal V As Double) As Coordonnées
-        Return Replace(New Coordonnées(H, V, P.Dessin1.Profondeur), P.Dessin1.Matrice)
-    End Function
-
+    'Un point de l'espace vu sur la planche.
     Private Shared Function Feuille(ByVal P As Planche, ByVal C As Coordonnées) As Coordonnées
         Return Déplace(C, P.Dessin1.Matrice)
     End Function
 
-    'Un évènement de souris (OnMouseDown, OnMouseMove, OnMouseUp) sur l'image de la planche, au pixel d'un point de l'espace.
-    'Comme entre deux gestes de l'utilisateur, la planche se redessine d'abord (ce qui refait Dans et Hors).
-    Private Shared Sub Souris(ByVal P As Planche, ByVal Méthode As String, ByVal C As Coordonnées)
-        Dim D As Dessin = P.Dessin1
-        D.Refresh()
-        Dim F As Coordonnées = Déplace(C, D.Matrice)
-        Dim E As New MouseEventArgs(MouseButtons.Left, 1, CInt(F.X * D.RapportGlobal + D.H0 + D.dH), CInt(D.V0 - (F.Y * D.RapportGlobal + D.dV)), 0)
-        GetType(Control).GetMethod(Méthode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(D.PictureBox1, New Object() {E})
-    End Sub
-
-    Private Shared Sub Clic(ByVal P As Planche, ByVal H As Double, ByVal V As Double)
-        Souris(P, "OnMouseDown", Espace(P, H, V))
-    End Sub
-
-    Private Shared Sub Entrée(ByVal P As Planche)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P, New Object() {New KeyEventArgs(Keys.Enter)})
-    End Sub
-
-    Private Shared Sub Surgir(ByVal Menu As ContextMenu)
-        Menu.GetType.GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).Invoke(Menu, New Object() {EventArgs.Empty})
-    End Sub
-
-    'Une droite de la planche, ajoutée au dessin.
-    Private Shared Function Ligne(ByVal P As Planche, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double) As Droite
-        Dim D As New Droite(0, 1) With {.Pt0 = Espace(P, H0, V0), .Pt1 = Espace(P, H1, V1), .Visible = True, .Largeur = 1}
-        Géométrie.Add(D)
-        P.Refresh()
-        Return D
-    End Function
-
-    'Un point est en (H, V) sur la planche, à l'arrondi du pixel près.
-    Private Shared Sub EnHV(ByVal P As Planche, ByVal H As Double, ByVal V As Double, ByVal C As Coordonnées)
-        Dim F As Coordonnées = Feuille(P, C)
-        Assert.True(Math.Abs(F.X - H) < 0.5 And Math.Abs(F.Y - V) < 0.5, String.Format("({0}; {1}) au lieu de ({2}; {3})", F.X, F.Y, H, V))
-    End Sub
-
+    'Les bouts d'une droite sont en (H0, V0) et (H1, V1) sur la planche, à l'arrondi du pixel près.
     Private Shared Sub DroiteEn(ByVal P As Planche, ByVal D As Droite, ByVal H0 As Double, ByVal V0 As Double, ByVal H1 As Double, ByVal V1 As Double)
-        EnHV(P, H0, V0, D.Origine.Coor)
-        EnHV(P, H1, V1, D.Extrémité.Coor)
+        EstEn(P, H0, V0, D.Origine.Coor, 0.5)
+        EstEn(P, H1, V1, D.Extrémité.Coor, 0.5)
     End Sub
-
-    Private Shared Function Avec(ByVal Nombre As Double) As Action(Of Form)
-        Return Sub(F As Form)
-                   F.GetType.GetProperty("Nombre").SetValue(F, Nombre, Nothing)
-                   F.DialogResult = DialogResult.OK
-               End Sub
-    End Function
 
     <Fact>
     Public Sub UneTranslationDéplaceAvecOuSansCopieEtSonInverseLaDéfait()
         Dim P As Planche = NouvellePlanche()
         Ligne(P, 0, 0, 20, 0)
         Géométrie.Add(New Texte(New Coordonnées(30, 30, 0), "T", Color.Black, True, CStr(P.Tag), Police, 0))
-        Géométrie.Add(New Point3D(Espace(P, 60, 70)))
-        P.MnuDéplacement.PerformSelect()
-        If Not Copie Then P.MnuDéplacementCopie.PerformClick()
-        P.MnuDéplacementTranslation.PerformClick()
+        Géométrie.Add(New Point3D(PointEn(P, 60, 70)))
+        If Not Copie Then Outil(P.MnuDéplacementCopie)
+        Outil(P.MnuDéplacementTranslation)
         Clic(P, 0, 0)
         Clic(P, 60, 70)
         Assert.Equal("Translation", Déplacement1.Typ)
@@ -105,10 +51,9 @@ Public Class Planche2DModificationTests
         Dim P As Planche = NouvellePlanche()
         Ligne(P, 0, 0, 20, 0)
         Ligne(P, -50, 30, 50, 30)
-        P.MnuDéplacement.PerformSelect()
-        If Copie Then P.MnuDéplacementCopie.PerformClick()
-        P.MnuDéplacementRotation.PerformClick()
-        AuxDialogues(Avec(Math.PI / 2))
+        If Copie Then Outil(P.MnuDéplacementCopie)
+        Outil(P.MnuDéplacementRotation)
+        AuxDialogues(Taper(Of EditeurAngle)(Math.PI / 2))
         Clic(P, 0, 0)
         Clic(P, 10, 0)
         DroiteEn(P, Géométrie(1), 0, 0, 0, 20)
@@ -118,14 +63,14 @@ Public Class Planche2DModificationTests
         Clic(P, 0, 10)
         DroiteEn(P, Géométrie(1), 0, 60, 0, 40)
         P.MnuDéplacementHomothétie.PerformClick()
-        AuxDialogues(Avec(2))
+        AuxDialogues(Taper(Of EditeurValeur)(2))
         Clic(P, -50, 30)
         Clic(P, 0, 50)
         DroiteEn(P, Géométrie(1), 50, 90, 50, 50)
         'L'homothétie de rapport 0 n'est pas définie.
         Dim Nombre As Integer = Déplacements.Count
         P.MnuDéplacementHomothétie.PerformClick()
-        AuxDialogues(Avec(0))
+        AuxDialogues(Taper(Of EditeurValeur)(0))
         Clic(P, -30, -30)
         Assert.Equal(Nombre, Déplacements.Count)
         Assert.Equal(2, Géométrie.Count)
@@ -135,8 +80,7 @@ Public Class Planche2DModificationTests
     Public Sub LesBoutsEtLaCouleurDUneDroiteEditéeSontDansLaGéométrie()
         Dim P As Planche = NouvellePlanche()
         Ligne(P, 0, 0, 40, 0)
-        P.MnuModifier.PerformSelect()
-        P.MnuModifierEditer.PerformClick()
+        Outil(P.MnuModifierEditer)
         Clic(P, 20, 0)
         Assert.Equal("Editer Droite", Mode)
         P.MnuModifDroiteOrigine.PerformClick()
@@ -147,15 +91,13 @@ Public Class Planche2DModificationTests
         Clic(P, 50, 30)
         DroiteEn(P, Géométrie(1), -10, 30, 50, 30)
         'Glisser l'extrémité, puis toute la droite.
-        Clic(P, 50, 30)
+        Appuyer(P, 50, 30)
         Assert.Equal("Editer Droite Down", Mode)
-        Souris(P, "OnMouseMove", Espace(P, 60, 10))
-        Souris(P, "OnMouseUp", Espace(P, 60, 10))
+        Souris(P, "OnMouseMove", 60, 10)
+        Souris(P, "OnMouseUp", 60, 10)
         Assert.Equal("Editer Droite", Mode)
         DroiteEn(P, Géométrie(1), -10, 30, 60, 10)
-        Clic(P, 25, 20)
-        Souris(P, "OnMouseMove", Espace(P, 25, 0))
-        Souris(P, "OnMouseUp", Espace(P, 25, 0))
+        Glisser(P, 25, 20, 25, 0)
         DroiteEn(P, Géométrie(1), -10, 10, 60, -10)
         AuxDialogues(Sub(F As Form)
                          P.ColorDialog1.Color = Color.Blue
@@ -171,29 +113,25 @@ Public Class Planche2DModificationTests
     <Fact>
     Public Sub LeCentreEtLeRayonDUnCercleEditéSontDansLaGéométrie()
         Dim P As Planche = NouvellePlanche()
-        Dim Axe As New Droite(0, 1) With {.Pt0 = Espace(P, -40, -30)}
-        Axe.Pt1 = Replace(New Coordonnées(-40, -30, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
-        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, -25, -30))))
-        P.Refresh()
-        P.MnuModifier.PerformSelect()
-        P.MnuModifierEditer.PerformClick()
+        Rond(P, -40, -30, 15)
+        Outil(P.MnuModifierEditer)
         Clic(P, -40, -15)
         Assert.Equal("Editer Cercle", Mode)
         P.MnuModifCercleCentre.PerformClick()
         Clic(P, -40, 20)
         Dim C As Cercle = Géométrie(1)
-        EnHV(P, -40, 20, C.Centre.Coor)
+        EstEn(P, -40, 20, C.Centre.Coor, 0.5)
         Assert.Equal(15.0, C.Rayon, 6)
-        Clic(P, -25, 20)
+        Appuyer(P, -25, 20)
         Assert.Equal("Editer Cercle Down", Mode)
-        Souris(P, "OnMouseMove", Espace(P, -15, 20))
-        Souris(P, "OnMouseUp", Espace(P, -15, 20))
+        Souris(P, "OnMouseMove", -15, 20)
+        Souris(P, "OnMouseUp", -15, 20)
         C = Géométrie(1)
         Assert.True(Math.Abs(C.Rayon - 25) < 0.5, C.Rayon.ToString)
-        EnHV(P, -40, 20, C.Centre.Coor)
+        EstEn(P, -40, 20, C.Centre.Coor, 0.5)
         'Avec Shift, le rayon se tape.
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P, New Object() {New KeyEventArgs(Keys.ShiftKey Or Keys.Shift)})
-        AuxDialogues(Avec(30))
+        Touche(P, Keys.ShiftKey Or Keys.Shift)
+        AuxDialogues(Taper(Of EditeurLongueur)(30))
         Clic(P, -40, 20 + C.Rayon)
         Assert.Equal(30.0, Géométrie(1).Rayon, 6)
         Assert.Equal("Editer Cercle", Mode)
@@ -203,29 +141,24 @@ Public Class Planche2DModificationTests
     Public Sub UnPointRemplacéDansUneCourbeMiCôEtUneCourbeDeBézier()
         Dim P As Planche = NouvellePlanche()
         Dim Lieu As New Collection, Réseau As New Collection
-        Lieu.Add(Espace(P, -60, 40)) : Lieu.Add(Espace(P, -30, 60)) : Lieu.Add(Espace(P, 0, 40))
-        Réseau.Add(Espace(P, -60, -40)) : Réseau.Add(Espace(P, 0, -10)) : Réseau.Add(Espace(P, 60, -40))
+        Lieu.Add(PointEn(P, -60, 40)) : Lieu.Add(PointEn(P, -30, 60)) : Lieu.Add(PointEn(P, 0, 40))
+        Réseau.Add(PointEn(P, -60, -40)) : Réseau.Add(PointEn(P, 0, -10)) : Réseau.Add(PointEn(P, 60, -40))
         Dim Crb As New CourbeLT(Lieu) With {.Visible = True}
         Géométrie.Add(Crb)
         Géométrie.Add(New Bézier(Réseau) With {.Visible = True})
-        P.Refresh()
-        P.MnuModifier.PerformSelect()
-        P.MnuModifierEditer.PerformClick()
+        Outil(P.MnuModifierEditer)
         Clic(P, -30, 60)
         Assert.Equal("Editer Courbe JaltaRio", Mode)
-        Surgir(P.MenuModifCourbeJaltaRio)
-        P.MnuModifMiCôChanger.PerformClick()
+        Outil(P.MnuModifMiCôChanger)
         Clic(P, -30, 70)
         Assert.Equal("Editer Courbe JaltaRio", Mode)
-        EnHV(P, -30, 70, Géométrie(1).Lieu(2))
-        P.MnuModifier.PerformSelect()
-        P.MnuModifierEditer.PerformClick()
+        EstEn(P, -30, 70, Géométrie(1).Lieu(2), 0.5)
+        Outil(P.MnuModifierEditer)
         Clic(P, 0, -25)
         Assert.Equal("Editer Courbe Bézier", Mode)
-        Surgir(P.MenuModifCourbeBézier)
-        P.MnuModifBézierRemplacer.PerformClick()
+        Outil(P.MnuModifBézierRemplacer)
         Clic(P, 0, -60)
-        EnHV(P, 0, -60, Géométrie(2).Réseau(2))
+        EstEn(P, 0, -60, Géométrie(2).Réseau(2), 0.5)
         Assert.Equal(3, Géométrie(2).Réseau.Count)
     End Sub
 
@@ -236,19 +169,11 @@ Public Class Planche2DModificationTests
         P.MnuCopier.PerformClick()
         Clic(P, 10, 0)
         Assert.True(My.Computer.Clipboard.ContainsData("CopieAcoller"))
-        Dim Message As String = Nothing
-        AuxDialogues(Sub(F As Form)
-                         Message = F.Text
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
-        P.MnuColler.PerformClick()
-        Assert.Equal("Collage refusé", Message)
+        Assert.Equal({"Collage refusé"}, Titres(Sub() P.MnuColler.PerformClick(), DialogResult.OK))
         Assert.Equal(1, Géométrie.Count)
         Dim Fm As FeuilleMère = NouvelleFenêtre()
         Fm.Racine = "Autre"
-        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
-        Application.DoEvents()
-        Dim P2 As Planche = Filles(Of Planche)(Fm)(0)
+        Dim P2 As Planche = NouvellePlanche(Fm)
         P2.MnuColler.PerformClick()
         Assert.Equal(1, Géométrie.Count)
         DroiteEn(P2, Géométrie(1), 0, 0, 20, 0)
@@ -267,22 +192,22 @@ Public Class Planche2DModificationTests
         Axe = New Droite(0, 1) With {.Pt0 = Replace(New Coordonnées(50, -30, Prof + 10), M), .Pt1 = Replace(New Coordonnées(50, -30, Prof + 11), M)}
         Dim Parallèle As New Cercle(Axe, New Point3D(Replace(New Coordonnées(60, -30, Prof + 10), M)))
         Géométrie.Add(D) : Géométrie.Add(Incliné) : Géométrie.Add(Parallèle)
-        P.MnuPlanche.PerformSelect()
-        P.MnuPlanche3D.PerformClick()
-        Souris(P, "OnMouseDown", Replace(New Coordonnées(25, 15, Prof), M))
+        Outil(P.MnuPlanche3D)
+        Clic(P, 25, 15)
         Assert.Equal(4, Géométrie.Count)
         Dim Projetée As Droite = Géométrie(4)
         DroiteEn(P, Projetée, 10, 10, 40, 20)
         Assert.Equal(Prof, Feuille(P, Projetée.Pt0).Z, 6)
         Assert.Equal(Prof, Feuille(P, Projetée.Pt1).Z, 6)
-        Souris(P, "OnMouseDown", Incliné.Points(10))
+        Dim Pt As Coordonnées = Feuille(P, Incliné.Points(10))
+        Clic(P, Pt.X, Pt.Y)
         Dim Ovale As CourbeLT = Assert.IsType(Of CourbeLT)(Géométrie(5))
         Assert.Equal(Incliné.Points.Count, Ovale.Lieu.Count)
         For I As Integer = 1 To Ovale.Lieu.Count
             Dim Q As Coordonnées = Feuille(P, Ovale.Lieu(I)), R As Coordonnées = Feuille(P, Incliné.Points(I))
             Assert.Equal(R.X, Q.X, 6) : Assert.Equal(R.Y, Q.Y, 6) : Assert.Equal(Prof, Q.Z, 6)
         Next
-        Souris(P, "OnMouseDown", Replace(New Coordonnées(50, -20, Prof), M))
+        Clic(P, 50, -20)
         Dim Rond As Cercle = Assert.IsType(Of Cercle)(Géométrie(6))
         Assert.Equal(10.0, Rond.Rayon, 6)
         Dim Centre As Coordonnées = Feuille(P, Rond.Centre.Coor)
@@ -294,28 +219,24 @@ Public Class Planche2DModificationTests
         Dim P As Planche = NouvellePlanche()
         Ligne(P, -60, 0, -40, 0) : Ligne(P, -20, 0, 0, 0) : Ligne(P, 20, 0, 40, 0) : Ligne(P, 60, 0, 80, 0)
         For Each Paire As Integer() In {New Integer() {-50, -10}, New Integer() {30, 70}}
-            P.MnuFigure.PerformSelect()
-            P.MnuAssemblerFigure.PerformClick()
+            Outil(P.MnuAssemblerFigure)
             Clic(P, Paire(0), 0)
             Clic(P, Paire(1), 0)
-            Entrée(P)
+            Touche(P, Keys.Enter)
         Next
         Assert.Equal({1L, 1L, 2L, 2L}, Liens())
-        P.MnuFigure.PerformSelect()
-        P.MnuModifierFigure.PerformClick()
+        Outil(P.MnuModifierFigure)
         Clic(P, -50, 0)
         Assert.Equal("Ajouter/Supprimer", Mode)
         Clic(P, -10, 0)
-        Entrée(P)
+        Touche(P, Keys.Enter)
         Assert.Equal({1L, 0L, 2L, 2L}, Liens())
-        P.MnuFigure.PerformSelect()
-        P.MnuFusionnerFigures.PerformClick()
+        Outil(P.MnuFusionnerFigures)
         Clic(P, -50, 0)
         Clic(P, 30, 0)
-        Entrée(P)
+        Touche(P, Keys.Enter)
         Assert.Equal({1L, 0L, 1L, 1L}, Liens())
-        P.MnuFigure.PerformSelect()
-        P.MnuEclaterFigure.PerformClick()
+        Outil(P.MnuEclaterFigure)
         Clic(P, 70, 0)
         Assert.Equal({0L, 0L, 0L, 0L}, Liens())
     End Sub
@@ -332,14 +253,12 @@ Public Class Planche2DModificationTests
     Public Sub EffacerRappelerSupprimerEtLeDialogueDUnElémentDéjàEffacé()
         Dim P As Planche = NouvellePlanche()
         Ligne(P, -60, 0, -40, 0) : Ligne(P, -20, 0, 0, 0) : Ligne(P, 20, 0, 40, 0)
-        P.MnuAffichage.PerformSelect()
-        P.MnuAffichageEffacer.PerformClick()
+        Outil(P.MnuAffichageEffacer)
         Clic(P, -50, 0)
         Clic(P, -10, 0)
         Assert.False(Géométrie(1).Visible)
         Assert.False(Géométrie(2).Visible)
-        P.MnuAffichage.PerformSelect()
-        P.MnuAffichageRappeler.PerformClick()
+        Outil(P.MnuAffichageRappeler)
         Clic(P, -50, 0)
         Assert.True(Géométrie(1).Visible)
         P.MnuAffichageSupprimer.PerformClick()
@@ -364,12 +283,12 @@ Public Class Planche2DModificationTests
     <Fact>
     Public Sub UnCercleEffacéHorsDuPlanDeLaPlancheNEstPasARappeler()
         Dim P As Planche = NouvellePlanche()
-        Dim Axe As New Droite(0, 1) With {.Pt0 = Espace(P, 0, 0), .Pt1 = Replace(New Coordonnées(1, 0, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)}
-        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, 0, 10))) With {.Visible = False})
+        Dim Axe As New Droite(0, 1) With {.Pt0 = PointEn(P, 0, 0), .Pt1 = Replace(New Coordonnées(1, 0, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)}
+        Géométrie.Add(New Cercle(Axe, New Point3D(PointEn(P, 0, 10))) With {.Visible = False})
         P.MnuAffichage.PerformSelect()
         Assert.False(P.MnuAffichageRappeler.Enabled)
         Axe.Pt1 = Replace(New Coordonnées(0, 0, P.Dessin1.Profondeur + 1), P.Dessin1.Matrice)
-        Géométrie.Add(New Cercle(Axe, New Point3D(Espace(P, 0, 10))) With {.Visible = False})
+        Géométrie.Add(New Cercle(Axe, New Point3D(PointEn(P, 0, 10))) With {.Visible = False})
         P.MnuAffichage.PerformSelect()
         Assert.True(P.MnuAffichageRappeler.Enabled)
     End Sub
