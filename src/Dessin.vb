@@ -302,9 +302,10 @@ Public Class Dessin
             Y1 = Me.EcartementDeGrille * Round(Y1 / Me.EcartementDeGrille)
         End If
 
-        'Position écran du clic pour repérer la zone cliquée au prochain dessin
+        'Position écran du clic pour repérer la zone cliquée, par le dessin qui suit, avant que le clic soit transmis
         ModuleGlobal.ColonneClick = e.X
         ModuleGlobal.LigneClick = e.Y
+        PictureBox1.Refresh()
 
         Blc = New ModuleGéométrie.Coordonnées(X1, Y1, Profondeur)
 

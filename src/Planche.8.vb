@@ -351,6 +351,14 @@ FINDEFPOINT:
 		Dessin1.AdaptEcran()
 		Près = PréciRep / Dessin1.RapportGlobal
 	End Sub
+	''' <summary>
+	''' The form's Refresh also repaints the drawing: the box inside Dessin1, where everything is drawn,
+	''' is not reached by the form's own invalidation.
+	''' </summary>
+	Public Overrides Sub Refresh()
+		MyBase.Refresh()
+		Dessin1.Refresh()
+	End Sub
 	Private Sub MnuCoteVerticale_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCoteVerticale.Click
 		' Type codes: 12 is vertical, 11 horizontal and 1 oblique. For A(0,0) and B(30,40), Valeur
 		' is 40 when vertical, 30 when horizontal and 50 when oblique.

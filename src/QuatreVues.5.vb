@@ -84,6 +84,15 @@ Partial Public Class QuatreVues
         ElémentsCopiés = New CopieAcoller
     End Sub
 
+    ''' <summary>
+    ''' The form's Refresh also repaints the four views: the box inside each Vue, where everything is
+    ''' drawn, is not reached by the form's own invalidation.
+    ''' </summary>
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+        VueF.Refresh() : VueG.Refresh() : VueD.Refresh() : VueP.Refresh()
+    End Sub
+
     Public Sub Cadrage()
         Dim Cadre As New Collection
         Dim Coin As Coordonnées

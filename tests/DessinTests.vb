@@ -12,6 +12,39 @@ Public Class DessinTests
         Return False
     End Function
 
+    'Ce que l'écran montre d'un contrôle, une fois les messages en attente traités.
+    Private Shared Function ÀLÉcran(ByVal C As Control) As Bitmap
+        Application.DoEvents()
+        ÀLÉcran = New Bitmap(C.Width, C.Height)
+        Using G As Graphics = Graphics.FromImage(ÀLÉcran)
+            G.CopyFromScreen(C.PointToScreen(Point.Empty), Point.Empty, C.Size)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub UneDroiteSeMontreDèsSonClicEtDisparaîtDèsQuElleEstEffacée()
+        Dim P As Planche = NouvellePlanche()
+        Bouton(P, "DROITE")
+        Clic(P, -40, 20) : Clic(P, 40, 20)
+        Assert.True(TracéPrès(ÀLÉcran(P.Dessin1.PictureBox1), Pixel(P, 0, 20)))
+        Outil(P.MnuAffichageEffacer)
+        Clic(P, 0, 20)
+        Assert.False(TracéPrès(ÀLÉcran(P.Dessin1.PictureBox1), Pixel(P, 0, 20)))
+    End Sub
+
+    <Fact>
+    Public Sub UneDroiteEffacéeDisparaîtAussitôtDesVues3D()
+        Dim Q As QuatreVues = Espace3D()
+        Ajouter(Segment(-40, 0, -40, 40, 0, 40))
+        Outil(Q.MnuAffichageEffacer)
+        'Loin des lignes de rappel que le clic trace.
+        Dim Px As Point = Pixel(Q.VueF, New Coordonnées(-20, 0, -20))
+        Assert.True(TracéPrès(ÀLÉcran(Q.VueF.PictureBox1), Px))
+        Viser(Q.VueF, 20, 0, 20)
+        Assert.False(Géométrie(1).Visible)
+        Assert.False(TracéPrès(ÀLÉcran(Q.VueF.PictureBox1), Px))
+    End Sub
+
     <Fact>
     Public Sub UnePlancheDessineChaqueSorteDElément()
         Dim P As Planche = NouvellePlanche()

@@ -178,9 +178,7 @@ Friend Module Outils
     End Function
 
     'Un évènement du bouton gauche (OnMouseDown, OnMouseMove, OnMouseUp) au point (H, V) de la planche.
-    'Comme entre deux gestes de l'utilisateur, la planche se redessine d'abord (ce qui refait Dans et Hors).
     Sub Souris(ByVal P As Planche, ByVal Méthode As String, ByVal H As Double, ByVal V As Double)
-        P.Dessin1.Refresh()
         Dim Px As Point = Pixel(P, H, V)
         Déclencher(P.Dessin1.PictureBox1, Méthode, New MouseEventArgs(MouseButtons.Left, 1, Px.X, Px.Y, 0))
     End Sub

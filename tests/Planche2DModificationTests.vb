@@ -241,6 +241,35 @@ Public Class Planche2DModificationTests
         Assert.Equal({0L, 0L, 0L, 0L}, Liens())
     End Sub
 
+    <Fact>
+    Public Sub UneFigureModifiéeReçoitUneDroiteLibre()
+        Dim P As Planche = NouvellePlanche()
+        Ligne(P, -60, 0, -40, 0) : Ligne(P, -20, 0, 0, 0)
+        Outil(P.MnuAssemblerFigure)
+        Clic(P, -50, 0)
+        Touche(P, Keys.Enter)
+        Outil(P.MnuModifierFigure)
+        Clic(P, -50, 0)
+        'La droite libre, grisée tant que la figure n'était pas choisie, est de nouveau à prendre.
+        Assert.Contains(2, P.Dessin1.Dans.Cast(Of Integer))
+        Clic(P, -10, 0)
+        Touche(P, Keys.Enter)
+        Assert.Equal({1L, 1L}, Liens())
+    End Sub
+
+    <Fact>
+    Public Sub UnClicDansUneZoneLEditeEtLaRendOpaque()
+        Dim P As Planche = NouvellePlanche()
+        Dim Contour As New Collection From {New Point3D(20, 20, 0), New Point3D(80, 20, 0), New Point3D(80, 60, 0), New Point3D(20, 60, 0), New Point3D(20, 20, 0)}
+        Géométrie.Add(New Zone(Contour, Color.Green, True, 100, CStr(P.Tag)))
+        Outil(P.MnuModifierEditer)
+        Clic(P, 50, 40)
+        Assert.Same(P.MenuZone, P.ContextMenu)
+        Outil(P.MnuZoneOpaque)
+        Assert.True(P.MnuZoneOpaque.Visible)
+        Assert.Equal(255, CType(Géométrie(1), Zone).Transparence)
+    End Sub
+
     Private Shared Function Liens() As Long()
         Dim L As New List(Of Long)
         For Each D As Droite In Géométrie
