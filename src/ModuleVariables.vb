@@ -108,4 +108,18 @@ Module ModuleVariables
         Return True
     End Function
 
+    ''' <summary>
+    ''' Shows the states that a window's Select handler set on its own menu items (Propre) on the
+    ''' menu that raised the event (Affiché): under Mono, the merged menu bar of the main window holds
+    ''' copies of them, and Enabled, Checked, Visible and Text are copied onto these, submenus included.
+    ''' </summary>
+    Public Sub MontrerMenu(ByVal Affiché As MenuItem, ByVal Propre As MenuItem)
+        If Affiché Is Propre Then Exit Sub
+        For I As Integer = 0 To Propre.MenuItems.Count - 1
+            Dim A As MenuItem = Affiché.MenuItems(I), P As MenuItem = Propre.MenuItems(I)
+            A.Enabled = P.Enabled : A.Checked = P.Checked : A.Visible = P.Visible : A.Text = P.Text
+            MontrerMenu(A, P)
+        Next
+    End Sub
+
 End Module

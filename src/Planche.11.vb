@@ -259,6 +259,7 @@ Partial Public Class Planche
         End If
         AfficheInfoBulle("Définition de la vue" + vbCr + "et du format de dessin")
         HelpProvider1.SetHelpKeyword(Me, "Planche")
+        MontrerMenu(sender, MnuPlanche)
     End Sub
 
     Private Sub MnuPlancheFormat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPlancheFormat.Click
@@ -447,6 +448,7 @@ Partial Public Class Planche
         If Déplacements.Count = 0 Then AfficheInfoBulle("Pas de déplacement défini" & vbCr & "Définir un déplacement") Else If Copie Then _
            AfficheInfoBulle("Sélectionner l'élément à déplacer" & vbCr & Déplacement1.Nom & vbCr & "Avec copie") Else _
            AfficheInfoBulle("Sélectionner l'élément à déplacer" & vbCr & Déplacement1.Nom & vbCr & "Sans copie")
+        MontrerMenu(sender, MnuDéplacement)
     End Sub
 
     Private Sub MnuModifier_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuModifier.Select

@@ -189,6 +189,7 @@ nolntersection:
         Else
             Me.MnuFusionnerFigures.Enabled = False
         End If
+        MontrerMenu(sender, MnuFigure)
     End Sub
 
     Private Sub MnuAssemblerFigure_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuAssemblerFigure.Click

@@ -319,6 +319,7 @@ Partial Public Class Planche
             MnuColler.Enabled = True
         Else : MnuColler.Enabled = False
         End If
+        MontrerMenu(sender, MnuEditer)
     End Sub
 
     Private Sub MnuFigure_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFigure.Click

@@ -637,6 +637,7 @@ Partial Public Class Planche
         Else
             MnuAffichageCadrillage.Checked = False
         End If
+        MontrerMenu(sender, MnuAffichage)
     End Sub
 
     ''' <summary>

@@ -254,6 +254,7 @@ Partial Public Class QuatreVues
         Else
             MnuAffichageInfoBulle.Checked = False
         End If
+        MontrerMenu(sender, MnuAffichage)
     End Sub
 
     Private Sub MnuAffichageEffacer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAffichageEffacer.Click

@@ -114,6 +114,7 @@ Partial Public Class QuatreVues
         Else
             AfficheInfoBulle("Sélectionner l'élément à déplacer" & Chr(13) & Déplacement1.Nom)
         End If
+        MontrerMenu(sender, MnuDep)
     End Sub
 #End Region
 #Region "Editer : modifier les valeurs du centre, rayon , nombre de segments d'un cercle (MnuEditer)"

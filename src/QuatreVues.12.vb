@@ -175,6 +175,7 @@ Partial Public Class QuatreVues
         Else
             MnuColler.Enabled = False
         End If
+        MontrerMenu(sender, MenuEdit)
     End Sub
 
     Private Sub MenuEffacer_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuEffacer.Popup

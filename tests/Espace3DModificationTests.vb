@@ -261,6 +261,14 @@ Public Class Espace3DModificationTests
     End Sub
 
     <Fact>
+    Public Sub LeMenuAffichéMontreLesEtatsDeLEspace3D()
+        Dim Dép As MenuItem = Affiché(Q, Q.MnuDep)
+        Assert.False(Dép.MenuItems(Q.MnuDepInverse.Index).Enabled)
+        Assert.Equal("Sans copie", Dép.MenuItems(Q.MnuDepCopie.Index).Text)
+        Assert.False(Affiché(Q, Q.MnuAffichage).MenuItems(Q.MnuAffichageRappeler.Index).Enabled)
+    End Sub
+
+    <Fact>
     Public Sub LesVuesTournentGlissentZoomentEtSeRéinitialisent()
         Dim Avant As New List(Of Double(,))
         For Each V As Vue In Vues()

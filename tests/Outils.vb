@@ -151,6 +151,13 @@ Friend Module Outils
         Article.PerformClick()
     End Sub
 
+    'L'article de la barre de menus affichée, faite de copies de ceux de la fenêtre principale et de la fenêtre fille F,
+    'qui montre l'article Propre de F : ouvert comme par l'utilisateur.
+    Function Affiché(ByVal F As Form, ByVal Propre As MenuItem) As MenuItem
+        Affiché = F.MergedMenu.MenuItems.Cast(Of MenuItem).Single(Function(M) M.Text = Propre.Text)
+        Affiché.PerformSelect()
+    End Function
+
     'Le bouton de la barre d'outils de la planche qui porte ce Tag, cliqué.
     Sub Bouton(ByVal P As Planche, ByVal Tag As String)
         For Each B As ToolBarButton In P.BarreOutils.Buttons

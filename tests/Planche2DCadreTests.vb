@@ -23,6 +23,23 @@ Public Class Planche2DCadreTests
     End Sub
 
     <Fact>
+    Public Sub LeMenuAffichéMontreLesEtatsDeLaPlanche()
+        Dim P As Planche = NouvellePlanche()
+        Copie = False
+        Dim Dép As MenuItem = Affiché(P, P.MnuDéplacement)
+        Assert.False(Dép.MenuItems(P.MnuDéplacementInverse.Index).Enabled)
+        Assert.Equal("Avec copie", Dép.MenuItems(P.MnuDéplacementCopie.Index).Text)
+        Dim Aff As MenuItem = Affiché(P, P.MnuAffichage)
+        Assert.False(Aff.MenuItems(P.MnuAffichageEffacés.Index).Checked)
+        Assert.False(Aff.MenuItems(P.MnuAffichageRappeler.Index).Enabled)
+        Assert.False(Affiché(P, P.MnuFigure).MenuItems(P.MnuModifierFigure.Index).Enabled)
+        Outil(P.MnuDéplacementTranslation)
+        Clic(P, 0, 0)
+        Clic(P, 10, 0)
+        Assert.True(Affiché(P, P.MnuDéplacement).MenuItems(P.MnuDéplacementInverse.Index).Enabled)
+    End Sub
+
+    <Fact>
     Public Sub ShiftOuvreLaSaisieEtEchapAbandonneLaCourbe()
         Dim P As Planche = NouvellePlanche()
         P.MnuDroiteHorizontale.PerformClick()
