@@ -401,6 +401,11 @@ Partial Public Class Planche
                     ' The centre lies on the parallels at R from both elements, each on the side
                     ' of the click made on the other.
                     Centre = Intersection(E1.Parallèle(R, Où, Dessin1), E2.Parallèle(R, Où1, Dessin1), Dessin1, Milieu(Où1, Où))
+                    ' Parallels that miss give only their nearest point: no circle of this radius touches both.
+                    If Math.Abs(DistPtElément(Centre, E1) - R) > Près Or Math.Abs(DistPtElément(Centre, E2) - R) > Près Then
+                        MsgBox("Pas de cercle tangent de ce rayon", MsgBoxStyle.Information, "ATTENTION")
+                        R = 0
+                    End If
                 End If
             End If
         End If

@@ -609,8 +609,9 @@ Partial Public Class Planche
             Exit Sub
         End If
 
-        'Premier clic : ce qui est coté
+        'Premier clic : ce qui est coté. La cote nouvelle n'a pas encore de place : son menu ne la range sur aucune autre.
         Cote1 = New Cote With {.Text = "", .Format = FormatCote, .Police = Police, .TailleDesFlèches = TailleDesFlèches, .Visible = True, .Tag = CStr(Me.Tag)}
+        Iédit = 0
         MnuCoteVerticale.Visible = False
         MnuCoteHorizontale.Visible = False
         MnuCoteOblique.Visible = False
@@ -639,8 +640,9 @@ Partial Public Class Planche
     ''' <summary>
     ''' A text typed for the clicked place: the string (in capitals when Majuscule is set, each double
     ''' quote made two single quotes) is written at (H, V) with the current Police and Alignement and
-    ''' the sheet's Tag. The mode becomes "Ajuster un texte", so the text follows the pointer until
-    ''' the button is released (Iédit is its place). An empty string writes nothing.
+    ''' the sheet's Tag. While the button is still down, the mode becomes "Ajuster un texte", so the
+    ''' text follows the pointer until it is released (Iédit is its place); once the box has taken the
+    ''' release, the next click starts another text. An empty string writes nothing.
     ''' </summary>
     Private Sub Ecriture(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
         Chaine = InputBox("Chaine de caractères à écrire", "TEXTE", "")
@@ -652,7 +654,7 @@ Partial Public Class Planche
         Géométrie.Add(Texte1)
         Iédit = Géométrie.Count
         PetitPoucet()
-        Mode = "Ajuster un texte"
+        If Control.MouseButtons = Windows.Forms.MouseButtons.Left Then Mode = "Ajuster un texte"
         EntitésSélectionnées = New Collection
         Voir(Texte1)
     End Sub
@@ -706,7 +708,8 @@ Partial Public Class Planche
     ''' end of one of its links, starts dragging it ("Edit position symbole", "Edit lien principal",
     ''' "Edit lien référent", carried on by Bougée until Stopée). Any other click shows the drawing's
     ''' symbols (Symboles), each in a Symbolisation control, and places at (H, V) a copy of the one
-    ''' clicked, with the sheet's Tag; it becomes the symbol in hand and can be dragged at once.
+    ''' clicked, with the sheet's Tag; it becomes the symbol in hand, which follows the pointer while
+    ''' the button is still down.
     ''' </summary>
     Private Sub Symboliser(ByVal H As Double, ByVal V As Double)
         Dim Ici As New Coordonnées(H, V, 0)
@@ -761,7 +764,7 @@ Partial Public Class Planche
         Géométrie.Add(Symbole1)
         Iédit = Géométrie.Count
         PetitPoucet()
-        Mode = "Edit position symbole"
+        If Control.MouseButtons = Windows.Forms.MouseButtons.Left Then Mode = "Edit position symbole"
         EntitésSélectionnées = New Collection
         Voir(Symbole1)
     End Sub

@@ -79,13 +79,13 @@ Partial Public Class Planche
     ''' CourbeLT1 or Bézier1, after the modification menu the item belongs to), as for dimensions;
     ''' the element is stored back at its place Iédit.
     ''' </summary>
-    Private Sub MnuModifCouleur_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuModifDroiteCouleur.Click, MnuModifCercleCouleur.Click, MnuModifTalrovelCouleur.Click, MnuModifBézierCouleur.Click
+    Private Sub MnuModifCouleur_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuModifDroiteCouleur.Click, MnuModifCercleCouleur.Click, MnuModifMicoCouleur.Click, MnuModifBézierCouleur.Click
         Dim Edité As Object
         If sender Is MnuModifDroiteCouleur Then
             Edité = Droite1
         ElseIf sender Is MnuModifCercleCouleur Then
             Edité = Cercle1
-        ElseIf sender Is MnuModifTalrovelCouleur Then
+        ElseIf sender Is MnuModifMicoCouleur Then
             Edité = CourbeLT1
         Else
             Edité = Bézier1
@@ -108,7 +108,7 @@ Partial Public Class Planche
                 Droite1 = Edité
             ElseIf sender Is MnuModifCercleCouleur Then
                 Cercle1 = Edité
-            ElseIf sender Is MnuModifTalrovelCouleur Then
+            ElseIf sender Is MnuModifMicoCouleur Then
                 CourbeLT1 = Edité
             Else
                 Bézier1 = Edité

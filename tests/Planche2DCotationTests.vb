@@ -33,6 +33,8 @@ Public Class Planche2DCotationTests
             Assert.Equal(CStr(P.Tag), Ct.Tag)
             Assert.Equal("Cote", Mode)
         Next
+        'Chacune garde sa place : le menu d'une cote commencée ne la range pas sur la précédente.
+        Assert.Equal(New Byte() {11, 12, 1}, {Géométrie(6).Type, Géométrie(7).Type, Géométrie(8).Type})
         'Le diamètre d'un cercle, passant par le point de cote.
         Clic(P, 100, 20)
         Clic(P, 130, 30)
@@ -67,8 +69,8 @@ Public Class Planche2DCotationTests
                          Next
                          F.DialogResult = DialogResult.OK
                      End Sub)
-        'Le texte est écrit au clic et suit le pointeur tant que le bouton reste enfoncé.
-        Glisser(P, 20, 80, 30, 90)
+        'Le texte est écrit au clic.
+        Clic(P, 30, 90)
         Dim T As Texte = Dernier(Of Texte)()
         Assert.Equal("Vue de ''face''", T.Chaine)
         Assert.Equal(30, T.Position.X, 1.0)
@@ -99,6 +101,33 @@ Public Class Planche2DCotationTests
         Assert.Equal(40, Ct.PointCote.Y, 1.0)
         Assert.Equal(40, Ct.PointTexte.Y, 1.0)
         Assert.Equal(60, Ct.Valeur)
+    End Sub
+
+    'La boîte qui s'ouvre au bouton enfoncé en prend le relâchement : le texte et le symbole restent au clic quand le
+    'pointeur bouge, et le clic suivant écrit un autre texte.
+    <Fact>
+    Public Sub UnTexteEtUnSymboleRestentOùIlsSontCliqués()
+        Dim P As Planche = NouvellePlanche()
+        Dim Saisie As Action(Of Form) = Sub(F As Form)
+                                            For Each C As Control In F.Controls
+                                                If TypeOf C Is TextBox Then C.Text = "T"
+                                            Next
+                                            F.DialogResult = DialogResult.OK
+                                        End Sub
+        Bouton(P, "TEXTE")
+        AuxDialogues(Saisie, Saisie)
+        Appuyer(P, 20, 80)
+        Souris(P, "OnMouseMove", 40, 60)
+        Appuyer(P, 40, 60)
+        Assert.Equal(2, Géométrie.Count)
+        Assert.Equal(20, CType(Géométrie(1), Texte).Position.X, 1.0)
+        Dim Modèle As New Symbole With {.Nom = "S", .Géométrie = New Collection From {New Droite(0, 1)}, .Ecritures = New Collection, .Visible = True}
+        Symboles = New Collection From {Modèle}
+        Bouton(P, "SYMBOLE")
+        AuxDialogues(Sub(F As Form) Cliquer(CType(F.Controls(0), Symbolisation).PictureBox1, 5, 5))
+        Appuyer(P, -40, -30)
+        Souris(P, "OnMouseMove", 0, 0)
+        Assert.Equal(-40, CType(Géométrie(3), Symbole).Position.X, 1.0)
     End Sub
 
     <Fact>

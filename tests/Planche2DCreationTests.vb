@@ -289,4 +289,16 @@ Public Class Planche2DCreationTests
         Assert.Equal(4, Géométrie.Count)
     End Sub
 
+    <Fact>
+    Public Sub AucunCercleTangentDUnRayonTropPetit()
+        Dim P As Planche = NouvellePlanche()
+        Ligne(P, 30, -50, 30, 50)
+        Rond(P, -40, -20, 20)
+        AuxDialogues(Taper(Of EditeurLongueur)(10), Fermer(DialogResult.OK))
+        Outil(P.MnuCercleTangent)
+        Clic(P, 30, 0)
+        Clic(P, -20, -20)
+        Assert.Equal(2, Géométrie.Count)
+    End Sub
+
 End Class

@@ -153,6 +153,13 @@ Public Class Planche2DModificationTests
         Clic(P, -30, 70)
         Assert.Equal("Editer Courbe JaltaRio", Mode)
         EstEn(P, -30, 70, Géométrie(1).Lieu(2), 0.5)
+        'Sa couleur, choisie dans son menu, est rangée avec elle.
+        AuxDialogues(Sub(F As Form)
+                         P.ColorDialog1.Color = Color.Blue
+                         F.DialogResult = DialogResult.OK
+                     End Sub)
+        Outil(P.MnuModifMicoCouleur)
+        Assert.Equal(Color.Blue.ToArgb, Géométrie(1).Couleur.ToArgb)
         Outil(P.MnuModifierEditer)
         Clic(P, 0, -25)
         Assert.Equal("Editer Courbe Bézier", Mode)
