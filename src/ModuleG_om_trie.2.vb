@@ -108,7 +108,7 @@ Partial Friend Module ModuleGéométrie
     End Structure
 
     'Plan de l’espace
-    Structure Plan
+    <Serializable()> Structure Plan
 
         'Matrice de transformation des coordonnées
         Public Matrice(,) As Double

@@ -80,6 +80,10 @@ Partial Public Class QuatreVues
         HelpProvider1.SetHelpKeyword(Me, "Point coordonnées (3D)")
         ÉditeurDePoint.Text = "Point coordonnées"
         ÉditeurDePoint.Aide("Point coordonnées (3D)")
+        ' The editor opens on the origin, so its boxes show the values it holds.
+        ÉditeurDePoint.ValX = 0
+        ÉditeurDePoint.valY = 0
+        ÉditeurDePoint.valZ = 0
         ' The point is added at once; Cancel adds nothing.
         If ÉditeurDePoint.ShowDialog = DialogResult.OK Then
             Géométrie.Add(New Point3D(ÉditeurDePoint.ValX, ÉditeurDePoint.valY, ÉditeurDePoint.valZ))

@@ -428,6 +428,36 @@ Public Class Espace3DCreationTests
 
 #End Region
 
+#Region "Plan copié, point par ses coordonnées"
+
+    <Fact>
+    Public Sub UnPlanCopiéSeColleDansUnAutreProjet()
+        Fmère.Racine = "Premier"
+        Ajouter(New Plan(New Coordonnées(0, 0, 10), New Vecteur(0, 0, 1)))
+        Outil(Q.MnuCopier)
+        Viser(Q.VueF, 20, 0, 10)
+        'Le menu Edition du nouveau projet lit le presse-papiers, puis le plan y est collé.
+        Outil(Espace3D().MnuColler)
+        Plan(Assert.Single(Géométrie), New Vecteur(0, 0, 1), New Coordonnées(0, 0, 10))
+    End Sub
+
+    <Fact>
+    Public Sub CoordonnéesEnregistreLeZMontré()
+        'X et Y tapés, Z laissé tel qu'il est montré.
+        Dim Montré As Double
+        AuxDialogues(Sub(F As Form)
+                         Dim E As EditeurPoint = F
+                         Montré = Numcara(E.CaseZ.Text) * Unité
+                         E.CaseX.Modified = True : E.CaseX.Text = "8"
+                         E.CaseY.Modified = True : E.CaseY.Text = "9"
+                         E.BoutonValider.PerformClick()
+                     End Sub)
+        Outil(Q.MnuCréationPointCoordonnées)
+        Egal(New Coordonnées(8 * Unité, 9 * Unité, Montré), Dernier().Coor, 0)
+    End Sub
+
+#End Region
+
 #Region "Aides"
 
     'Le clic tel que la vue le transmet à la fenêtre (son évènement Cliquée) : son MouseDown relit la touche Shift du clavier réel, qu'un test ne tient pas.
