@@ -39,7 +39,7 @@ Partial Class FeuilleAbout
 		Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 21.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.Label1.Location = New System.Drawing.Point(2, 24)
 		Me.Label1.Name = "Label1"
-		Me.Label1.Size = New System.Drawing.Size(296, 32)
+		Me.Label1.Size = New System.Drawing.Size(296, 34)
 		Me.Label1.TabIndex = 0
 		Me.Label1.Text = "SyveVik 2"
 		Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -49,7 +49,7 @@ Partial Class FeuilleAbout
 		Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.Label2.Location = New System.Drawing.Point(304, 8)
 		Me.Label2.Name = "Label2"
-		Me.Label2.Size = New System.Drawing.Size(144, 16)
+		Me.Label2.Size = New System.Drawing.Size(144, 17)
 		Me.Label2.TabIndex = 1
 		Me.Label2.Text = "Version 2.0.0"
 		Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -59,7 +59,7 @@ Partial Class FeuilleAbout
 		Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.Label3.Location = New System.Drawing.Point(301, 24)
 		Me.Label3.Name = "Label3"
-		Me.Label3.Size = New System.Drawing.Size(147, 16)
+		Me.Label3.Size = New System.Drawing.Size(147, 17)
 		Me.Label3.TabIndex = 2
 		Me.Label3.Text = "2010"
 		Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight

@@ -447,9 +447,12 @@ Partial Public Class FeuilleMère
                 "Nouveau projet")
             If msg = MsgBoxResult.Yes Then
                 ' A project still named "Nouveau" has no file yet, so the Save As dialog is used
-                ' to choose one instead of writing to a default path.
+                ' to choose one instead of writing to a default path. Fichier is set only by a save
+                ' done there; without one the project is kept, as with Cancel.
                 If Racine = "Nouveau" Then
+                    Fichier = ""
                     MnuFichierEnregistrer.PerformClick()
+                    If Fichier = "" Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & "\" & Racine & ".cao")
                 End If
@@ -707,7 +710,10 @@ Partial Public Class FeuilleMère
                 "Quitter")
             If msg = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
+                    ' As in Nouveau: no save done in the dialog keeps the program open, as Cancel does.
+                    Fichier = ""
                     MnuFichierEnregistrer.PerformClick()
+                    If Fichier = "" Then e.Cancel = True
                 Else
                     Sauvegarde(DernierChemin & "\" & Racine & ".cao")
                 End If

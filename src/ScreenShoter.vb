@@ -2,16 +2,9 @@ Imports System.Drawing
 
 Public Class ScreenShoter
 
-    Private Declare Function BitBlt Lib "GDI32" (ByVal hDestDC As IntPtr, _
-        ByVal X As Integer, ByVal Y As Integer, ByVal nWidth As Integer, _
-        ByVal nHeight As Integer, ByVal hSrcDC As IntPtr, ByVal SrcX As _
-        Integer, ByVal SrcY As Integer, ByVal Rop As Integer) As Integer
-
     Private Declare Function GetForegroundWindow Lib "user32" () As IntPtr
 
     Private Declare Function GetWindowRect Lib "user32.dll" (ByVal hWnd As IntPtr, ByRef lpRect As Rectangle) As Integer
-
-    Private Declare Function GetDesktopWindow Lib "user32" () As IntPtr
 
     ''' <summary>
     ''' Captures the display that contains (0,0), starting at its top-left corner. Any error is
@@ -51,18 +44,10 @@ Public Class ScreenShoter
         ' Bitmap rejects a zero dimension, so either one being zero makes the shot 1×1.
         If nwidth = 0 Or nheight = 0 Then nwidth = 1 : nheight = 1
         Dim curshot As New Bitmap(nwidth, nheight, Imaging.PixelFormat.Format24bppRgb)
-        Dim sg As Graphics, dg As Graphics
-        Dim hd As IntPtr, hs As IntPtr
-        ' Copies from the desktop window's device context at (x, y) into the bitmap at its origin.
-        dg = Graphics.FromHwnd(GetDesktopWindow)
+        Dim sg As Graphics
+        ' Copies the screen at (x, y) into the bitmap at its origin.
         sg = Graphics.FromImage(curshot)
-        hd = sg.GetHdc
-        hs = dg.GetHdc
-        BitBlt(hd, 0, 0, nwidth, nheight, hs, x, y, &HCC0020)
-        ' Each GetHdc must be released before its Graphics is disposed.
-        dg.ReleaseHdc(hs)
-        sg.ReleaseHdc(hd)
-        dg.Dispose()
+        sg.CopyFromScreen(x, y, 0, 0, curshot.Size)
         sg.Dispose()
         ' The caller owns the returned bitmap.
         Return curshot

@@ -139,6 +139,40 @@ Public Class FichiersTests
         Assert.Single(Filles(Of Planche)(Fm))
     End Sub
 
+    'Oui, puis le dialogue d'enregistrement fermé sans enregistrer : Nouveau ne jette rien.
+    <Fact>
+    Public Sub NouveauOuiPuisAnnulerGardeLeDessin()
+        Dim Fm As FeuilleMère = NouvelleFenêtre()
+        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
+        Géométrie.Add(New Point3D(1, 2, 3))
+        Assert.Equal({"Nouveau projet", "ENREGISTRER"}, Titres(Sub() Fm.MnuFichierNouveau.PerformClick(), DialogResult.Yes))
+        Assert.Equal(1, Géométrie.Count)
+        Assert.Single(Filles(Of Planche)(Fm))
+    End Sub
+
+    'Oui, puis le dialogue d'enregistrement fermé sans enregistrer : Quitter s'arrête.
+    <Fact>
+    Public Sub QuitterOuiPuisAnnulerNeQuittePas()
+        Dim Fm As FeuilleMère = NouvelleFenêtre()
+        Fm.MnuFenêtreNouveauDessin2D.PerformClick()
+        Assert.Equal({"Quitter", "ENREGISTRER"}, Titres(Sub() Fm.MnuQuitter.PerformClick(), DialogResult.Yes))
+        Assert.False(Fm.IsDisposed)
+    End Sub
+
+    'Sortie > Fichier Bitmap : le rectangle tiré sur la planche s'enregistre en .bmp, avec le trait qu'il couvre.
+    <Fact>
+    Public Sub FichierBitmapEnregistreLeRectangleTiré()
+        Dim P As Planche = NouvellePlanche()
+        Dim D As Droite = Ligne(P, -50, 10, 50, 10)
+        Dim A As String = Chemin("capture.bmp")
+        AuxDialogues(Choisir(A))
+        Outil(P.MnuSortieBitmap)
+        Glisser(P, -40, -20, 40, 20)
+        Using B As New Bitmap(A)
+            Assert.Contains(D.Couleur.ToArgb, Enumerable.Range(0, B.Height).Select(Function(J) B.GetPixel(B.Width \ 4, J).ToArgb))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UnFichierDUnAutreFormatEstRefusé()
         Dim Fm As FeuilleMère = NouvelleFenêtre()
