@@ -11,6 +11,8 @@ Partial Public Class FeuilleMère
     Private Sub EcrireLien(ByVal FF As Integer)
 
         Dim J, NbreDesLiens As Integer
+        ' Its own scratch: the shared Point1, Droite1... may hold the element being edited.
+        Dim Point1 As Point3D, Droite1 As Droite, Cercle1 As Cercle, Bézier1 As Bézier, CourbeLT1 As CourbeLT
 
         ' The count is written before the records, so this pass must apply the same Lien > 0 test
         ' as the writing pass. Otherwise the count and the number of records will not match.

@@ -173,6 +173,19 @@ Public Class FichiersTests
         End Using
     End Sub
 
+    'Enregistrer pendant l'édition d'une droite la laisse en main : son menu la retourne ensuite.
+    <Fact>
+    Public Sub EnregistrerPendantUneEditionGardeLElémentEdité()
+        Dim Fm As FeuilleMère = NouvelleFenêtre()
+        Dim P As Planche = NouvellePlanche(Fm)
+        Ligne(P, -40, 0, 40, 0)
+        Outil(P.MnuModifierEditer)
+        Clic(P, 0, 0)
+        Enregistrer(Fm, Chemin("edition.cao"))
+        Outil(P.MnuModifDroiteSens)
+        EstEn(P, 40, 0, Géométrie(1).Pt0)
+    End Sub
+
     <Fact>
     Public Sub UnFichierDUnAutreFormatEstRefusé()
         Dim Fm As FeuilleMère = NouvelleFenêtre()
