@@ -479,16 +479,6 @@ Public Class Espace3DCreationTests
         Assert.True(Math.Abs(Pln.a * Point.X + Pln.b * Point.Y + Pln.c * Point.Z - Pln.D) <= Précision)
     End Sub
 
-    'Répond à une boîte de saisie (InputBox) : son texte, puis OK.
-    Private Function Saisie(ByVal Texte As String) As Action(Of Form)
-        Return Sub(F As Form)
-                   For Each C As Control In F.Controls
-                       If TypeOf C Is TextBox Then C.Text = Texte
-                   Next
-                   F.AcceptButton.PerformClick()
-               End Sub
-    End Function
-
 #End Region
 
 End Class

@@ -92,6 +92,16 @@ Friend Module Outils
         AddHandler Application.Idle, H
     End Sub
 
+    'Répond à une boîte de saisie (InputBox) : son texte, puis OK.
+    Function Saisie(ByVal Texte As String) As Action(Of Form)
+        Return Sub(F As Form)
+                   For Each C As Control In F.Controls
+                       If TypeOf C Is TextBox Then C.Text = Texte
+                   Next
+                   F.AcceptButton.PerformClick()
+               End Sub
+    End Function
+
     'Une réponse qui ferme le dialogue avec ce résultat.
     Function Fermer(ByVal Résultat As DialogResult) As Action(Of Form)
         Return Sub(F As Form) F.DialogResult = Résultat

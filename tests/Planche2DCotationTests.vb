@@ -63,12 +63,7 @@ Public Class Planche2DCotationTests
     Public Sub UnTexteSePlaceEtSeGlisseDeMêmeQuUneCote()
         Dim P As Planche = NouvellePlanche()
         Bouton(P, "TEXTE")
-        AuxDialogues(Sub(F As Form)
-                         For Each C As Control In F.Controls
-                             If TypeOf C Is TextBox Then C.Text = "Vue de ""face"""
-                         Next
-                         F.DialogResult = DialogResult.OK
-                     End Sub)
+        AuxDialogues(Saisie("Vue de ""face"""))
         'Le texte est écrit au clic.
         Clic(P, 30, 90)
         Dim T As Texte = Dernier(Of Texte)()
@@ -108,14 +103,8 @@ Public Class Planche2DCotationTests
     <Fact>
     Public Sub UnTexteEtUnSymboleRestentOùIlsSontCliqués()
         Dim P As Planche = NouvellePlanche()
-        Dim Saisie As Action(Of Form) = Sub(F As Form)
-                                            For Each C As Control In F.Controls
-                                                If TypeOf C Is TextBox Then C.Text = "T"
-                                            Next
-                                            F.DialogResult = DialogResult.OK
-                                        End Sub
         Bouton(P, "TEXTE")
-        AuxDialogues(Saisie, Saisie)
+        AuxDialogues(Saisie("T"), Saisie("T"))
         Appuyer(P, 20, 80)
         Souris(P, "OnMouseMove", 40, 60)
         Appuyer(P, 40, 60)
