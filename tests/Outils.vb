@@ -83,6 +83,7 @@ Friend Module Outils
                 For Each F As Form In Application.OpenForms
                     If F.Modal AndAlso F.Visible AndAlso Not Vues.Contains(F) Then
                         Vues.Add(F)
+                        DossierLu(F)
                         File.Dequeue()(F)
                         Exit For
                     End If
@@ -90,6 +91,19 @@ Friend Module Outils
             End Sub
         EnAttente.Add(H)
         AddHandler Application.Idle, H
+    End Sub
+
+    'Le dialogue de fichier de Mono lit son dossier dans un autre fil, qui rend la liste à la fenêtre : fermé avant,
+    'il fait tomber le programme avec ce fil. Comme l'utilisateur, on laisse la liste venir avant de répondre.
+    Private Sub DossierLu(ByVal F As Form)
+        Const Privé As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each C As Control In F.Controls
+            If C.GetType.Name = "MWFFileView" Then
+                Dim Vfs As Object = C.GetType.GetField("vfs", Privé).GetValue(C)
+                Dim Fil As Threading.Thread = Vfs.GetType.GetField("worker", Privé).GetValue(Vfs)
+                If Fil IsNot Nothing Then Fil.Join()
+            End If
+        Next
     End Sub
 
     'Répond à une boîte de saisie (InputBox) : son texte, puis OK.
@@ -122,7 +136,7 @@ Friend Module Outils
         Dim H As EventHandler = Sub(s, e)
                                     For Each F As Form In Application.OpenForms
                                         If F.Modal AndAlso F.Visible AndAlso Not Vues.Contains(F) Then
-                                            Vues.Add(F) : L.Add(F.Text) : F.DialogResult = Réponse
+                                            Vues.Add(F) : L.Add(F.Text) : DossierLu(F) : F.DialogResult = Réponse
                                             Exit For
                                         End If
                                     Next
