@@ -275,6 +275,7 @@ Friend Module Outils
                 Next
             Next
         End Using
+        Return PixelsTracés
     End Function
 
     '---- L'espace 3D ----
