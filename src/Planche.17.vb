@@ -708,8 +708,7 @@ Partial Public Class Planche
     ''' end of one of its links, starts dragging it ("Edit position symbole", "Edit lien principal",
     ''' "Edit lien référent", carried on by Bougée until Stopée). Any other click shows the drawing's
     ''' symbols (Symboles), each in a Symbolisation control, and places at (H, V) a copy of the one
-    ''' clicked, with the sheet's Tag; it becomes the symbol in hand, which follows the pointer while
-    ''' the button is still down.
+    ''' clicked, with the sheet's Tag; it becomes the symbol in hand, which the next click on it drags.
     ''' </summary>
     Private Sub Symboliser(ByVal H As Double, ByVal V As Double)
         Dim Ici As New Coordonnées(H, V, 0)
@@ -750,8 +749,9 @@ Partial Public Class Planche
             Vignette = New Symbolisation(Modèle)
             Vignette.Top = Choix.Controls.Count * Vignette.Height
             Choix.Controls.Add(Vignette)
-            ' Its own MouseDown makes Symbole1 a copy of the symbol; this one then closes the choice.
-            AddHandler Vignette.PictureBox1.MouseDown, Sub() Choix.DialogResult = DialogResult.OK
+            ' Its own MouseDown makes Symbole1 a copy of the symbol; the release then closes the choice,
+            ' so the choice takes the whole click and the sheet gets none of it.
+            AddHandler Vignette.PictureBox1.MouseUp, Sub() Choix.DialogResult = DialogResult.OK
         Next Modèle
         Choix.ClientSize = New Size(Choix.Controls(0).Width, Math.Min(Choix.Controls.Count, 6) * Choix.Controls(0).Height)
         Choix.ShowDialog()
@@ -764,7 +764,6 @@ Partial Public Class Planche
         Géométrie.Add(Symbole1)
         Iédit = Géométrie.Count
         PetitPoucet()
-        If Control.MouseButtons = Windows.Forms.MouseButtons.Left Then Mode = "Edit position symbole"
         EntitésSélectionnées = New Collection
         Voir(Symbole1)
     End Sub

@@ -98,8 +98,9 @@ Public Class Planche2DCotationTests
         Assert.Equal(60, Ct.Valeur)
     End Sub
 
-    'La boîte qui s'ouvre au bouton enfoncé en prend le relâchement : le texte et le symbole restent au clic quand le
-    'pointeur bouge, et le clic suivant écrit un autre texte.
+    'La boîte du texte s'ouvre au bouton enfoncé et en prend le relâchement, le choix des symboles ne se ferme qu'au
+    'relâchement sur la vignette : le texte et le symbole restent au clic quand le pointeur bouge, et le clic suivant
+    'écrit un autre texte ou rouvre le choix.
     <Fact>
     Public Sub UnTexteEtUnSymboleRestentOùIlsSontCliqués()
         Dim P As Planche = NouvellePlanche()
@@ -113,10 +114,18 @@ Public Class Planche2DCotationTests
         Dim Modèle As New Symbole With {.Nom = "S", .Géométrie = New Collection From {New Droite(0, 1)}, .Ecritures = New Collection, .Visible = True}
         Symboles = New Collection From {Modèle}
         Bouton(P, "SYMBOLE")
-        AuxDialogues(Sub(F As Form) Cliquer(CType(F.Controls(0), Symbolisation).PictureBox1, 5, 5))
+        Dim OuvertBoutonEnfoncé As Boolean
+        AuxDialogues(Sub(F As Form)
+                         Dim Vignette As PictureBox = CType(F.Controls(0), Symbolisation).PictureBox1
+                         Cliquer(Vignette, 5, 5)
+                         OuvertBoutonEnfoncé = F.DialogResult = DialogResult.None
+                         Déclencher(Vignette, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                     End Sub)
         Appuyer(P, -40, -30)
         Souris(P, "OnMouseMove", 0, 0)
+        Assert.True(OuvertBoutonEnfoncé)
         Assert.Equal(-40, CType(Géométrie(3), Symbole).Position.X, 1.0)
+        Assert.Equal("Symbole", Mode)
     End Sub
 
     <Fact>
@@ -134,6 +143,7 @@ Public Class Planche2DCotationTests
                          For Each S As Symbolisation In F.Controls
                              Noms.Add(S.Titre.Text)
                              Cliquer(S.PictureBox1, 5, 5)
+                             Déclencher(S.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
                          Next
                      End Sub)
         Clic(P, 40, -30)
