@@ -171,8 +171,8 @@ Partial Public Class Planche
 
     ''' <summary>
     ''' Each toolbar button starts the first tool of its kind and attaches that kind's menu as the
-    ''' sheet's context menu, where the other tools of the kind are offered. The button is told by
-    ''' its Tag, so the order of the buttons does not matter.
+    ''' sheet's context menu, where the other tools of the kind are offered (SYMBOLE: none until a
+    ''' symbol is in hand). The button is told by its Tag, so the order of the buttons does not matter.
     ''' </summary>
     Private Sub BarreOutils_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles BarreOutils.ButtonClick
         MenuInitialise()
@@ -218,7 +218,8 @@ Partial Public Class Planche
             Case "SYMBOLE"
                 Mode = "Symbole"
                 AfficheInfoBulle("Symbole :" & vbCr & "Pointer la position du symbole")
-                Me.ContextMenu = MenuSymbole
+                ' No symbol is in hand yet: Symboliser attaches its menu once one is placed.
+                Me.ContextMenu = Nothing
                 HelpProvider1.SetHelpKeyword(Me, "Bouton SYMBOLE (2D)")
         End Select
     End Sub

@@ -708,7 +708,8 @@ Partial Public Class Planche
     ''' end of one of its links, starts dragging it ("Edit position symbole", "Edit lien principal",
     ''' "Edit lien référent", carried on by Bougée until Stopée). Any other click shows the drawing's
     ''' symbols (Symboles), each in a Symbolisation control, and places at (H, V) a copy of the one
-    ''' clicked, with the sheet's Tag; it becomes the symbol in hand, which the next click on it drags.
+    ''' clicked, with the sheet's Tag; it becomes the symbol in hand, which the next click on it drags
+    ''' and the right click edits (MenuSymbole).
     ''' </summary>
     Private Sub Symboliser(ByVal H As Double, ByVal V As Double)
         Dim Ici As New Coordonnées(H, V, 0)
@@ -744,6 +745,7 @@ Partial Public Class Planche
         Choix.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow
         Choix.StartPosition = FormStartPosition.CenterParent
         Choix.AutoScroll = True
+        Dim EnMain As Symbole = Symbole1
         Symbole1 = New Symbole
         For Each Modèle As Symbole In Symboles
             Vignette = New Symbolisation(Modèle)
@@ -756,7 +758,11 @@ Partial Public Class Planche
         Choix.ClientSize = New Size(Choix.Controls(0).Width, Math.Min(Choix.Controls.Count, 6) * Choix.Controls(0).Height)
         Choix.ShowDialog()
         Choix.Dispose()
-        If Symbole1.Géométrie Is Nothing Then Exit Sub
+        ' Closed with no pick, the choice leaves the symbol in hand (EnMain, at Iédit) as it was.
+        If Symbole1.Géométrie Is Nothing Then
+            Symbole1 = EnMain
+            Exit Sub
+        End If
 
         Symbole1.Position = New Vecteur(H, V, 0)
         Symbole1.Tag = CStr(Me.Tag)
@@ -766,6 +772,7 @@ Partial Public Class Planche
         PetitPoucet()
         EntitésSélectionnées = New Collection
         Voir(Symbole1)
+        Me.ContextMenu = MenuSymbole
     End Sub
 
     Private Sub Planche_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress

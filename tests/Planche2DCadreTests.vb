@@ -14,10 +14,15 @@ Public Class Planche2DCadreTests
             If Not Attendus.ContainsKey(CStr(B.Tag)) Then Continue For
             Déclencher(P.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(B))
             Assert.Equal(Attendus(CStr(B.Tag)), Mode)
+            Attendus.Remove(CStr(B.Tag))
+            'Le menu du symbole attend un symbole en main : SYMBOLE n'attache aucun menu, ni celui de l'outil d'avant.
+            If CStr(B.Tag) = "SYMBOLE" Then
+                Assert.Null(P.ContextMenu)
+                Continue For
+            End If
             Assert.NotNull(P.ContextMenu)
             Assert.DoesNotContain(P.ContextMenu, Menus)
             Menus.Add(P.ContextMenu)
-            Attendus.Remove(CStr(B.Tag))
         Next
         Assert.Empty(Attendus)
     End Sub

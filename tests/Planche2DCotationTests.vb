@@ -145,7 +145,7 @@ Public Class Planche2DCotationTests
                              Cliquer(S.PictureBox1, 5, 5)
                              Déclencher(S.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
                          Next
-                     End Sub)
+                     End Sub, Fermer(DialogResult.Cancel))
         Clic(P, 40, -30)
         Assert.Equal({"Vanne"}, Noms)
         Dim Sb As Symbole = Dernier(Of Symbole)()
@@ -161,6 +161,11 @@ Public Class Planche2DCotationTests
         Sb = Géométrie(1)
         Assert.Equal(50, Sb.Position.X, 1.0)
         Assert.Equal("Symbole", Mode)
+        'Le choix fermé par sa case (Cancel) ne pose rien et laisse le symbole en main à son menu.
+        Clic(P, -40, 30)
+        Outil(P.MnuSymboleSens)
+        Assert.Equal(1, Géométrie.Count)
+        Assert.Equal(Math.PI, CType(Géométrie(1), Symbole).Orientation, 6)
     End Sub
 
     <Fact>
