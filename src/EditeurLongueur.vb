@@ -81,6 +81,7 @@ Public Class EditeurLongueur
 
     Public Sub Effacer()
         Cellule.Text = ""
+        Valeur = 0
     End Sub
 
     Private Sub EditeurValeur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated

@@ -168,7 +168,11 @@ Partial Public Class FeuilleMère
         Dim T As String = ""
 
         RécentsUpdate(Fichier)
-        If File.Exists(Fichier) Then
+        FileOpen(I, Fichier, OpenMode.Input)
+        Input(I, FC)
+        ' Only a recognised file becomes the current one: a rejected one leaves the name, the title
+        ' and the last folder as they were.
+        If File.Exists(Fichier) And (InStr(FC, "MiCôSystème") > 0 Or FC = "micoplan3.1") Then
             Racine = Path.GetFileNameWithoutExtension(Fichier)
             DernierChemin = Path.GetDirectoryName(Fichier)
             ' A file opened from the program folder does not make that folder the last used path.
@@ -176,11 +180,8 @@ Partial Public Class FeuilleMère
             If DernierChemin = ProgFile Then
                 If Directory.Exists(MesPlans) Then DernierChemin = MesPlans Else DernierChemin = MesDocuments
             End If
+            Text = Racine
         End If
-        Text = Racine
-
-        FileOpen(I, Fichier, OpenMode.Input)
-        Input(I, FC)
 
         'LECTURE SI C'EST UN FICHIER GEOMETRIE
         If InStr(FC, "MiCôSystème") > 0 Then

@@ -33,6 +33,11 @@ Public Class FeuilleOptions
     ''' Millimetres per display unit: 1, 10, 100 or 1000, or the custom value from mmUnité.
     ''' </summary>
     Private OptionUnité As Double = Unité
+    ''' <summary>
+    ''' Set by the default colours button: the tangent and default colours, which have no square,
+    ''' go back to red and black only when the dialog is validated.
+    ''' </summary>
+    Private CouleursDéfaut As Boolean
 
     ''' <summary>
     ''' The Option fields and colour squares are only working copies, so closing here discards every
@@ -160,6 +165,11 @@ Public Class FeuilleOptions
         If OptionUnité = 10 Then Centimètre.Checked = True
         If OptionUnité = 100 Then Décimètre.Checked = True
         If OptionUnité = 1000 Then Mètre.Checked = True
+        ' Any other value is a custom unit, shown in mmUnité before Autre reads it back.
+        If OptionUnité <> 1 And OptionUnité <> 10 And OptionUnité <> 100 And OptionUnité <> 1000 Then
+            mmUnité.Text = Caranum(OptionUnité, "0.###")
+            UnitéAutre.Checked = True
+        End If
         'Onglet COULEURS
         CarréCouleurCourbeBézier.BackColor = CouleurCourbeBézier
         CarréCouleurFond.BackColor = CouleurPapier
@@ -366,13 +376,12 @@ Public Class FeuilleOptions
         CarréCouleurContour.BackColor = Color.FromArgb(215, 128, 0)
         CarréCouleurSurface.BackColor = Color.FromArgb(255, 220, 185)
         CarréCouleurCourbeLT.BackColor = Color.FromArgb(128, 128, 255)
-        CouleurTangente = Color.Red
         CarréCouleurSurfaceLT.BackColor = Color.FromArgb(204, 230, 255)
         CarréCouleurContourSurfaceLT.BackColor = Color.FromArgb(128, 128, 192)
         CarréCouleurCercle.BackColor = Color.FromArgb(255, 0, 255)
         CarréCouleurPlan.BackColor = Color.FromArgb(255, 215, 0)
         CarréCouleurEffacé.BackColor = Color.FromArgb(200, 200, 200)
-        CouleurParDéfaut = Color.Black
+        CouleursDéfaut = True
         Refresh()
     End Sub
 
@@ -400,6 +409,10 @@ Public Class FeuilleOptions
         CouleurCercle = CarréCouleurCercle.BackColor
         CouleurPlan = CarréCouleurPlan.BackColor
         CouleurEffacé = CarréCouleurEffacé.BackColor
+        If CouleursDéfaut Then
+            CouleurTangente = Color.Red
+            CouleurParDéfaut = Color.Black
+        End If
         'Onglet Automatique
         OptionChargementInitialAutomatique = Automatique.Checked
         SaveSetting(Appli, "Options", "ChargementAutomatique", OptionChargementInitialAutomatique)

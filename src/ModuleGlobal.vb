@@ -170,10 +170,9 @@ Module ModuleGlobal
             If Degré > 0 Then
                 Chaine = Left(Chaine, Degré - 1)
             End If
-            ' The comma form is tried first, then the dot form. IsNumeric and the implicit
-            ' conversion follow the current culture, so the accepted separator depends on the
-            ' machine settings.
-            Chaine = Chaine.Replace(".", ",") 'Convertir le point décimal des francophones ou anglophones.
+            ' A point or a comma is first made the current culture's decimal separator, since
+            ' IsNumeric and the implicit conversion follow the culture, then the dot form is tried.
+            Chaine = Chaine.Replace(".", ",").Replace(",", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) 'Convertir le point décimal des francophones ou anglophones.
             If IsNumeric(Chaine) Then
                 Numcara = Chaine
 

@@ -70,6 +70,7 @@ Public Class ScreenShoter
         Cultissime = New SolidBrush(txtcolor)
         g.DrawString(tag, ille, Cultissime, x, y)
         g.Flush()
+        g.Dispose() : ille.Dispose() : Cultissime.Dispose()
         Return curshot
     End Function
 End Class

@@ -85,6 +85,7 @@ Public Class FichiersTests
     Public Sub LesOptionsValidéesChangentEspaceUnitéEtCouleurs()
         Dim Fm As FeuilleMère = NouvelleFenêtre()
         Dim AncienneUnité As Double = Unité, AnciennesDroites As Color = CouleurDroites, AnciennesCourbes As Color = CouleurCourbeLT
+        Dim AncienneCouleur As Color = CouleurParDéfaut, Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Try
             AuxDialogues(Sub(F As Form)
                              Dim O As FeuilleOptions = F
@@ -102,6 +103,7 @@ Public Class FichiersTests
             Assert.Equal(Color.Olive.ToArgb, CouleurDroites.ToArgb)
             Assert.Equal(Color.Navy.ToArgb, CouleurCourbeLT.ToArgb)
             'Annuler ne change rien, même après les couleurs par défaut, qui ne changent que les carrés.
+            CouleurParDéfaut = Color.Blue
             Dim Carré As Color
             AuxDialogues(Sub(F As Form)
                              Dim O As FeuilleOptions = F
@@ -119,8 +121,24 @@ Public Class FichiersTests
             Assert.Equal(Color.Olive.ToArgb, CouleurDroites.ToArgb)
             Assert.Equal(Color.FromArgb(128, 128, 255), Carré)
             Assert.Equal(Color.Navy.ToArgb, CouleurCourbeLT.ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, CouleurParDéfaut.ToArgb)
+            'Une unité à soi se montre cochée ; tapée avec un point, elle se lit aussi sous une culture à point décimal.
+            Unité = 25.4
+            Dim Autre As Boolean
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            AuxDialogues(Sub(F As Form)
+                             Dim O As FeuilleOptions = F
+                             Autre = O.UnitéAutre.Checked And Not O.Millimètre.Checked
+                             O.mmUnité.Modified = True
+                             O.mmUnité.Text = "2.54"
+                             O.BoutonValider.PerformClick()
+                         End Sub)
+            Fm.MnuOptions.PerformClick()
+            Assert.True(Autre)
+            Assert.Equal(2.54, Unité, 9)
         Finally
-            Unité = AncienneUnité : CouleurDroites = AnciennesDroites : CouleurCourbeLT = AnciennesCourbes
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+            Unité = AncienneUnité : CouleurDroites = AnciennesDroites : CouleurCourbeLT = AnciennesCourbes : CouleurParDéfaut = AncienneCouleur
         End Try
     End Sub
 
@@ -198,8 +216,11 @@ Public Class FichiersTests
                                          Titre = F.Text
                                          F.DialogResult = DialogResult.OK
                                      End Sub)
+        Dim Nom As String = Fm.Text
         Fm.MnuFichierOuvrir.PerformClick()
         Assert.Equal("ERREUR", Titre)
+        Assert.Equal(Nom, Fm.Text)
+        Assert.Equal("Nouveau", Fm.Racine)
         Assert.Equal(1, Géométrie.Count)
         Assert.Single(Filles(Of Planche)(Fm))
     End Sub
