@@ -455,17 +455,20 @@ Partial Module ModuleGéométrie
         For I = 1 To Crb.Points.Count - 1
             Drt.Pt0 = DirectCast(Crb.Points.Item(I), Coordonnées)
             Drt.Pt1 = DirectCast(Crb.Points.Item(I + 1), Coordonnées)
-            ' Each segment is tested as a full line. Only a result whose Upoint value lies in 0..1
-            ' is kept, which rejects points on the line beyond the segment.
-            I1 = IntersectDroiteCercle(Drt, Crcl, Où)
-            Val = Drt.Upoint(I1)
-            If Val >= 0 And Val <= 1 Then
-                D = DistPP(Où, I1)
-                If D < MD Then
-                    MD = D
-                    Résultat = I1
+            ' Each segment is tested as a full line, once for the crossing nearest each of its
+            ' ends, so both crossings are tried. Only a point on the circle whose Upoint value
+            ' lies in 0..1 is kept, which rejects a miss and points on the line beyond the segment.
+            For Each Bout As Coordonnées In {Drt.Pt0, Drt.Pt1}
+                I1 = IntersectDroiteCercle(Drt, Crcl, Bout)
+                Val = Drt.Upoint(I1)
+                If Val >= 0 And Val <= 1 And Abs(DistPP(I1, Crcl.Centre.Coor) - Crcl.Rayon) <= Crcl.Rayon * 0.000001 Then
+                    D = DistPP(Où, I1)
+                    If D < MD Then
+                        MD = D
+                        Résultat = I1
+                    End If
                 End If
-            End If
+            Next
         Next
         Return Résultat
     End Function

@@ -589,8 +589,8 @@ Partial Friend Module ModuleGéométrie
                 Pt1 = Pt2
                 Pt2 = Pt3
             Loop
-            'Ajouter le dernier point
-            Lieu.Add(Réseau.Item(Réseau.Count))
+            'Ajouter le dernier point, celui de u1
+            Lieu.Add(PointU(u1))
             'Confirmer ou non le statut
             If Lieu.Count < 2 Then Valider = False
         End Function

@@ -546,9 +546,9 @@ Erreur:
 
         Sub limiter(Limite As Coordonnées, Où As Coordonnées, Reste As Boolean)
             '
-            '	SI "Reste" est à True, on conserve la partie contenant le point "Où"
+            '	SI "Reste" est à False, on conserve la partie contenant le point "Où"
             '	délimitée par le point "Limite"
-            '	Le contraire si "Reste" est à False
+            '	Le contraire si "Reste" est à True, comme pour la droite et la courbe
             '
             Dim Alpha, Origine As Double
 
@@ -741,6 +741,7 @@ Erreur:
             Xmax = Modèle.Xmax
             Ymin = Modèle.Ymin
             Ymax = Modèle.Ymax
+            Position = Modèle.Position
             Couleur = Modèle.Couleur
             Visible = Modèle.Visible
             Cont = Modèle.LienPrincipal Is Nothing

@@ -37,17 +37,20 @@ Partial Module ModuleGéométrie
         For i = 1 To Bzr.Lieu.Count - 1
             drt.Pt0 = CType(Bzr.Lieu.Item(i), Coordonnées)
             drt.Pt1 = CType(Bzr.Lieu.Item(i + 1), Coordonnées)
-            pintr = IntersectDroiteCercle(drt, Crcl, où)
-            Dim u As Double = drt.Upoint(pintr)
-            ' Only crossings inside the current segment count, and the one nearest où is kept.
+            ' Both crossings are tried, the one nearest each end of the segment. Only crossings on
+            ' the circle and inside the current segment count, and the one nearest où is kept.
             ' With no crossing, où itself is returned.
-            If u >= 0 And u <= 1 Then
-                Ecart = DistPP(où, pintr)
-                If Ecart < prec Then
-                    prec = Ecart
-                    point = pintr
+            For Each Bout As Coordonnées In {drt.Pt0, drt.Pt1}
+                pintr = IntersectDroiteCercle(drt, Crcl, Bout)
+                Dim u As Double = drt.Upoint(pintr)
+                If u >= 0 And u <= 1 And Math.Abs(DistPP(pintr, Crcl.Centre.Coor) - Crcl.Rayon) <= Crcl.Rayon * 0.000001 Then
+                    Ecart = DistPP(où, pintr)
+                    If Ecart < prec Then
+                        prec = Ecart
+                        point = pintr
+                    End If
                 End If
-            End If
+            Next
         Next
         Return point
     End Function
@@ -107,6 +110,7 @@ Partial Module ModuleGéométrie
             Else
                 EntitésSélectionnées = New Collection
                 Feuille.Refresh()
+                édit.Dispose()
                 Exit Function
             End If
         End If
@@ -150,6 +154,7 @@ Partial Module ModuleGéométrie
                 Else
                     EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
                     Feuille.Refresh()
+                    édit.Dispose()
                     Exit Function
                 End If
             End If
@@ -182,6 +187,7 @@ Partial Module ModuleGéométrie
                 Else
                     EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
                     Feuille.Refresh()
+                    édit.Dispose()
                     Exit Function
                 End If
             End If

@@ -1,4 +1,4 @@
-Partial Module ModuleGéométrie
+﻿Partial Module ModuleGéométrie
 
     ' FONCTIONS MATHS
     Const Pi As Double = 3.1415926535897931
@@ -751,7 +751,9 @@ Suite2:
                         YDA = Drt.Pt0.Y - DrtCrb.Pt0.Y
                         DetC = XmB * YmA - XmA * YmB
 
-                        If DetC = 0 Then Exit For
+                        ' A segment parallel to Drt has no crossing; the next segments are still
+                        ' tested.
+                        If DetC = 0 Then Continue For
 
                         ' Cramer's rule gives the parameter on the segment. The range (0, 1]
                         ' excludes each segment's start, so a vertex shared by two segments is

@@ -75,4 +75,28 @@ Public Class GeometrieTests
         Egal(New Coordonnées(1, 0, 0), I)
     End Sub
 
+    <Fact>
+    Public Sub UnCercleEtUneCourbeNeSeCoupentQuOùIlsSeCroisent()
+        Dim Axe As New Droite(0, 1)
+        Axe.Pt1 = New Coordonnées(0, 0, 1)
+        Dim C As New Cercle(Axe, New Point3D(5, 0, 0))
+        Dim Crb As New CourbeLT
+        Crb.Points = New Collection From {New Coordonnées(-10, 6, 0), New Coordonnées(10, 6, 0)}
+        'La courbe passe à côté du cercle : le point visé revient, pas le point le plus proche du centre.
+        Egal(New Coordonnées(3, 7, 0), IntersectCercleCourbeLT(C, Crb, New Coordonnées(3, 7, 0)))
+        'Le segment ne coupe le cercle qu'une fois, loin du point visé.
+        Crb.Points = New Collection From {New Coordonnées(0, 0, 0), New Coordonnées(10, 0, 0)}
+        Egal(New Coordonnées(5, 0, 0), IntersectCercleCourbeLT(C, Crb, New Coordonnées(-6, 0, 0)))
+    End Sub
+
+    <Fact>
+    Public Sub UneBézierBornéeSArrêteÀU1()
+        Dim B As New Bézier(0, 0.5)
+        B.Réseau.Add(New Coordonnées(0, 0, 0))
+        B.Réseau.Add(New Coordonnées(10, 10, 0))
+        B.Réseau.Add(New Coordonnées(20, 0, 0))
+        B.Valider()
+        Egal(New Coordonnées(10, 5, 0), B.Lieu(B.Lieu.Count))
+    End Sub
+
 End Class

@@ -242,6 +242,16 @@ Public Class Planche2DCotationTests
                 Assert.Equal(15, Math.Sqrt((Pt.X - 110) ^ 2 + (Pt.Y - 30) ^ 2), 0.001)
             Next
         Next
+        'Un trait horizontal sur un contour polyligne qui commence par un côté horizontal : les côtés suivants le coupent.
+        Dim Crb As New CourbeLT
+        Crb.Points = New Collection
+        For Each Pt As PointF In {New PointF(0, -70), New PointF(20, -70), New PointF(20, -50), New PointF(0, -50), New PointF(0, -70)}
+            Crb.Points.Add(PointEn(P, Pt.X, Pt.Y))
+        Next
+        N = Géométrie.Count
+        Hachure(New Droite(0, 1) With {.Pt0 = New Coordonnées(-50, -60, 0), .Pt1 = New Coordonnées(50, -60, 0)}, New Collection From {Crb}, P.Dessin1, 0)
+        Dim H As PointF() = Bouts(P, Assert.IsType(Of Droite)(Géométrie(N + 1)))
+        Assert.Equal(0, H(0).X, 3) : Assert.Equal(20, H(1).X, 3) : Assert.Equal(-60, H(1).Y, 3)
     End Sub
 
     <Fact>
