@@ -97,10 +97,12 @@ Public Class Dessin
             If Me.Grille.Count = 0 Then Me.Grillager()
 
 
+            Dim CrayonGrille As New Pen(CouleurLigneRappel)
             For Each Df In Me.Grille
 
-                DessineSegment(Df, e.Graphics, New Pen(CouleurLigneRappel))
+                DessineSegment(Df, e.Graphics, CrayonGrille)
             Next Df
+            CrayonGrille.Dispose()
 
         End If
 
@@ -132,9 +134,8 @@ Public Class Dessin
 
         'Pour illustrer la figure sélectionnée
         For Each St In ModuleGlobal.EntitésSélectionnées
-            ' Exit For ends the whole loop. Selected entries that come after the first Rappel are
-            ' not highlighted at all.
-            If St.GetType.ToString = "Vallevo.ModuleGéométrie+Rappel" Then Exit For
+            ' A Rappel is skipped; the selected entries after it are still highlighted.
+            If St.GetType.ToString = "Vallevo.ModuleGéométrie+Rappel" Then Continue For
             ' This writes Visible = True into the selected object itself, so a hidden entity
             ' becomes visible once it is selected.
             St.Visible = True
@@ -1224,6 +1225,7 @@ Public Class Dessin
             Dim Mon_PEN As New Pen(Color.Red)
             Mon_PEN.Width = 2
             Graphique.DrawPath(Mon_PEN, MonGraphicsPath)
+            Mon_PEN.Dispose()
 
         Else
 
@@ -1231,6 +1233,7 @@ Public Class Dessin
             Graphique.FillPath(Brosse, MonGraphicsPath)
 
         End If
+        Brosse.Dispose() : MonGraphicsPath.Dispose()
 
     End Sub
 
@@ -1656,10 +1659,14 @@ Public Class Dessin
             Stylo = New Pen(Couleur)
             Stylo.Width = 0.2 * Zoom * EchEcran
             Graphique.DrawRectangle(Stylo, FH, FV, R.Width, R.Height)
+            Stylo.Dispose()
 
         End If
 
-        Graphique.DrawString(Txt, ChFt, New SolidBrush(Couleur), FH, FV, StrF)
+        ' The white brush of the mask writes the text in its colour.
+        SB.Color = Couleur
+        Graphique.DrawString(Txt, ChFt, SB, FH, FV, StrF)
+        SB.Dispose() : ChFt.Dispose() : StrF.Dispose()
 
     End Sub
 
@@ -2223,9 +2230,10 @@ Public Class Dessin
 
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            ' PaperSize is in hundredths of an inch. For example, 850 becomes 215.9 mm.
-            LargeurImprimante = Me.PrintDocument1.DefaultPageSettings.PaperSize.Width * 25.4 / 100
-            HauteurImprimante = Me.PrintDocument1.DefaultPageSettings.PaperSize.Height * 25.4 / 100
+            ' PaperSize is in hundredths of an inch, rounded here to whole millimetres as the sheet
+            ' sizes are. For example, A4's 827 becomes 210 mm.
+            LargeurImprimante = Round(Me.PrintDocument1.DefaultPageSettings.PaperSize.Width * 25.4 / 100)
+            HauteurImprimante = Round(Me.PrintDocument1.DefaultPageSettings.PaperSize.Height * 25.4 / 100)
 
             Me.PrintDocument1.OriginAtMargins = False
 

@@ -270,7 +270,7 @@ Partial Public Class Planche
         EditeurFormat1.initialisation(Dessin1)
         If EditeurFormat1.ShowDialog = DialogResult.OK Then
             ' A zero width or height leaves the sheet format and the layout unchanged.
-            If EditeurFormat1.Largeur = 0 Or EditeurFormat1.hauteur = 0 Then Exit Sub
+            If EditeurFormat1.Largeur = 0 Or EditeurFormat1.hauteur = 0 Then EditeurFormat1.Dispose() : Exit Sub
             ' A landscape format docks the toolbar on top with the drawing below it. Anything
             ' else, including a square format, docks it on the left.
             If EditeurFormat1.Largeur > EditeurFormat1.hauteur Then

@@ -121,6 +121,7 @@ Partial Public Class Planche
             Else
                 Longueur2 = 1
                 Me.Refresh()
+                DiagEdit.Dispose()
                 Exit Sub
             End If
         Loop Until Longueur2 > 0
@@ -568,12 +569,15 @@ Partial Public Class Planche
                             R1 = Math.Sqrt(CourbeLT1.Tangentes0.Item(IdEdit).X ^ 2 + CourbeLT1.Tangentes0.Item(IdEdit).Y ^ 2 + CourbeLT1.Tangentes0.Item(IdEdit).Z ^ 2)
                             R2 = Math.Sqrt(CourbeLT1.Tangentes1.Item(IdEdit - 1).X ^ 2 + CourbeLT1.Tangentes1.Item(IdEdit - 1).Y ^ 2 + CourbeLT1.Tangentes1.Item(IdEdit - 1).Z ^ 2)
                             ' Example: a new tangent (3,4,0) has R1 5; a neighbour of length 10
-                            ' becomes (6,8,0).
-                            PtEd.X = CourbeLT1.Tangentes0.Item(IdEdit).X * R2 / R1
-                            PtEd.Y = CourbeLT1.Tangentes0.Item(IdEdit).Y * R2 / R1
-                            PtEd.Z = CourbeLT1.Tangentes0.Item(IdEdit).Z * R2 / R1
-                            CourbeLT1.Tangentes1.Remove(IdEdit - 1)
-                            CourbeLT1.Tangentes1.Add(PtEd, , IdEdit - 1)
+                            ' becomes (6,8,0). A zero tangent has no direction and leaves the
+                            ' neighbour as it is.
+                            If R1 > 0 Then
+                                PtEd.X = CourbeLT1.Tangentes0.Item(IdEdit).X * R2 / R1
+                                PtEd.Y = CourbeLT1.Tangentes0.Item(IdEdit).Y * R2 / R1
+                                PtEd.Z = CourbeLT1.Tangentes0.Item(IdEdit).Z * R2 / R1
+                                CourbeLT1.Tangentes1.Remove(IdEdit - 1)
+                                CourbeLT1.Tangentes1.Add(PtEd, , IdEdit - 1)
+                            End If
                         End If
                         CourbeLT1.Valider()
                         ' The curve is put back into Géométrie at its own index Iédit, so the
@@ -604,11 +608,13 @@ Partial Public Class Planche
                         If IdEdit + 1 <= CourbeLT1.Tangentes1.Count Then
                             R1 = Math.Sqrt(CourbeLT1.Tangentes1.Item(IdEdit).X ^ 2 + CourbeLT1.Tangentes1.Item(IdEdit).Y ^ 2 + CourbeLT1.Tangentes1.Item(IdEdit).Z ^ 2)
                             R2 = Math.Sqrt(CourbeLT1.Tangentes0.Item(IdEdit + 1).X ^ 2 + CourbeLT1.Tangentes0.Item(IdEdit + 1).Y ^ 2 + CourbeLT1.Tangentes0.Item(IdEdit + 1).Z ^ 2)
-                            PtEd.X = CourbeLT1.Tangentes1.Item(IdEdit).X * R2 / R1
-                            PtEd.Y = CourbeLT1.Tangentes1.Item(IdEdit).Y * R2 / R1
-                            PtEd.Z = CourbeLT1.Tangentes1.Item(IdEdit).Z * R2 / R1
-                            CourbeLT1.Tangentes0.Remove(IdEdit + 1)
-                            CourbeLT1.Tangentes0.Add(PtEd, , IdEdit + 1)
+                            If R1 > 0 Then
+                                PtEd.X = CourbeLT1.Tangentes1.Item(IdEdit).X * R2 / R1
+                                PtEd.Y = CourbeLT1.Tangentes1.Item(IdEdit).Y * R2 / R1
+                                PtEd.Z = CourbeLT1.Tangentes1.Item(IdEdit).Z * R2 / R1
+                                CourbeLT1.Tangentes0.Remove(IdEdit + 1)
+                                CourbeLT1.Tangentes0.Add(PtEd, , IdEdit + 1)
+                            End If
                         End If
                         CourbeLT1.Valider()
                         Géométrie.Remove(Iédit)

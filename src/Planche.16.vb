@@ -78,7 +78,7 @@ Partial Public Class Planche
             ' The first element keeps its stored direction, and both ends of a line are added.
             Select Case Elément.GetType.ToString
                 Case "Vallevo.ModuleGéométrie+Droite"
-                    Dim D As Droite = Monter(Elément, Dessin1.Matrice)
+                    Dim D As Droite = Monter(Elément, DS1.Matrice)
                     ContourZone.Add(New Point3D(D.Origine.Coor))
                     ContourZone.Add(New Point3D(D.Extrémité.Coor))
                     AjouteContour = (Replace(D.Extrémité.Coor, DS1.Matrice))

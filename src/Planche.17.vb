@@ -17,7 +17,7 @@ Partial Public Class Planche
     Private Sub Hachurer()
         Dim Gr2 As Graphics = Dessin1.PictureBox1.CreateGraphics
         ' With no outline there is nothing to cut, so it leaves before the dialog opens.
-        If Contour.Count = 0 Then Exit Sub
+        If Contour.Count = 0 Then Gr2.Dispose() : Exit Sub
         Dim DroiteH As Droite
         Dim Opt As New OptionsHachures
         ' Checks the radio button that matches the stored angle. An angle outside these six values
@@ -67,6 +67,7 @@ Partial Public Class Planche
         Dim I As Integer
         Dim RapportH As Single
         Dim X0, X1, Y0, Y1 As Single
+        Dim CrayonEffacé As New Pen(CouleurEffacé)
         ' The number of lines is the paper diagonal divided by the spacing. For example, a 297 x
         ' 210 sheet has a diagonal of about 363.7, so a spacing of 5 gives 72 lines.
         For I = 1 To Sqrt(Dessin1.LargeurPapier ^ 2 + Dessin1.HauteurPapier ^ 2) / EcartementHachures
@@ -100,8 +101,9 @@ Partial Public Class Planche
             X1 = (DroiteH.u1 * (DroiteH.Pt1.X - DroiteH.Pt0.X) + DroiteH.Pt0.X) * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH
             Y0 = Dessin1.V0 - ((DroiteH.u0 * (DroiteH.Pt1.Y - DroiteH.Pt0.Y) + DroiteH.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV)
             Y1 = Dessin1.V0 - ((DroiteH.u1 * (DroiteH.Pt1.Y - DroiteH.Pt0.Y) + DroiteH.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV)
-            Gr2.DrawLine(New Pen(CouleurEffacé), X0, Y0, X1, Y1)
+            Gr2.DrawLine(CrayonEffacé, X0, Y0, X1, Y1)
         Next
+        CrayonEffacé.Dispose() : Gr2.Dispose()
         ' The area is reported only for plain hatching.
         If Allu = False Then MsgBox("Surface hachurée ~ " & Int(Surf), , Mode)
         Cursor.Current = Cursors.Default
@@ -110,6 +112,7 @@ Partial Public Class Planche
     Private Sub Remplir()
         Dim Gr2 As Graphics = Dessin1.PictureBox1.CreateGraphics
         Dim ukGraphicsPath As New System.Drawing.Drawing2D.GraphicsPath
+        Dim Brosse As New SolidBrush(CouleurParDéfaut)
         Dim Elément As Object
         Dim Droite1 As Droite
         Dim PtX0, PtX1 As PointF
@@ -121,9 +124,10 @@ Partial Public Class Planche
                 PtX0 = New PointF(Droite1.Pt0.X * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH, Dessin1.V0 - (Droite1.Pt0.Y * Dessin1.RapportGlobal + Dessin1.dV))
                 PtX1 = New PointF(Droite1.Pt1.X * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH, Dessin1.V0 - (Droite1.Pt1.Y * Dessin1.RapportGlobal + Dessin1.dV))
                 ukGraphicsPath.AddLine(PtX0, PtX1)
-                Gr2.FillPath(New SolidBrush(CouleurParDéfaut), ukGraphicsPath)
+                Gr2.FillPath(Brosse, ukGraphicsPath)
             End If
         Next
+        Brosse.Dispose() : ukGraphicsPath.Dispose() : Gr2.Dispose()
         MsgBox("Pause")
     End Sub
 
@@ -383,6 +387,8 @@ Partial Public Class Planche
 
     Private Sub MnuTexteChaine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTexteChaine.Click
         Chaine = InputBox("Chaine de caractères à écrire", "TEXTE", Texte1.Chaine)
+        ' Cancel gives an empty string and keeps the text.
+        If Chaine = "" Then Exit Sub
         If Majuscule Then Texte1.Chaine = UCase(Chaine) Else Texte1.Chaine = Chaine
         ' Stored text never keeps a double quote; each one becomes two single quotes.
         Texte1.Chaine = Texte1.Chaine.Replace("""", "''")

@@ -103,6 +103,7 @@ Partial Public Class Planche
 					Q = New Point3D(W)
 					E.Dispose()
 				Else
+					E.Dispose()
 					GoTo FINDEFPOINT
 				End If
 			ElseIf Mode = "Droite horizontale" Then
@@ -118,6 +119,7 @@ Partial Public Class Planche
 					Q = New Point3D(Lh)
 					Ed.Dispose()
 				Else
+					Ed.Dispose()
 					GoTo FINDEFPOINT
 				End If
 			Else
@@ -139,6 +141,7 @@ Partial Public Class Planche
 					Q = New Point3D(K)
 					Ef.Dispose()
 				Else
+					Ef.Dispose()
 					GoTo FINDEFPOINT
 				End If
 			End If
@@ -153,8 +156,10 @@ Partial Public Class Planche
 		Sauf = New Collection
 		Modif = True
 		
-' Cancel lands here with Modif still False. Sauf is then not cleared at this point.
+' Cancel lands here with Modif still False; Sauf is cleared too, so the next pick can find the
+' same entity.
 FINDEFPOINT: 
+		Sauf = New Collection
 		Return Modif
 	End Function
 	
@@ -473,7 +478,7 @@ FINDEFPOINT:
 		
 		' On Cancel the old text is kept but still goes through the normalisation below.
 		If ET.ShowDialog() = System.Windows.Forms.DialogResult.OK Then Cote1.Text = ET.TextBox1.Text
-		If Cote1.Text Is Nothing Then Exit Sub
+		If Cote1.Text Is Nothing Then ET.Dispose() : Exit Sub
 		Cote1.Text = Cote1.Text.Replace("""", "''")
 		' The dot becomes a comma so IsNumeric and Numcara read a French decimal, for example
 		' "12.5" becomes "12,5".

@@ -214,9 +214,11 @@ Public Class Symbolisation
             Dim Stylo As New Pen(System.Drawing.Color.Red)
             Stylo.Width = 2
             Graphique.DrawPath(Stylo, GP)
+            Stylo.Dispose()
         Else
             Graphique.FillPath(pnc, GP)
         End If
+        pnc.Dispose() : GP.Dispose()
     End Sub
 
     Private Sub Dessiner(ByVal Symbole As Symbole, ByVal Graphique As Graphics)
@@ -226,20 +228,21 @@ Public Class Symbolisation
         V0 = CDbl(1 + Symbole.Ymax * RapportGlobal)
         ' Elements are dispatched by their full type-name string, so renaming a geometry class or
         ' its namespace silently stops it being drawn. Types not listed here are skipped.
+        ' One pen serves every line and arc, since each drawing routine sets its width first.
+        Dim Stylo As New System.Drawing.Pen(System.Drawing.Color.Black)
         For Each el As Object In Symbole.Géométrie
             Dim Tp As String = el.GetType.ToString
             If Tp = "Vallevo.ModuleGéométrie+Droite" Then
-                ' A fresh pen is created per element because the drawing routines overwrite its
-                ' width.
-                DessineSegment2D(CType(el, ModuleGéométrie.Droite), Graphique, New System.Drawing.Pen(System.Drawing.Color.Black))
+                DessineSegment2D(CType(el, ModuleGéométrie.Droite), Graphique, Stylo)
             ElseIf Tp = "Vallevo.ModuleGéométrie+Cercle" Then
-                DessineArc2D(CType(el, ModuleGéométrie.Cercle), Graphique, New System.Drawing.Pen(System.Drawing.Color.Black))
+                DessineArc2D(CType(el, ModuleGéométrie.Cercle), Graphique, Stylo)
             ElseIf Tp = "Vallevo.ModuleGéométrie+CourbeLT" Then
                 dessineCourbeLT2D(CType(el, ModuleGéométrie.CourbeLT), Graphique)
             ElseIf Tp = "Vallevo.ModuleGéométrie+Zone" Then
                 DessineZone2D(CType(el, ModuleGéométrie.Zone), Graphique)
             End If
         Next
+        Stylo.Dispose()
     End Sub
 
 #End Region

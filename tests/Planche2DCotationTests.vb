@@ -86,6 +86,10 @@ Public Class Planche2DCotationTests
         T = Géométrie(1)
         Assert.Equal(-40, T.Position.X, 1.0)
         Assert.Equal(60, T.Position.Y, 1.0)
+        'Sa chaîne : Annuler la garde.
+        AuxDialogues(Fermer(DialogResult.Cancel))
+        P.MnuTexteChaine.PerformClick()
+        Assert.Equal("Vue de ''face''", CType(Géométrie(1), Texte).Chaine)
         'Une cote glissée : sa ligne et son texte passent par le point lâché, sa mesure reste.
         P.MnuModifierEditer.PerformClick()
         Clic(P, -50, 20)
