@@ -376,8 +376,9 @@ Partial Public Class QuatreVues
                     Dim B As Double = Math.Sqrt(T1.X ^ 2 + T1.Y ^ 2 + T1.Z ^ 2)
                     ' The previous segment's end tangent keeps its own length B but takes the
                     ' direction of T0, so the curve stays smooth through this point. For IdEdit =
-                    ' 1 there is no previous segment and T1 is left unused.
-                    If IdEdit - 1 > 0 Then
+                    ' 1 there is no previous segment and T1 is left unused; a zero T0 has no
+                    ' direction and leaves T1 as it is.
+                    If IdEdit - 1 > 0 And A > 0 Then
                         T1.X = T0.X * B / A
                         T1.Y = T0.Y * B / A
                         T1.z = T0.Z * B / A
@@ -402,8 +403,9 @@ Partial Public Class QuatreVues
                     Dim A As Double = Math.Sqrt(T0.X ^ 2 + T0.Y ^ 2 + T0.Z ^ 2)
                     Dim B As Double = Math.Sqrt(T1.X ^ 2 + T1.Y ^ 2 + T1.Z ^ 2)
                     ' The next segment's start tangent keeps its length A and takes the direction
-                    ' of T1, so both sides of the shared point stay aligned.
-                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count Then
+                    ' of T1, so both sides of the shared point stay aligned. A zero T1 leaves it
+                    ' as it is.
+                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count And B > 0 Then
                         T0.X = T1.X * A / B
                         T0.Y = T1.Y * A / B
                         T0.Z = T1.Z * A / B

@@ -828,6 +828,7 @@ Partial Public Class QuatreVues
                     EntitésSélectionnées = New Collection
                     Cercle1 = New Cercle
                     Me.Refresh()
+                    LungEd.Dispose()
                     Exit Sub
                 End If
             Loop Until R > 0 And R <> Cercle1.Rayon
@@ -882,6 +883,7 @@ Partial Public Class QuatreVues
                 Me.Refresh()
             Else : EntitésSélectionnées = New Collection
                 Me.Refresh()
+                EdVal.Dispose()
                 Exit Sub
             End If
         End If
@@ -901,6 +903,7 @@ Partial Public Class QuatreVues
                 Me.Refresh()
             Else : EntitésSélectionnées = New Collection
                 Me.Refresh()
+                EdVal.Dispose()
                 Exit Sub
             End If
         End If
@@ -930,6 +933,7 @@ Partial Public Class QuatreVues
                 Me.Refresh()
             Else : EntitésSélectionnées = New Collection
                 Me.Refresh()
+                EdVal.Dispose()
                 Exit Sub
             End If
         End If
@@ -960,6 +964,7 @@ Partial Public Class QuatreVues
                 Me.Refresh()
             Else : EntitésSélectionnées = New Collection
                 Me.Refresh()
+                EdVal.Dispose()
                 Exit Sub
             End If
         End If

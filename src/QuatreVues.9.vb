@@ -41,13 +41,15 @@ Partial Public Class QuatreVues
                             Longueur0 = Sqrt(CourbeLT1.Tangentes1(IdEdit - 1).X ^ 2 + _
                                         CourbeLT1.Tangentes1(IdEdit - 1).y ^ 2 + _
                                         CourbeLT1.Tangentes1(IdEdit - 1).Z ^ 2)
-                            ' If the edited tangent has zero length, Longueur1 is 0 and these
-                            ' Double divisions give NaN or infinity without raising an exception.
-                            Tangente.X = CourbeLT1.Tangentes0(IdEdit).X * Longueur0 / Longueur1
-                            Tangente.Y = CourbeLT1.Tangentes0(IdEdit).Y * Longueur0 / Longueur1
-                            Tangente.Z = CourbeLT1.Tangentes0(IdEdit).Z * Longueur0 / Longueur1
-                            CourbeLT1.Tangentes1.Remove(IdEdit - 1)
-                            CourbeLT1.Tangentes1.Add(Tangente, , IdEdit - 1)
+                            ' An edited tangent of zero length has no direction and leaves the
+                            ' neighbour as it is.
+                            If Longueur1 > 0 Then
+                                Tangente.X = CourbeLT1.Tangentes0(IdEdit).X * Longueur0 / Longueur1
+                                Tangente.Y = CourbeLT1.Tangentes0(IdEdit).Y * Longueur0 / Longueur1
+                                Tangente.Z = CourbeLT1.Tangentes0(IdEdit).Z * Longueur0 / Longueur1
+                                CourbeLT1.Tangentes1.Remove(IdEdit - 1)
+                                CourbeLT1.Tangentes1.Add(Tangente, , IdEdit - 1)
+                            End If
                         End If
                         ' The curve is validated after every collection change and before it is
                         ' stored back at Iédit in Géométrie.
@@ -77,11 +79,13 @@ Partial Public Class QuatreVues
                                         CourbeLT1.Tangentes0(IdEdit + 1).Z ^ 2)
                             ' This mirrors the case above: Tangentes0(IdEdit + 1) takes the
                             ' direction of the edited tangent and keeps its own length.
-                            Tangente.X = CourbeLT1.Tangentes1(IdEdit).X * Longueur1 / Longueur0
-                            Tangente.Y = CourbeLT1.Tangentes1(IdEdit).Y * Longueur1 / Longueur0
-                            Tangente.Z = CourbeLT1.Tangentes1(IdEdit).Z * Longueur1 / Longueur0
-                            CourbeLT1.Tangentes0.Remove(IdEdit + 1)
-                            CourbeLT1.Tangentes0.Add(Tangente, , IdEdit + 1)
+                            If Longueur0 > 0 Then
+                                Tangente.X = CourbeLT1.Tangentes1(IdEdit).X * Longueur1 / Longueur0
+                                Tangente.Y = CourbeLT1.Tangentes1(IdEdit).Y * Longueur1 / Longueur0
+                                Tangente.Z = CourbeLT1.Tangentes1(IdEdit).Z * Longueur1 / Longueur0
+                                CourbeLT1.Tangentes0.Remove(IdEdit + 1)
+                                CourbeLT1.Tangentes0.Add(Tangente, , IdEdit + 1)
+                            End If
                         End If
                         CourbeLT1.Valider()
                         RangerEdité(CourbeLT1)
@@ -651,6 +655,7 @@ Partial Public Class QuatreVues
             Else
                 Longueur = 1
                 Me.Refresh()
+                ÉditeurDeLongueur.Dispose()
                 Exit Sub
             End If
         Loop While Longueur <= 0

@@ -38,6 +38,8 @@ Partial Public Class Vue
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         Dim CrayonEffacement As New Pen(CouleurRéférentiels)
         Dim Brosse As New SolidBrush(CouleurPapier)
+        Dim BrosseRéférentiels As New SolidBrush(CouleurRéférentiels)
+        Dim FormatMesure As New StringFormat
         Dim FF As SizeF = Nothing
         Dim NbCar, NbLignes As Single
 
@@ -57,7 +59,7 @@ Partial Public Class Vue
         Dim Vo As Single = CSng(Me.Height - V0)
         Dim Va As Single
         ' Every label is one character, so the box measured for "x" is reused for "y" and "z".
-        FF = e.Graphics.MeasureString("x", PoliceXYZ, New SizeF(500, 500), New StringFormat, NbCar, NbLignes)
+        FF = e.Graphics.MeasureString("x", PoliceXYZ, New SizeF(500, 500), FormatMesure, NbCar, NbLignes)
 
         ' Axis ends are not multiplied by Echelle, so the axes keep the same screen length at
         ' every zoom.
@@ -69,7 +71,7 @@ Partial Public Class Vue
         If Not (Ho = Ha And Vo = Va) Then
             ' The paper-coloured box hides the axis line behind the letter.
             e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
-            e.Graphics.DrawString("x", PoliceXYZ, New SolidBrush(CouleurRéférentiels), Ha - FF.Width / 2, Va - FF.Height / 2)
+            e.Graphics.DrawString("x", PoliceXYZ, BrosseRéférentiels, Ha - FF.Width / 2, Va - FF.Height / 2)
         End If
 
         Ha = CSng(H0 + AxY.X)
@@ -77,7 +79,7 @@ Partial Public Class Vue
         e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
         If Not (Ho = Ha And Vo = Va) Then
             e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
-            e.Graphics.DrawString("y", PoliceXYZ, New SolidBrush(CouleurRéférentiels), Ha - FF.Width / 2, Va - FF.Height / 2)
+            e.Graphics.DrawString("y", PoliceXYZ, BrosseRéférentiels, Ha - FF.Width / 2, Va - FF.Height / 2)
         End If
 
         Ha = CSng(H0 + AxZ.X)
@@ -85,8 +87,9 @@ Partial Public Class Vue
         e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
         If Not (Ho = Ha And Vo = Va) Then
             e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
-            e.Graphics.DrawString("z", PoliceXYZ, New SolidBrush(CouleurRéférentiels), Ha - FF.Width / 2, Va - FF.Height / 2)
+            e.Graphics.DrawString("z", PoliceXYZ, BrosseRéférentiels, Ha - FF.Width / 2, Va - FF.Height / 2)
         End If
+        CrayonEffacement.Dispose() : Brosse.Dispose() : BrosseRéférentiels.Dispose() : FormatMesure.Dispose()
 
         'Parcours de toutes les entités pour être dessinées
         For Each Géo In Géométrie
