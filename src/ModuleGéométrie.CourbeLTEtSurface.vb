@@ -1,11 +1,11 @@
 Partial Module ModuleGéométrie
     Partial Public Structure CourbeLT
         ''*****************************************************************
-        Public ReadOnly Property [Uplan](ByVal Pln As Plan) As Collection
+        Public ReadOnly Property Uplan(ByVal Pln As Plan) As Collection
             Get
                 Dim I As Integer
                 Dim cx, dx, ex, fx, Cy, Dy, Ey, Fy, cz, dz, ez, fz As Double
-                Dim C As New Collection
+                Dim Racines As New Collection
                 Dim Ucol As New Collection
                 For I = 1 To Tangentes0.Count
                     ' Coefficients of the cubic c·u³ + d·u² + e·u + f for segment I, with u from 0
@@ -23,15 +23,15 @@ Partial Module ModuleGéométrie
                     dz = Lieu.Item(I + 1).z - (cz + Tangentes0.Item(I).z + Lieu.Item(I).z)
                     ez = Tangentes0.Item(I).z
                     fz = Lieu.Item(I).z
-                    Dim a, b, c_, d As Double
+                    Dim a, b, c, d As Double
                     ' Putting the segment into the plane equation a·x + b·y + c·z = D gives a
                     ' cubic in u, and its real roots are the crossings.
                     a = Pln.a * cx + Pln.b * Cy + Pln.c * cz
                     b = Pln.a * dx + Pln.b * Dy + Pln.c * dz
-                    c_ = Pln.a * ex + Pln.b * Ey + Pln.c * ez
+                    c = Pln.a * ex + Pln.b * Ey + Pln.c * ez
                     d = Pln.a * fx + Pln.b * Fy + Pln.c * fz - Pln.D
-                    C = RacineDegré3(a, b, c_, d)
-                    For Each u As Double In C
+                    Racines = RacineDegré3(a, b, c, d)
+                    For Each u As Double In Racines
                         If u >= 0 And u <= 1 Then
                             ' Converts the local root to the parameter of the whole curve. With 4
                             ' segments, u=0.5 on segment 3 gives 2.5/4 = 0.625. A crossing exactly
@@ -56,25 +56,25 @@ Partial Module ModuleGéométrie
                 Longueur = Lng
             End Get
         End Property
-        Public ReadOnly Property [Parallèle](ByVal Distance As Double, ByVal Où As Coordonnées, ByVal Dess1 As Dessin) As CourbeLT
+        Public ReadOnly Property Parallèle(ByVal Distance As Double, ByVal Où As Coordonnées, ByVal Dess1 As Dessin) As CourbeLT
             Get
             'ATTENTION: la courbe Parallèle doit êtres dans le plan yz de Dess1
             Dim Norm As New Vecteur(Dess1.Matrice(0, 2), Dess1.Matrice(1, 2), Dess1.Matrice(2, 2))
             Dim C1, C2 As New CourbeLT(New Collection)
-            Dim Step_ As Double
+            Dim Delta As Double
             Dim I As Double
             Dim A, B, C, P As Coordonnées
             Dim Vect1, Vect2 As Vecteur
             Dim VectCpl, VectCpl0, VectCpl1 As Vecteur
             Dim Pas As Double
             '***************
-            Step_ = 0.0001
+            Delta = 0.0001
             Pas = 2 / Points.Count
             ' Rounds the step so that 1/Pas is an even integer. For 50 Points, 2/50 = 0.04,
             ' Int(12.5) = 12, so Pas = 1/24. Below four Points the Int gives 0.
             Pas = 1 / (2 * Int(1 / (2 * Pas)))
             A = Me.Item(0)
-            B = Me.Item(Step_)
+            B = Me.Item(Delta)
             Vect1 = New Vecteur(A, B)
             ' The normal in the drawing plane is the tangent crossed with the third column of
             ' Dess1.Matrice.
@@ -84,12 +84,12 @@ Partial Module ModuleGéométrie
             C1.Lieu.Add(P)
             P = New Coordonnées(Lieu.Item(1).X - VectCpl.X, Lieu.Item(1).Y - VectCpl.Y, Lieu.Item(1).Z - VectCpl.Z)
             C2.Lieu.Add(P)
-            ' The bound is widened by Step_ so the last inner sample 1-Pas survives rounding,
+            ' The bound is widened by Delta so the last inner sample 1-Pas survives rounding,
             ' while 1 itself is done below with a one-sided difference.
-            For I = Pas To 1 + Step_ - Pas Step Pas
-                A = Me.Item(I - Step_)
+            For I = Pas To 1 + Delta - Pas Step Pas
+                A = Me.Item(I - Delta)
                 B = Me.Item(I)
-                C = Me.Item(I + Step_)
+                C = Me.Item(I + Delta)
                 Vect1 = New Vecteur(A, B)
                 Vect2 = New Vecteur(B, C)
                 VectCpl0 = ProdVect(Vect1, Norm)
@@ -105,7 +105,7 @@ Partial Module ModuleGéométrie
                 P = New Coordonnées(B.X - VectCpl.X, B.Y - VectCpl.Y, B.Z - VectCpl.Z)
                 C2.Lieu.Add(P)
             Next I
-            A = Item(1 - Step_)
+            A = Item(1 - Delta)
             B = Me.Item(1)
             Vect1 = New Vecteur(A, B)
             VectCpl = ProdVect(Vect1, Norm)
@@ -116,9 +116,7 @@ Partial Module ModuleGéométrie
             ' midpoint so the offset also closes. The replacement at index 1 must come before P is
             ' appended.
             If DistPP(Lieu.Item(1), Me.Lieu.Item(Lieu.Count)) < 0.000001 Then
-                Dim Q As New Coordonnées
-                Q = C1.Lieu.Item(1)
-                P = Milieu(Q, P)
+                P = Milieu(C1.Lieu.Item(1), P)
                 C1.Lieu.Remove(1)
                 C1.Lieu.Add(P, , 1)
             End If
@@ -126,9 +124,7 @@ Partial Module ModuleGéométrie
             '*************Courbe 2
             P = New Coordonnées(B.X - VectCpl.X, B.Y - VectCpl.Y, B.Z - VectCpl.Z)
             If DistPP(Lieu.Item(1), Me.Lieu.Item(Lieu.Count)) < 0.000001 Then
-                Dim Q As New Coordonnées
-                Q = C2.Lieu.Item(1)
-                P = Milieu(Q, P)
+                P = Milieu(C2.Lieu.Item(1), P)
                 C2.Lieu.Remove(1)
                 C2.Lieu.Add(P, , 1)
             End If
@@ -154,7 +150,7 @@ Partial Module ModuleGéométrie
             R.Visible = True
             R.Approximer()
             R.Valider()
-            [Parallèle] = R
+            Parallèle = R
         End Get
         End Property
 
@@ -235,24 +231,24 @@ Partial Module ModuleGéométrie
         ''' </summary>
         Public Sub New(ByVal CLT As Object)
             '**************************************
-            Dim U As Coordonnées
+            Dim Pt As Coordonnées
             Lieu = New Collection
-            For Each U In CLT.Lieu
-                Lieu.Add(U)
+            For Each Pt In CLT.Lieu
+                Lieu.Add(Pt)
             Next
             '****************************************
-            Dim UG0 As Coordonnées
+            Dim Tg0 As Coordonnées
             Tangentes0 = New Collection
             '             Tangentes0
-            For Each UG0 In CLT.Tangentes0
-                Tangentes0.Add(UG0)
+            For Each Tg0 In CLT.Tangentes0
+                Tangentes0.Add(Tg0)
             Next
             '**************************************
-            Dim UG1 As Coordonnées
+            Dim Tg1 As Coordonnées
             Tangentes1 = New Collection
             '             Tangentes1
-            For Each UG1 In CLT.Tangentes1
-                Tangentes1.Add(UG1)
+            For Each Tg1 In CLT.Tangentes1
+                Tangentes1.Add(Tg1)
             Next
             ' The tangents are taken from CLT, not recomputed.
             Valider()

@@ -574,7 +574,7 @@ Fin:    Return ListeSolutions
         Dim PlnBzr As Plan
         Dim VnBzr As Vecteur
         Dim Drt0Vn As Vecteur
-        Dim Drt1Bzr As Vecteur
+        Dim NormaleBzr As Vecteur
         Dim I0Bzr As Integer
         Dim K0Bzr As Integer
 
@@ -798,8 +798,8 @@ Suite2:
                     ' where the chord crosses Drt in plan.
                     Drt0Vn = New Vecteur(Drt.Pt0, Drt.Pt1)
                     VnBzr = New Vecteur(0, 0, 1)
-                    Drt1Bzr = ProdVect(Drt0Vn, VnBzr)
-                    PlnBzr = New Plan(Drt.Pt0, Drt1Bzr)
+                    NormaleBzr = ProdVect(Drt0Vn, VnBzr)
+                    PlnBzr = New Plan(Drt.Pt0, NormaleBzr)
                     Drt0Bzr = New Droite(0, 1)
 
                     For I0Bzr = 1 To Bzr1.NbPoints - 1

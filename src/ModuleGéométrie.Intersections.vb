@@ -180,7 +180,7 @@ Partial Module ModuleGéométrie
             coord.X = Ip1 * (Drt1.Pt1.X - Drt1.Pt0.X) + Drt1.Pt0.X
             coord.Y = Ip1 * (Drt1.Pt1.Y - Drt1.Pt0.Y) + Drt1.Pt0.Y
             coord.Z = Drt1.Pt0.Z
-            Return (New Coordonnées(coord.X, coord.Y, coord.Z))
+            Return coord
         End If
     End Function
     Public Function IntersectDroiteCercle(ByVal Drt As Droite, ByVal Crcl As Cercle, _
@@ -388,7 +388,7 @@ Partial Module ModuleGéométrie
     Public Function IntersectDroiteBézier(ByVal Drt As Droite, ByVal Bzr As Bézier, _
        ByVal Où As Coordonnées) As Coordonnées
 
-        Dim V As Integer
+        Dim J As Integer
         Dim MD As Double
         Dim D As Double
         Dim Val As Double
@@ -409,9 +409,9 @@ Partial Module ModuleGéométrie
         Dte = New Droite(0, 1)
         ' The Bézier is handled through its point list, one segment per pair of consecutive
         ' points, indexed from 1.
-        For V = 1 To Bzr.NbPoints - 1
-            Dte.Pt0 = Bzr(V)
-            Dte.Pt1 = Bzr(V + 1)
+        For J = 1 To Bzr.NbPoints - 1
+            Dte.Pt0 = Bzr(J)
+            Dte.Pt1 = Bzr(J + 1)
             D = Dte.Uplan(PL)
             ' The interval is open at U0 and closed at U1, so a point shared by two consecutive
             ' segments is counted once.
@@ -520,7 +520,7 @@ Partial Module ModuleGéométrie
 
 #Region "Intersection d'une courbe et d'une Bézier"
     Public Function IntersectCourbeLTBézier(ByVal Crb1 As CourbeLT, _
-       ByVal Crb2 As Bézier, ByVal Où As Coordonnées) As Coordonnées
+       ByVal Bzr As Bézier, ByVal Où As Coordonnées) As Coordonnées
 
         Dim D1 As New Droite(0, 1)
         Dim D2 As New Droite(0, 1)
@@ -539,10 +539,10 @@ Partial Module ModuleGéométrie
             D1.Pt1 = DirectCast(Crb1.Points.Item(I + 1), Coordonnées)
 
             ' The Bézier enters through its Lieu points, taken as a polyline.
-            For J = 1 To Crb2.Lieu.Count - 1
+            For J = 1 To Bzr.Lieu.Count - 1
 
-                D2.Pt0 = DirectCast(Crb2.Lieu.Item(J), Coordonnées)
-                D2.Pt1 = DirectCast(Crb2.Lieu.Item(J + 1), Coordonnées)
+                D2.Pt0 = DirectCast(Bzr.Lieu.Item(J), Coordonnées)
+                D2.Pt1 = DirectCast(Bzr.Lieu.Item(J + 1), Coordonnées)
 
                 D = DistDD(D1, D2, False, I1)
                 If D < 1000000 Then

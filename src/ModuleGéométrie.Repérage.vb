@@ -14,18 +14,16 @@ Module ModuleGéométrie
                 Eli.Largeur = Largeur
                 Eli.Style = Style
                 Eli.Visible = True
-                Dim Du, Jusqu, Pas As Double
+                Dim Pas As Double
                 T = New Coordonnées
                 ' Step is ten degrees in radians, made negative when u1 < u0 so the arc runs
                 ' backwards from u0 to u1.
                 Pas = Math.PI / 180 * 10
                 If u1 < u0 Then Pas = -Pas
-                Du = u0
                 ' Stopping half a step short of u1 keeps a loop sample from landing near u1, which
                 ' is added exactly below. With u0 = 0° and u1 = 27°, points fall at 0°, 10°, 20°,
                 ' then 27°. With u0 = u1 the loop adds nothing.
-                Jusqu = u1 - Pas / 2
-                For Angle As Double = Du To Jusqu Step Pas
+                For Angle As Double = u0 To u1 - Pas / 2 Step Pas
                     ' Axes Rayon and Rayon*Rapport, turned by Orientation; the second coordinate
                     ' goes to Z.
                     T.X = XCentre + Rayon * Math.Cos(Angle) * Math.Cos(Orientation) - Rayon * Math.Sin(Angle) * Rapport * Math.Sin(Orientation)

@@ -715,7 +715,6 @@ Erreur:
             Dim G As Object
             Dim Ecr As Texte
             Dim Lp, Lr As Object
-            Dim Cont As Boolean
 
             Nom = Modèle.Nom
             Tag = Modèle.Tag
@@ -728,8 +727,7 @@ Erreur:
             ' Ecritures is always created, even when empty. The two link lists stay Nothing when
             ' the model has none.
             Ecritures = New Collection
-            Cont = Modèle.Ecritures Is Nothing
-            If Not (Cont) Then
+            If Not Modèle.Ecritures Is Nothing Then
                 ' Each item of Ecritures must convert to Texte, or the loop fails.
                 For Each Ecr In Modèle.Ecritures
                     Ecritures.Add(Ecr)
@@ -744,15 +742,13 @@ Erreur:
             Position = Modèle.Position
             Couleur = Modèle.Couleur
             Visible = Modèle.Visible
-            Cont = Modèle.LienPrincipal Is Nothing
-            If Not (Cont) Then
+            If Not Modèle.LienPrincipal Is Nothing Then
                 LienPrincipal = New Collection
                 For Each Lp In Modèle.LienPrincipal
                     LienPrincipal.Add(Lp)
                 Next
             End If
-            Cont = Modèle.LienRéférent Is Nothing
-            If Not (Cont) Then
+            If Not Modèle.LienRéférent Is Nothing Then
                 LienRéférent = New Collection
                 For Each Lr In Modèle.LienRéférent
                     LienRéférent.Add(Lr)
@@ -795,13 +791,13 @@ Erreur:
         Public Police As Font
         Public Alignement As Byte '	milieu, fin, début
 
-        Sub New(Pos As Coordonnées, Chain As String, Coul As Color, Vis As Boolean, Tague As String, Polce As Font, Align As Byte)
+        Sub New(Pos As Coordonnées, Chain As String, Coul As Color, Vis As Boolean, Tg As String, Pol As Font, Align As Byte)
             Position = Pos
             Chaine = Chain
             Couleur = Coul
             Visible = Vis
-            Tag = Tague
-            Police = Polce
+            Tag = Tg
+            Police = Pol
             Alignement = Align
         End Sub
 

@@ -37,7 +37,6 @@ Partial Module ModuleGéométrie
             ' 1/InterU steps. With InterU = 4, v runs 0, 0.25, 0.5, 0.75, 1, giving 5 isos.
             For v = 0 To 1 + 0.5 / InterU Step 1 / InterU
 
-                Courbe_V = New Bézier(New Collection)
                 Dim Pts As New Collection
                 For Each Réseau In Réseaux                  'Pour chaque réseau,
                     Bzr = New Bézier(Réseau)                'On construit une courbe
@@ -113,12 +112,12 @@ Partial Module ModuleGéométrie
 
 Surface:        Dim Srf As New Surface(New Collection)
                 Dim U As Double
-                ' Agr is half the first Trame bound, so Valider must have run. A bound of 8 gives
-                ' Agr = 4 and U = 0, 1/3, 2/3, 1. Agr needs to be at least 2.
-                Dim Agr As Integer = CInt(UBound(Trame, 1) / 2)
+                ' Med is half the first Trame bound, so Valider must have run. A bound of 8 gives
+                ' Med = 4 and U = 0, 1/3, 2/3, 1. Med needs to be at least 2.
+                Dim Med As Integer = CInt(UBound(Trame, 1) / 2)
 
-                For i = 1 To Agr
-                    U = (i - 1) / (Agr - 1)
+                For i = 1 To Med
+                    U = (i - 1) / (Med - 1)
                     Srf.Génératrices.Add(IsoU(U))
                 Next i
 
@@ -135,7 +134,7 @@ Surface:        Dim Srf As New Surface(New Collection)
                 ' Points farther than 10^7 from every grid point return (0, 0).
                 Dst = 10 ^ 7
 
-                Dim Point As New Collection
+                Dim UV As New Collection
 
                 For u = 0 To UBound(Trame, 1)
                     For v = 0 To UBound(Trame, 2)
@@ -150,10 +149,10 @@ Surface:        Dim Srf As New Surface(New Collection)
                     Next
                 Next
 
-                Point.Add(UT)
-                Point.Add(VT)
+                UV.Add(UT)
+                UV.Add(VT)
 
-                Return Point
+                Return UV
             End Get
 
         End Property

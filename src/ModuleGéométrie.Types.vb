@@ -368,22 +368,22 @@ Partial Friend Module ModuleGéométrie
         Public Sub limiter(ByVal Limite As Coordonnées, ByVal Où As Coordonnées, ByVal Reste As Boolean)
             'Limite extérieure de la droite
             Dim Ori, Ext As Coordonnées
-            Dim Qu As Double = Upoint(Limite)
-            Dim Qwi As Double = Upoint(Où)
+            Dim ULimite As Double = Upoint(Limite)
+            Dim UOù As Double = Upoint(Où)
             ' With Reste set, the part on the far side of Limite from Où is kept; without it, the
             ' part on Où's side. Both sides are judged by the parameters of the projections of
             ' Limite and Où on the line.
             If Reste Then
-                If Qwi < Qu Then
-                    u0 = Qu
+                If UOù < ULimite Then
+                    u0 = ULimite
                 Else
-                    u1 = Qu
+                    u1 = ULimite
                 End If
             Else
-                If Qwi < Qu Then
-                    u1 = Qu
+                If UOù < ULimite Then
+                    u1 = ULimite
                 Else
-                    u0 = Qu
+                    u0 = ULimite
                 End If
             End If
             'Retour à un état simple
@@ -548,7 +548,7 @@ Partial Friend Module ModuleGéométrie
         Public Function Valider() As Boolean
             'Vérifier la cohérence des extrémités
             If u0 = 0 And u1 = 0 Then u1 = 1
-            Dim Uq0 As Double = u0
+            Dim U As Double = u0
             'Créer la collection de résultat
             Lieu = New Collection
             'Si la collection est vide
@@ -564,28 +564,28 @@ Partial Friend Module ModuleGéométrie
                 Exit Function
             End If
             'Sinon, premier point sur le spline
-            Dim Pt1 As Coordonnées = PointU(Uq0)
+            Dim Pt1 As Coordonnées = PointU(U)
             Lieu.Add(Pt1)
             'Pas de contrôle
             Dim Pt2, Pt3 As Coordonnées
             'Vecteurs de contrôle
             Dim Vct1, Vct2, Vct3 As Vecteur
             'Incrémenter
-            Do While Uq0 <= u1
+            Do While U <= u1
                 Do
                     'Avancer
-                    Uq0 += 0.005
+                    U += 0.005
                     'Points suivants
-                    Pt2 = PointU(Uq0)
-                    Pt3 = PointU(Uq0 + 0.005)
+                    Pt2 = PointU(U)
+                    Pt3 = PointU(U + 0.005)
                     Vct1 = New Vecteur(Pt1, Pt2)
                     Vct1.Longueur = 1
                     Vct2 = New Vecteur(Pt2, Pt3)
                     Vct2.Longueur = 1
                     Vct3 = ProdVect(Vct1, Vct2)
-                Loop Until Vct3.Longueur > 0.0174524064372835 Or Uq0 > u1
+                Loop Until Vct3.Longueur > 0.0174524064372835 Or U > u1
                 'Ajouter le point dans tous les cas
-                If Uq0 < u1 Then Lieu.Add(Pt2)
+                If U < u1 Then Lieu.Add(Pt2)
                 Pt1 = Pt2
                 Pt2 = Pt3
             Loop
@@ -696,8 +696,8 @@ Partial Friend Module ModuleGéométrie
                 For k = 0 To Ordre
                     ' Bernstein weights C(n, k)·u^k·(1 − u)^(n − k), with n the number of control
                     ' points minus one. Example: three points at u = 0.5 weigh 0.25, 0.5 and 0.25.
-                    Fctr = Fact(Ordre) / (Fact(k) * Fact(CShort(Ordre - k)))
-                    Coef = Fctr * u ^ k * (1 - u) ^ CShort(Ordre - k)
+                    Fctr = Fact(Ordre) / (Fact(k) * Fact(Ordre - k))
+                    Coef = Fctr * u ^ k * (1 - u) ^ (Ordre - k)
                     Pt.X += Coef * Réseau.Item(k + 1).X
                     Pt.Y += Coef * Réseau.Item(k + 1).Y
                     Pt.Z += Coef * Réseau.Item(k + 1).Z
@@ -739,7 +739,7 @@ Partial Friend Module ModuleGéométrie
                         Dim neps As Double = DistPP(Pt, S)
                         If neps < Epsilon Then
                             Epsilon = neps
-                            Upoint = CDbl(R - 1) / CDbl(Lieu.Count - 1)
+                            Upoint = (R - 1) / (Lieu.Count - 1)
                         End If
                     Next
                 End If

@@ -203,7 +203,7 @@ Partial Module ModuleGéométrie
         point2 = Déplace(point2, Dess1.Matrice, Nothing)
         Crcl1 = CType(Monter(Crcl1, Dess1.Matrice, Nothing), Cercle)
         Crcl2 = CType(Monter(Crcl2, Dess1.Matrice, Nothing), Cercle)
-        Dim Cercle1, Drt0 As New Droite(0, 1)
+        Dim LigneCentres, Drt0 As New Droite(0, 1)
         Dim Ecart As Double
         Dim Vect1 As Vecteur
         Dim C0, Cb, c1, C2, C3 As Coordonnées
@@ -212,11 +212,11 @@ Partial Module ModuleGéométrie
         If Ecart + Crcl1.Rayon <= Crcl2.Rayon Or Ecart + Crcl2.Rayon <= Crcl1.Rayon Then Return Drt0 ' si un cercle est dans un autre cercle stop
         If Ecart < Crcl1.Rayon + Crcl2.Rayon Then ' si un cercle coupe un autre
             If Math.Abs(Crcl1.Rayon - Crcl2.Rayon) < 0.0001 Then   ' si les canons sont égaux centre de la tg commune au centre du canon2
-                Cercle1.Pt0 = Crcl1.Centre.Coor
-                Cercle1.Pt1 = Crcl2.Centre.Coor
-                Cercle1.u0 = 0
-                Cercle1.u1 = 1
-                c1 = ProjectPtDrt(Point1, Cercle1)
+                LigneCentres.Pt0 = Crcl1.Centre.Coor
+                LigneCentres.Pt1 = Crcl2.Centre.Coor
+                LigneCentres.u0 = 0
+                LigneCentres.u1 = 1
+                c1 = ProjectPtDrt(Point1, LigneCentres)
                 ' With equal radii the tangent runs parallel to the centre line, shifted by one
                 ' radius toward Point1. Only X and Y are set, so the shift stays in the drawing
                 ' plane.
@@ -256,11 +256,11 @@ Partial Module ModuleGéométrie
             End If
         Else ' si un cercle est à l'extérieur de l'autre 
             If Math.Abs(Crcl1.Rayon - Crcl2.Rayon) < 0.0001 Then   ' si les canons sont égaux centre de la tg commune entre les 2 centres des canons
-                Cercle1.Pt0 = Crcl1.Centre.Coor
-                Cercle1.Pt1 = Crcl2.Centre.Coor
-                Cercle1.u0 = 0
-                Cercle1.u1 = 1
-                c1 = ProjectPtDrt(Point1, Cercle1)
+                LigneCentres.Pt0 = Crcl1.Centre.Coor
+                LigneCentres.Pt1 = Crcl2.Centre.Coor
+                LigneCentres.u0 = 0
+                LigneCentres.u1 = 1
+                c1 = ProjectPtDrt(Point1, LigneCentres)
                 Vect1.X = Point1.X - c1.X
                 Vect1.Y = Point1.Y - c1.Y
                 Vect1.Longueur = Crcl1.Rayon
@@ -352,35 +352,35 @@ Partial Module ModuleGéométrie
         Pcl2 = Déplace(Pcl2, Ds1.Matrice, Nothing)
         Dim Cercle1 As New Cercle(0, 2 * Math.PI)
         Dim CDrt1, Cdrt2 As New Droite(0, 1)
-        Dim Projecteur, Projecteur1, Projecteur2 As Coordonnées
-        Dim DroiteTg1, droiteTg2 As Vecteur
+        Dim Centre, Projecteur1, Projecteur2 As Coordonnées
+        Dim Décalage1, Décalage2 As Vecteur
         ' Each line is shifted by Ray toward the click made near the other line. The centre
         ' therefore falls in the angle holding both clicks.
         Projecteur1 = ProjectPtDrt(Pcl2, Drt1)
         Projecteur2 = ProjectPtDrt(Pcl1, Drt2)
-        droiteTg1 = New Vecteur(Projecteur1, Pcl2)
-        droiteTg2 = New Vecteur(Projecteur2, Pcl1)
-        droiteTg1.Longueur = Ray
-        droiteTg2.Longueur = Ray
-        CDrt1.Pt0.X = Drt1.Pt0.X + droiteTg1.X
-        CDrt1.Pt0.Y = Drt1.Pt0.Y + droiteTg1.Y
-        CDrt1.Pt1.X = Drt1.Pt1.X + droiteTg1.X
-        CDrt1.Pt1.Y = Drt1.Pt1.Y + droiteTg1.Y
+        Décalage1 = New Vecteur(Projecteur1, Pcl2)
+        Décalage2 = New Vecteur(Projecteur2, Pcl1)
+        Décalage1.Longueur = Ray
+        Décalage2.Longueur = Ray
+        CDrt1.Pt0.X = Drt1.Pt0.X + Décalage1.X
+        CDrt1.Pt0.Y = Drt1.Pt0.Y + Décalage1.Y
+        CDrt1.Pt1.X = Drt1.Pt1.X + Décalage1.X
+        CDrt1.Pt1.Y = Drt1.Pt1.Y + Décalage1.Y
         CDrt1.u0 = 0
         CDrt1.u1 = 1
-        Cdrt2.Pt0.X = Drt2.Pt0.X + droiteTg2.X
-        Cdrt2.Pt0.Y = Drt2.Pt0.Y + droiteTg2.Y
-        Cdrt2.Pt1.X = Drt2.Pt1.X + droiteTg2.X
-        Cdrt2.Pt1.Y = Drt2.Pt1.Y + droiteTg2.Y
+        Cdrt2.Pt0.X = Drt2.Pt0.X + Décalage2.X
+        Cdrt2.Pt0.Y = Drt2.Pt0.Y + Décalage2.Y
+        Cdrt2.Pt1.X = Drt2.Pt1.X + Décalage2.X
+        Cdrt2.Pt1.Y = Drt2.Pt1.Y + Décalage2.Y
         Cdrt2.u0 = 0
         Cdrt2.u1 = 1
         ' The two shifted lines cross at the point lying Ray from both originals, which is the
         ' centre.
-        Projecteur = Intersect2droites(CDrt1, Cdrt2, Pcl1)
+        Centre = Intersect2droites(CDrt1, Cdrt2, Pcl1)
         ' The radius is measured again from the centre to Drt1, so it equals Ray up to rounding.
-        Cercle1.Rayon = DistPD(Projecteur, Drt1)
-        Cercle1.Vecteur.X = Projecteur.X
-        Cercle1.Vecteur.Y = Projecteur.Y
+        Cercle1.Rayon = DistPD(Centre, Drt1)
+        Cercle1.Vecteur.X = Centre.X
+        Cercle1.Vecteur.Y = Centre.Y
         Cercle1.Vecteur.Z = Ds1.Profondeur
         Cercle1 = CType(Démonter(Cercle1, Ds1.Matrice, Nothing), Cercle)
         Return Cercle1
@@ -396,13 +396,13 @@ Partial Module ModuleGéométrie
         ' Both vectors get the same length, so their sum is the diagonal of a rhombus and halves
         ' the angle that holds Où1 and Où2. Example: d at the origin, Où1 (2,0,0), Où2 (0,3,0)
         ' give lengths 5 and 5, so Pt1 is (5,5,0).
-        Dim I1 As New Vecteur(d, Où1), ik1 As New Vecteur(d, Où2)
-        I1.Longueur = I1.Longueur + ik1.Longueur
-        ik1.Longueur = I1.Longueur
+        Dim V1 As New Vecteur(d, Où1), V2 As New Vecteur(d, Où2)
+        V1.Longueur = V1.Longueur + V2.Longueur
+        V2.Longueur = V1.Longueur
         drt.Pt0 = d
-        drt.Pt1.X = d.X + I1.X + ik1.X
-        drt.Pt1.Y = d.Y + I1.Y + ik1.Y
-        drt.Pt1.Z = d.Z + I1.Z + ik1.Z
+        drt.Pt1.X = d.X + V1.X + V2.X
+        drt.Pt1.Y = d.Y + V1.Y + V2.Y
+        drt.Pt1.Z = d.Z + V1.Z + V2.Z
         Return drt
     End Function
 
