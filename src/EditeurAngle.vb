@@ -62,7 +62,7 @@ Public Class EditeurAngle
         Cellule.Text = ""
     End Sub
 
-    Private Sub EditeurValeur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub EditeurAngle_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         'Modif du 2/12/2001
         Cellule.Focus()
         ' Selecting everything lets typing replace the shown angle.

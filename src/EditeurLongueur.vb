@@ -84,7 +84,7 @@ Public Class EditeurLongueur
         Valeur = 0
     End Sub
 
-    Private Sub EditeurValeur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub EditeurLongueur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Cellule.Focus()
         ' Selecting all lets the first keystroke replace the value.
         Cellule.SelectAll()

@@ -99,7 +99,7 @@ Public Class EditeurValeur
         HelpProvider1.SetHelpKeyword(Me, Cléf)
     End Sub
 
-    Private Sub EditeurLongueur_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EditeurValeur_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         HelpProvider1.HelpNamespace = ModuleGlobal.ChmPath & "\Vallevo.chm"
         HelpProvider1.SetHelpNavigator(Me, HelpNavigator.KeywordIndex)
 

@@ -268,11 +268,9 @@ Partial Public Class FeuilleMère
     Private Sub EcrireStyle(ByVal FF As Integer, ByVal Style() As Single)
         '----------
         Dim I As Integer
-        '----------
-        Dim B As Integer = 0
         '-------------------------------------------------------------------------------------------------------
         If Style Is Nothing Then
-            Write(FF, B)
+            Write(FF, 0)
         Else
             Write(FF, UBound(Style))
             For I = 0 To UBound(Style)

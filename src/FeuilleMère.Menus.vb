@@ -267,10 +267,9 @@ Partial Public Class FeuilleMère
     Private Sub MnuNouveauprojet_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.ActiveMdiChild Is Nothing Then
         Else
-            ' OkCancel (1) Or AbortRetryIgnore (2) gives style 3, the Yes/No/Cancel buttons, so
-            ' only Yes, No or Cancel can come back. Yes saves, Cancel stops, and No discards.
+            ' Yes saves, Cancel stops, and No discards.
             Dim msg As MsgBoxResult = MsgBox("Enregistrer le projet en cours", _
-                MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, _
+                MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, _
                 "Nouveau projet")
             If msg = MsgBoxResult.Yes Then
                 Sauvegarde(DernierChemin & "\" & Racine & ".cao")
@@ -440,10 +439,9 @@ Partial Public Class FeuilleMère
 
         If Me.ActiveMdiChild Is Nothing Then
         Else
-            ' The button style is 1 Or 2 = 3, the Yes/No/Cancel set. Yes saves first, Cancel
-            ' leaves the project untouched, and No discards it.
+            ' Yes saves first, Cancel leaves the project untouched, and No discards it.
             Dim msg As MsgBoxResult = MsgBox("Enregistrer le projet en cours", _
-                MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, _
+                MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, _
                 "Nouveau projet")
             If msg = MsgBoxResult.Yes Then
                 ' A project still named "Nouveau" has no file yet, so the Save As dialog is used

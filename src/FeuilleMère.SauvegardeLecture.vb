@@ -15,7 +15,7 @@ Partial Public Class FeuilleMère
     Private Sub Sauvegarde(ByVal Fichier As String)
 
         Dim I As Integer = FreeFile()
-        Dim MDI As New Form
+        Dim MDI As Form
 
         RécentsUpdate(Fichier)
         FileOpen(I, Fichier, OpenMode.Output)

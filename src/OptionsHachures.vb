@@ -8,7 +8,7 @@ Public Class OptionsHachures
 
     End Sub
 
-    Private Sub EditeurPoint_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OptionsHachures_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The help file is looked up under ChmPath; F1 opens its keyword index.
         HelpProvider1.HelpNamespace = ChmPath & "\Vallevo.chm"
         HelpProvider1.SetHelpNavigator(Me, HelpNavigator.KeywordIndex)

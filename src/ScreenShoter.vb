@@ -63,14 +63,14 @@ Public Class ScreenShoter
     ''' </summary>
     Public Shared Function TagShoot(ByVal curshot As Bitmap, ByVal tag As String, ByVal x As Single, ByVal y As Single, ByVal txtcolor As Color) As Bitmap
         Dim g As Graphics
-        Dim ille As Font
-        Dim Cultissime As SolidBrush
+        Dim txtfont As Font
+        Dim txtbrush As SolidBrush
         g = Graphics.FromImage(curshot)
-        ille = New Font("Arial", 16)
-        Cultissime = New SolidBrush(txtcolor)
-        g.DrawString(tag, ille, Cultissime, x, y)
+        txtfont = New Font("Arial", 16)
+        txtbrush = New SolidBrush(txtcolor)
+        g.DrawString(tag, txtfont, txtbrush, x, y)
         g.Flush()
-        g.Dispose() : ille.Dispose() : Cultissime.Dispose()
+        g.Dispose() : txtfont.Dispose() : txtbrush.Dispose()
         Return curshot
     End Function
 End Class
