@@ -212,7 +212,7 @@ Partial Public Class QuatreVues
         Effacés = New Collection
         Dim i As Integer
         For i = 1 To Géométrie.Count
-            If CType(Géométrie(i), Object).Visible Then
+            If Géométrie(i).Visible Then
                 Dans.Add(i)
             Else
                 Effacés.Add(i)
@@ -362,7 +362,7 @@ Partial Public Class QuatreVues
         End If
         Dim i As Integer
         For i = 1 To Géométrie.Count
-            If CType(Géométrie(i), Object).Visible Then
+            If Géométrie(i).Visible Then
                 ' Elements are matched by their full nested type name, so a renamed class drops
                 ' out of the extent without an error. Hidden elements are ignored.
                 Select Case Géométrie(i).GetType.ToString

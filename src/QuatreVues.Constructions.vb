@@ -250,7 +250,7 @@ Partial Public Class QuatreVues
     Private Sub MnuModifCercleFermer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuModifCercleFermer.Click
         ' 0 to 2π makes the arc a full closed circle, whatever its previous angles.
         Cercle1.Alpha0 = 0
-        Cercle1.Alpha1 = 2 * Math.PI
+        Cercle1.Alpha1 = Deux_Pi
         Cercle1.Valider(36)
         RangerEdité(Cercle1)
         HelpProvider1.SetHelpKeyword(Me, "Fermer un cercle")
@@ -269,7 +269,7 @@ Partial Public Class QuatreVues
         i = Math.Sign(Cercle1.Alpha1 - Cercle1.Alpha0)
         a = Cercle1.Alpha0
         Cercle1.Alpha0 = Cercle1.Alpha1
-        Cercle1.Alpha1 = a + 2 * Math.PI * i
+        Cercle1.Alpha1 = a + Deux_Pi * i
         Cercle1.Valider(36)
         RangerEdité(Cercle1)
         HelpProvider1.SetHelpKeyword(Me, "Modifier le sens d' un cercle")

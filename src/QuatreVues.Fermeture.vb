@@ -20,7 +20,6 @@ Partial Public Class QuatreVues
         Dim Ce As Cercle
         Dim Cb As Bézier
         Dim Lt As CourbeLT
-        Dim C0 As Coordonnées
         Dim Cote As Cote
         Dim Txt As Texte
         Dim Sym As Symbole
@@ -28,19 +27,18 @@ Partial Public Class QuatreVues
 
         ' Collects the elements to keep, not the ones to remove. Only visible elements that some
         ' sheet uses are added, so hidden elements always count as unused.
-        Dim EnleveGéométrie As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
-        Dim a As Integer
-        Dim Visible As Boolean
+        Dim GéométrieUtilisée As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
+        Dim Utilisé As Boolean
         Dim c As Integer
         Dim CurForm As Form
-        Dim d As Planche
+        Dim Feuille As Planche
         For c = 1 To Géométrie.Count
             If CBool(Géométrie(c).Visible) Then
                 ' Reset for each element; a match on any single sheet is enough to keep it.
-                Visible = False
+                Utilisé = False
                 For Each CurForm In Fmère.MdiChildren
                     If CurForm.GetType.ToString.Equals("Vallevo.Planche") Then
-                        d = CType(CurForm, Planche)
+                        Feuille = CType(CurForm, Planche)
                         ' Types are matched by their full name as a string. Renaming a class, or
                         ' moving it out of ModuleGéométrie, makes its elements fall through every
                         ' case and count as unused.
@@ -48,46 +46,46 @@ Partial Public Class QuatreVues
                             Case "Vallevo.ModuleGéométrie+Point3D"
                                 P3D = CType(Géométrie(c), Point3D)
                                 Dim p As Coordonnées
-                                p = Déplace(P3D.Coor, d.Dessin1.Matrice, Nothing)
+                                p = Déplace(P3D.Coor, Feuille.Dessin1.Matrice, Nothing)
                                 ' In the plane means a transformed depth within 1e-6 of the
                                 ' sheet's Profondeur.
-                                If Math.Abs(p.Z - d.Dessin1.Profondeur) < 0.000001 Then
-                                    Visible = True
+                                If Math.Abs(p.Z - Feuille.Dessin1.Profondeur) < 0.000001 Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Droite"
                                 Dr = CType(Géométrie(c), Droite)
                                 Dim P0 As New Point3D(0, 0, 0), P1 As New Point3D(0, 0, 0)
-                                P0.Coor = Déplace(Dr.Pt0, d.Dessin1.Matrice, Nothing)
-                                P1.Coor = Déplace(Dr.Pt1, d.Dessin1.Matrice, Nothing)
-                                If (Math.Abs(P0.Z - d.Dessin1.Profondeur) < 0.000001) And (Math.Abs(P1.Z - d.Dessin1.Profondeur) < 0.000001) Then
-                                    Visible = True
+                                P0.Coor = Déplace(Dr.Pt0, Feuille.Dessin1.Matrice, Nothing)
+                                P1.Coor = Déplace(Dr.Pt1, Feuille.Dessin1.Matrice, Nothing)
+                                If (Math.Abs(P0.Z - Feuille.Dessin1.Profondeur) < 0.000001) And (Math.Abs(P1.Z - Feuille.Dessin1.Profondeur) < 0.000001) Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Cercle"
                                 Ce = CType(Géométrie(c), Cercle)
                                 Dim Cey As Cercle
-                                Cey = Ce.MontageRapide(d.Dessin1.Matrice, Nothing)
+                                Cey = Ce.MontageRapide(Feuille.Dessin1.Matrice, Nothing)
                                 Dim C3 As Point3D
                                 C3 = Cey.Centre
                                 ' The centre and both stored points must all lie in the sheet
                                 ' plane.
-                                If (Math.Abs(C3.Z - d.Dessin1.Profondeur) < 0.000001) And (Math.Abs(Cey.Points(1).Z - d.Dessin1.Profondeur) < 0.000001) And (Math.Abs(Cey.Points(2).Z - d.Dessin1.Profondeur) < 0.000001) Then
-                                    Visible = True
+                                If (Math.Abs(C3.Z - Feuille.Dessin1.Profondeur) < 0.000001) And (Math.Abs(Cey.Points(1).Z - Feuille.Dessin1.Profondeur) < 0.000001) And (Math.Abs(Cey.Points(2).Z - Feuille.Dessin1.Profondeur) < 0.000001) Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Bézier"
                                 Cb = CType(Géométrie(c), Bézier)
-                                ' A curve with no points leaves k True and is therefore counted as
-                                ' used.
-                                Dim k As Boolean = True
+                                ' A curve with no points leaves DansLePlan True and is therefore
+                                ' counted as used.
+                                Dim DansLePlan As Boolean = True
                                 Dim i As Integer
                                 For i = 1 To Cb.Taille
                                     Dim C4 As Coordonnées
-                                    C4 = Déplace(Cb.Item(i), d.Dessin1.Matrice, Nothing)
-                                    If Math.Abs(C4.Z - d.Dessin1.Profondeur) > 0.000001 Then
-                                        k = False
+                                    C4 = Déplace(Cb.Item(i), Feuille.Dessin1.Matrice, Nothing)
+                                    If Math.Abs(C4.Z - Feuille.Dessin1.Profondeur) > 0.000001 Then
+                                        DansLePlan = False
                                     End If
                                 Next i
-                                If k Then
-                                    Visible = True
+                                If DansLePlan Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+CourbeLT"
                                 Lt = CType(Géométrie(c), CourbeLT)
@@ -106,52 +104,52 @@ Partial Public Class QuatreVues
                                     Continue For
                                 End If
 
-                                Dim K As Boolean = True
+                                Dim DansLePlan As Boolean = True
                                 Dim i As Integer
                                 For i = 1 To Lt.Points.Count
                                     Dim C4 As Coordonnées
-                                    C4 = Déplace(CType(Lt.Points.Item(i), Coordonnées), d.Dessin1.Matrice, Nothing)
-                                    If Math.Abs(C4.Z - d.Dessin1.Profondeur) > 0.000001 Then
-                                        K = False
+                                    C4 = Déplace(CType(Lt.Points.Item(i), Coordonnées), Feuille.Dessin1.Matrice, Nothing)
+                                    If Math.Abs(C4.Z - Feuille.Dessin1.Profondeur) > 0.000001 Then
+                                        DansLePlan = False
                                     End If
                                 Next i
-                                If K Then
-                                    Visible = True
+                                If DansLePlan Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Cote"
                                 Cote = CType(Géométrie(c), Cote)
-                                If Cote.Tag = d.Tag Then
-                                    Visible = True
+                                If Cote.Tag = Feuille.Tag Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Texte"
                                 Txt = CType(Géométrie(c), Texte)
-                                If Txt.Tag = d.Tag Then
-                                    Visible = True
+                                If Txt.Tag = Feuille.Tag Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Symbole"
                                 Sym = CType(Géométrie(c), Symbole)
-                                If Sym.Tag = d.Tag Then
-                                    Visible = True
+                                If Sym.Tag = Feuille.Tag Then
+                                    Utilisé = True
                                 End If
                             Case "Vallevo.ModuleGéométrie+Zone"
                                 Zone = CType(Géométrie(c), Zone)
-                                If Zone.Tag = d.Tag Then
-                                    Visible = True
+                                If Zone.Tag = Feuille.Tag Then
+                                    Utilisé = True
                                 End If
                         End Select
                     End If
                 Next
-                If Visible Then
-                    EnleveGéométrie.Add(Géométrie(c))
+                If Utilisé Then
+                    GéométrieUtilisée.Add(Géométrie(c))
                 End If
             End If
         Next
         ' The difference is the number of unused elements; with 120 elements and 100 kept, the
         ' prompt reads "20 éléments".
-        If Géométrie.Count > EnleveGéométrie.Count Then
-            If MsgBox(Géométrie.Count - EnleveGéométrie.Count & " éléments graphiques ne sont utilisés par aucune planche de dessin (2D)" & Chr(10) & " VOULEZ VOUS SUPPRIMER LES ELEMENTS INUTILISES ?", MsgBoxStyle.YesNo, "SUPPRIMER LES ELEMENTS INUTILES") = MsgBoxResult.Yes Then
+        If Géométrie.Count > GéométrieUtilisée.Count Then
+            If MsgBox(Géométrie.Count - GéométrieUtilisée.Count & " éléments graphiques ne sont utilisés par aucune planche de dessin (2D)" & Chr(10) & " VOULEZ VOUS SUPPRIMER LES ELEMENTS INUTILISES ?", MsgBoxStyle.YesNo, "SUPPRIMER LES ELEMENTS INUTILES") = MsgBoxResult.Yes Then
                 ' Anything not collected above is dropped from Géométrie.
-                Géométrie = EnleveGéométrie
+                Géométrie = GéométrieUtilisée
                 Call PetitPoucet()
             End If
         Else

@@ -17,7 +17,6 @@ Partial Public Class QuatreVues
             Shift = False
             Dim Longueur1, Longueur0 As Double
             Dim Tangente As Coordonnées
-            Dim Idep As Short
             Select Case TypEdit
                 Case 0 'Tangente --> N°
                     ÉditeurDePoint.Text = "Tangente --> N°" & IdEdit
@@ -349,21 +348,21 @@ Partial Public Class QuatreVues
         AfficheInfoBulle("Sélectionner un élément du cercle à modifier" & Chr(13) & "Shift = valeurs numériques")
     End Sub
     Private Sub Déplacer()
-        Dim g As Object
+        Dim Entité As Object
         ' A local copy is passed, so nothing Repère does to this argument reaches the Entités
         ' field.
         Dim TypeEntité As String = Entités
         Rep = Repère(TypeEntité, Où, Près, , Dans)
         If TypeEntité <> "Rien" Then
-            g = Géométrie(Rep)
-            Transformer(g, Déplacement1)
+            Entité = Géométrie(Rep)
+            Transformer(Entité, Déplacement1)
             ' With Copie the transformed entity is appended at the end and position Rep is left as
             ' is. Otherwise it replaces the item at Rep.
             If Copie Then
-                Géométrie.Add(g)
+                Géométrie.Add(Entité)
             Else
                 Géométrie.Remove(Rep)
-                Géométrie.Add(g, , Rep)
+                Géométrie.Add(Entité, , Rep)
             End If
             PetitPoucet()
             Me.Refresh()
@@ -601,17 +600,17 @@ Partial Public Class QuatreVues
         NouveauDéplacement(Homothétie)
     End Sub
     Private Sub EffaceRappel()
-        Dim Idep As Integer
-        Dim z
-        ' Idep tracks the 1-based position of z. After a removal it is decremented so the next
+        Dim Position As Integer
+        Dim Entité
+        ' Position is the 1-based index of Entité. After a removal it is decremented so the next
         ' item, which shifts into that slot, gets the right index. For A, Rappel, B: 1, 2, then
         ' back to 1, then 2 for B.
-        Idep = 0
-        For Each z In EntitésSélectionnées
-            Idep += 1
-            If z.GetType.ToString = "Vallevo.ModuleGéométrie+Rappel" Then
-                EntitésSélectionnées.Remove(Idep)
-                Idep -= 1
+        Position = 0
+        For Each Entité In EntitésSélectionnées
+            Position += 1
+            If Entité.GetType.ToString = "Vallevo.ModuleGéométrie+Rappel" Then
+                EntitésSélectionnées.Remove(Position)
+                Position -= 1
             End If
         Next
     End Sub

@@ -583,7 +583,7 @@ Partial Public Class QuatreVues
 
 #Region "Handlers Menu Contextuel"
 
-    Private Sub Planche_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub QuatreVues_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ' Read on key release, so Shift is true only while the key is still held together with
         ' another key.
         Shift = e.Shift

@@ -36,7 +36,7 @@ Partial Public Class Vue
     End Sub
 
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
-        Dim CrayonEffacement As New Pen(CouleurRéférentiels)
+        Dim CrayonRéférentiels As New Pen(CouleurRéférentiels)
         Dim Brosse As New SolidBrush(CouleurPapier)
         Dim BrosseRéférentiels As New SolidBrush(CouleurRéférentiels)
         Dim FormatMesure As New StringFormat
@@ -66,7 +66,7 @@ Partial Public Class Vue
         Ha = CSng(H0 + AxX.X)
         ' Screen Y grows downward and model Y grows upward, hence the subtraction from the height.
         Va = CSng(Me.Height - (V0 + AxX.Y))
-        e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
+        e.Graphics.DrawLine(CrayonRéférentiels, Ho, Vo, Ha, Va)
         ' An axis seen end-on collapses onto the origin; its label is then left out.
         If Not (Ho = Ha And Vo = Va) Then
             ' The paper-coloured box hides the axis line behind the letter.
@@ -76,7 +76,7 @@ Partial Public Class Vue
 
         Ha = CSng(H0 + AxY.X)
         Va = CSng(Me.Height - (V0 + AxY.Y))
-        e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
+        e.Graphics.DrawLine(CrayonRéférentiels, Ho, Vo, Ha, Va)
         If Not (Ho = Ha And Vo = Va) Then
             e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
             e.Graphics.DrawString("y", PoliceXYZ, BrosseRéférentiels, Ha - FF.Width / 2, Va - FF.Height / 2)
@@ -84,12 +84,12 @@ Partial Public Class Vue
 
         Ha = CSng(H0 + AxZ.X)
         Va = CSng(Me.Height - (V0 + AxZ.Y))
-        e.Graphics.DrawLine(CrayonEffacement, Ho, Vo, Ha, Va)
+        e.Graphics.DrawLine(CrayonRéférentiels, Ho, Vo, Ha, Va)
         If Not (Ho = Ha And Vo = Va) Then
             e.Graphics.FillRectangle(Brosse, Ha - FF.Width / 2, Va - FF.Height / 2, FF.Width, FF.Height)
             e.Graphics.DrawString("z", PoliceXYZ, BrosseRéférentiels, Ha - FF.Width / 2, Va - FF.Height / 2)
         End If
-        CrayonEffacement.Dispose() : Brosse.Dispose() : BrosseRéférentiels.Dispose() : FormatMesure.Dispose()
+        CrayonRéférentiels.Dispose() : Brosse.Dispose() : BrosseRéférentiels.Dispose() : FormatMesure.Dispose()
 
         'Parcours de toutes les entités pour être dessinées
         For Each Géo In Géométrie
@@ -204,7 +204,7 @@ Partial Public Class Vue
     End Sub
 
     Private Sub DessineDroite(ByVal Drt As Droite, ByVal Graphique As Graphics, ByVal Sélection As Boolean)
-        Dim Angle As Double
+        Dim Longueur As Double
         Dim t As Single, t2 As Single
         Dim Pt0 As New Point3D, Pt1 As New Point3D
         Dim Crayon As New Pen(CouleurDroites)
@@ -236,16 +236,16 @@ Partial Public Class Vue
             ' A 6-pixel circle marks the start of a selected line.
             Graphique.DrawEllipse(Crayon, New RectangleF(X0 - 3, Y0 - 3, 6, 6))
 
-            ' Angle holds the segment's pixel length, used to normalise the arrowhead offsets.
-            Angle = Math.Sqrt(Math.Pow(X1 - X0, 2) + Math.Pow(Y1 - Y0, 2))
+            ' Longueur is the segment's pixel length, used to normalise the arrowhead offsets.
+            Longueur = Math.Sqrt(Math.Pow(X1 - X0, 2) + Math.Pow(Y1 - Y0, 2))
             ' The arrowhead barbs end 3.46 × TailleDesPoints back along the line and
             ' TailleDesPoints to either side of the end point.
-            t = CSng(X1 - (3.46 * TailleDesPoints / Angle * (X1 - X0) + TailleDesPoints / Angle * (Y1 - Y0)))
-            t2 = CSng(Y1 - 3.46 * TailleDesPoints / Angle * (Y1 - Y0) + TailleDesPoints / Angle * (X1 - X0))
+            t = CSng(X1 - (3.46 * TailleDesPoints / Longueur * (X1 - X0) + TailleDesPoints / Longueur * (Y1 - Y0)))
+            t2 = CSng(Y1 - 3.46 * TailleDesPoints / Longueur * (Y1 - Y0) + TailleDesPoints / Longueur * (X1 - X0))
             Graphique.DrawLine(Crayon, X1, Y1, t, t2)
 
-            t = CSng(X1 - 3.46 * TailleDesPoints / Angle * (X1 - X0) + TailleDesPoints / Angle * (Y1 - Y0))
-            t2 = CSng(Y1 - (3.46 * TailleDesPoints / Angle * (Y1 - Y0) + TailleDesPoints / Angle * (X1 - X0)))
+            t = CSng(X1 - 3.46 * TailleDesPoints / Longueur * (X1 - X0) + TailleDesPoints / Longueur * (Y1 - Y0))
+            t2 = CSng(Y1 - (3.46 * TailleDesPoints / Longueur * (Y1 - Y0) + TailleDesPoints / Longueur * (X1 - X0)))
             Graphique.DrawLine(Crayon, X1, Y1, t, t2)
         End If
 
