@@ -90,15 +90,15 @@ Partial Public Class Planche
     '------------------------------------------------
     Private Sub MnuModifBézierSens_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuModifBézierSens.Click
         '
-        Dim Piq As New Collection
+        Dim Inversé As New Collection
         Dim I As Integer
         '
         For I = 1 To Bézier1.Réseau.Count
             ' With I = 1 this reads the last point. Four points are read in the order 4, 3, 2, 1.
             ' They go into a new collection, so the points still being read are not changed.
-            Piq.Add(Bézier1.Réseau(Bézier1.Réseau.Count + 1 - I))
+            Inversé.Add(Bézier1.Réseau(Bézier1.Réseau.Count + 1 - I))
         Next I
-        Bézier1.Réseau = Piq
+        Bézier1.Réseau = Inversé
         ' The curve is validated again after its points are replaced.
         Bézier1.Valider()
         RangerEdité(Bézier1)

@@ -112,7 +112,7 @@ Partial Public Class Planche
         'Retourner le contour ordonné
         Dim P1 As Coordonnées
         Dim Dist As Double
-        Dim Caractéristique
+        Dim Elément
         Dim Imin As Integer
         ' Contour must hold at least one element, otherwise reading Contour(1) fails.
         P1 = AjouteContour(Contour(1), ContourZone, DS1)
@@ -126,10 +126,10 @@ Partial Public Class Planche
             ' Both ends of every remaining element are tested. A strict comparison keeps the
             ' earlier element on a tie.
             For i = 1 To Contour.Count
-                Caractéristique = Contour(i)
-                Select Case Caractéristique.GetType.ToString
+                Elément = Contour(i)
+                Select Case Elément.GetType.ToString
                     Case "Vallevo.ModuleGéométrie+Droite"
-                        Dim D As Droite = Caractéristique
+                        Dim D As Droite = Elément
                         If DistPP(P1, D.Origine.Coor) < Dist Then
                             Dist = DistPP(P1, D.Origine.Coor)
                             Imin = i
@@ -139,7 +139,7 @@ Partial Public Class Planche
                             Imin = i
                         End If
                     Case "Vallevo.ModuleGéométrie+Cercle"
-                        Dim C As Cercle = Caractéristique
+                        Dim C As Cercle = Elément
                         If DistPP(P1, C.PointAlpha(C.Alpha0)) < Dist Then
                             Dist = DistPP(P1, C.PointAlpha(C.Alpha0))
                             Imin = i
@@ -149,7 +149,7 @@ Partial Public Class Planche
                             Imin = i
                         End If
                     Case "Vallevo.ModuleGéométrie+Bézier"
-                        Dim B As Bézier = Caractéristique
+                        Dim B As Bézier = Elément
                         If DistPP(P1, B.Lieu(1)) < Dist Then
                             Dist = DistPP(P1, B.Lieu(1))
                             Imin = i
@@ -159,7 +159,7 @@ Partial Public Class Planche
                             Imin = i
                         End If
                     Case "Vallevo.ModuleGéométrie+CourbeLT"
-                        Dim CB As CourbeLT = Caractéristique
+                        Dim CB As CourbeLT = Elément
                         If DistPP(P1, CB.Points(1)) < Dist Then
                             Dist = DistPP(P1, CB.Points(1))
                             Imin = i
@@ -173,8 +173,8 @@ Partial Public Class Planche
             ' The gap must be strictly below 1.0 drawing unit. For example, 0.999 is accepted and
             ' 1.0 is rejected.
             If Dist < 1.0# And Imin > 0 And Imin <= Contour.Count Then
-                Caractéristique = Contour(Imin)
-                P1 = AjouteContour(Caractéristique, ContourZone, DS1)
+                Elément = Contour(Imin)
+                P1 = AjouteContour(Elément, ContourZone, DS1)
                 ' Removed only after its points are added, so it is never matched twice.
                 Contour.Remove(Imin)
             Else

@@ -91,7 +91,7 @@ Partial Public Class Planche
                 System.Windows.Forms.Application.DoEvents()
                 ' DoEvents lets other handlers run. If Contour is emptied meanwhile, the scan
                 ' stops with no result and only the cursor and progress bar are restored.
-                If ModuleGlobal.Contour.Count = 0 Then GoTo nolntersection
+                If ModuleGlobal.Contour.Count = 0 Then GoTo FinBalayage
             Next
             ' A strip that crosses nothing adds nothing to the sums.
             If Coordonnées.Count <> 0 Then
@@ -144,7 +144,7 @@ Partial Public Class Planche
         ModuleGlobal.Point1 = CType(ModuleGéométrie.Démonter(ModuleGlobal.Point1, Dessin1.Matrice, New ModuleGéométrie.Vecteur), ModuleGéométrie.Point3D)
         ModuleGlobal.Géométrie.Add(ModuleGlobal.Point1)
 ' Reached both at the end of the scan and by the early exit, so the wait cursor is always reset.
-nolntersection:
+FinBalayage:
         Windows.Forms.Cursor.Current = Cursors.Default
         Progression.Visible = False
     End Sub

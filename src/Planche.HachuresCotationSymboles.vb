@@ -111,23 +111,23 @@ Partial Public Class Planche
 
     Private Sub Remplir()
         Dim Gr2 As Graphics = Dessin1.PictureBox1.CreateGraphics
-        Dim ukGraphicsPath As New System.Drawing.Drawing2D.GraphicsPath
+        Dim Chemin As New System.Drawing.Drawing2D.GraphicsPath
         Dim Brosse As New SolidBrush(CouleurParDéfaut)
         Dim Elément As Object
         Dim Droite1 As Droite
         Dim PtX0, PtX1 As PointF
-        Dim ELU As String
+        Dim NomType As String
         For Each Elément In Contour
-            ELU = Elément.GetType.ToString
-            If ELU = "Vallevo.ModuleGéométrie+Droite" Then
+            NomType = Elément.GetType.ToString
+            If NomType = "Vallevo.ModuleGéométrie+Droite" Then
                 Droite1 = Monter(Elément, Dessin1.Matrice, Nothing)
                 PtX0 = New PointF(Droite1.Pt0.X * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH, Dessin1.V0 - (Droite1.Pt0.Y * Dessin1.RapportGlobal + Dessin1.dV))
                 PtX1 = New PointF(Droite1.Pt1.X * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH, Dessin1.V0 - (Droite1.Pt1.Y * Dessin1.RapportGlobal + Dessin1.dV))
-                ukGraphicsPath.AddLine(PtX0, PtX1)
-                Gr2.FillPath(Brosse, ukGraphicsPath)
+                Chemin.AddLine(PtX0, PtX1)
+                Gr2.FillPath(Brosse, Chemin)
             End If
         Next
-        Brosse.Dispose() : ukGraphicsPath.Dispose() : Gr2.Dispose()
+        Brosse.Dispose() : Chemin.Dispose() : Gr2.Dispose()
         MsgBox("Pause")
     End Sub
 
@@ -165,7 +165,7 @@ Partial Public Class Planche
             If Check = MsgBoxResult.Yes Then
                 ' The collection is rebuilt instead of having items removed while it is being
                 ' enumerated.
-                Dim Stemp As New Collection()
+                Dim Gardés As New Collection()
                 Dim Elément As Object
                 For Each Elément In Géométrie
                     ' Types are matched by their full name as a string, so renaming the namespace
@@ -173,13 +173,13 @@ Partial Public Class Planche
                     If Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Cote" Or Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Texte" Or Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Symbole" Or Elément.GetType.ToString = "Vallevo.ModuleGéométrie+Zone" Then
                         If Elément.Tag = Me.Tag Then
                         Else
-                            Stemp.Add(Elément)
+                            Gardés.Add(Elément)
                         End If
                     Else
-                        Stemp.Add(Elément)
+                        Gardés.Add(Elément)
                     End If
                 Next
-                Géométrie = Stemp
+                Géométrie = Gardés
             Else
                 e.Cancel = True
             End If
@@ -315,10 +315,10 @@ Partial Public Class Planche
         For I As Integer = 1 To 5
             MenuSymbole.MenuItems(I - 1).Visible = False
         Next I
-        Dim UU As Texte
+        Dim TexteSymbole As Texte
         For I As Integer = 1 To Symbole1.Ecritures.Count
-            UU = Symbole1.Ecritures(I)
-            MenuSymbole.MenuItems(I - 1).Text = UU.Tag
+            TexteSymbole = Symbole1.Ecritures(I)
+            MenuSymbole.MenuItems(I - 1).Text = TexteSymbole.Tag
             MenuSymbole.MenuItems(I - 1).Visible = True
             SéparSymbole.Visible = True
         Next I
@@ -403,19 +403,19 @@ Partial Public Class Planche
         If Symbole1.Ecritures Is Nothing Then
             Exit Sub
         End If
-        Dim UT As Texte = Symbole1.Ecritures(1)
+        Dim TexteSymbole As Texte = Symbole1.Ecritures(1)
         Dim Norm As New EditeurNorme
-        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte1.Text, UT.Chaine)
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte1.Text, TexteSymbole.Chaine)
         If Norm.ShowDialog() = DialogResult.OK Then
-            UT.Chaine = Norm.Réponse
+            TexteSymbole.Chaine = Norm.Réponse
         End If
-        UT.Chaine = UT.Chaine.Replace("""", "''")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace("""", "''")
         ' Periods become commas, so decimals are always written with a comma.
-        UT.Chaine = UT.Chaine.Replace(".", ",")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace(".", ",")
         ' The writing is removed and added again at the same index, which keeps the order of the
         ' slots.
         Symbole1.Ecritures.Remove(1)
-        Symbole1.Ecritures.Add(UT, , 1)
+        Symbole1.Ecritures.Add(TexteSymbole, , 1)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
         RangerEdité(Symbole1)
         Voir(Symbole1)
@@ -426,16 +426,16 @@ Partial Public Class Planche
             Exit Sub
         End If
         HelpProvider1.SetHelpKeyword(Me, MnuTexte2.Text)
-        Dim UT As Texte = Symbole1.Ecritures(2)
+        Dim TexteSymbole As Texte = Symbole1.Ecritures(2)
         Dim Norm As New EditeurNorme
-        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte2.Text, UT.Chaine)
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte2.Text, TexteSymbole.Chaine)
         If Norm.ShowDialog() = DialogResult.OK Then
-            UT.Chaine = Norm.Réponse
+            TexteSymbole.Chaine = Norm.Réponse
         End If
-        UT.Chaine = UT.Chaine.Replace("""", "''")
-        UT.Chaine = UT.Chaine.Replace(".", ",")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace("""", "''")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace(".", ",")
         Symbole1.Ecritures.Remove(2)
-        Symbole1.Ecritures.Add(UT, , 2)
+        Symbole1.Ecritures.Add(TexteSymbole, , 2)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
         RangerEdité(Symbole1)
         Voir(Symbole1)
@@ -446,16 +446,16 @@ Partial Public Class Planche
             Exit Sub
         End If
         HelpProvider1.SetHelpKeyword(Me, MnuTexte3.Text)
-        Dim UT As Texte = Symbole1.Ecritures(3)
+        Dim TexteSymbole As Texte = Symbole1.Ecritures(3)
         Dim Norm As New EditeurNorme
-        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte3.Text, UT.Chaine)
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte3.Text, TexteSymbole.Chaine)
         If Norm.ShowDialog() = DialogResult.OK Then
-            UT.Chaine = Norm.Réponse
+            TexteSymbole.Chaine = Norm.Réponse
         End If
-        UT.Chaine = UT.Chaine.Replace("""", "''")
-        UT.Chaine = UT.Chaine.Replace(".", ",")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace("""", "''")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace(".", ",")
         Symbole1.Ecritures.Remove(3)
-        Symbole1.Ecritures.Add(UT, , 3)
+        Symbole1.Ecritures.Add(TexteSymbole, , 3)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
         RangerEdité(Symbole1)
         Voir(Symbole1)
@@ -466,16 +466,16 @@ Partial Public Class Planche
             Exit Sub
         End If
         HelpProvider1.SetHelpKeyword(Me, MnuTexte4.Text)
-        Dim UT As Texte = Symbole1.Ecritures(4)
+        Dim TexteSymbole As Texte = Symbole1.Ecritures(4)
         Dim Norm As New EditeurNorme
-        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte4.Text, UT.Chaine)
+        Norm.Initialisation(ChmPath & "\Normalisation.chm", MnuTexte4.Text, TexteSymbole.Chaine)
         If Norm.ShowDialog() = DialogResult.OK Then
-            UT.Chaine = Norm.Réponse
+            TexteSymbole.Chaine = Norm.Réponse
         End If
-        UT.Chaine = UT.Chaine.Replace("""", "''")
-        UT.Chaine = UT.Chaine.Replace(".", ",")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace("""", "''")
+        TexteSymbole.Chaine = TexteSymbole.Chaine.Replace(".", ",")
         Symbole1.Ecritures.Remove(4)
-        Symbole1.Ecritures.Add(UT, , 4)
+        Symbole1.Ecritures.Add(TexteSymbole, , 4)
         EntitésSélectionnées = New Microsoft.VisualBasic.Collection
         RangerEdité(Symbole1)
         Voir(Symbole1)
