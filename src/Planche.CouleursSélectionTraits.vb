@@ -10,8 +10,6 @@ Partial Public Class Planche
 
 #End Region
 
-    Private n As Coordonnées
-
 #Region "Procédures évènementielles"
 
 #Region "Couleur"

@@ -8,7 +8,6 @@ Partial Public Class Planche
 	
 	
 	
-	Dim l As Coordonnées
 
 	''' <summary>
 	''' Returns True only when a point was placed. On Cancel in any numeric dialog it returns False,
@@ -19,7 +18,6 @@ Partial Public Class Planche
 		Dim P As Integer
 		Dim Q As Point3D
 		Dim Message As String = "Position "
-		Dim C As Coordonnées
 		Dim E As EditeurLongueur
 		Dim W As Coordonnées
 		Dim Ed As EditeurLongueur
@@ -95,7 +93,6 @@ Partial Public Class Planche
 				E.Nombre = H
 				If E.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 					H = E.Nombre
-					W = New Coordonnées
 					' H and V are sheet coordinates at the drawing depth. Replace with Matrice
 					' turns them into space coordinates.
 					W = New Coordonnées(H, V, Dessin1.Profondeur)
@@ -113,7 +110,6 @@ Partial Public Class Planche
 				Ed.Nombre = V
 				If Ed.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 					V = Ed.Nombre
-					Lh = New Coordonnées
 					Lh = New Coordonnées(H, V, Dessin1.Profondeur)
 					Lh = Replace(Lh, Dessin1.Matrice, New Vecteur)
 					Q = New Point3D(Lh)
@@ -124,7 +120,6 @@ Partial Public Class Planche
 				End If
 			Else
 				Ef = New EditeurHV
-				K = New Coordonnées
 				Ef.Aide("Coordonnées horizontale et verticale")
 				Ef.Text = Message
 				Ef.PositionHorizontale = H

@@ -2,9 +2,6 @@ Partial Public Class Planche
     Inherits System.Windows.Forms.Form
 
 #Region "DECLARATIONS"
-    Dim f As Coordonnées
-    Dim r As Coordonnées
-    Dim s As Coordonnées
     ' The clicked points of the lines or circles picked by the multi-click tools, kept with them.
     Dim Où1, Où2, Où3 As Coordonnées
 

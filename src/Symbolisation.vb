@@ -224,8 +224,8 @@ Public Class Symbolisation
     Private Sub Dessiner(ByVal Symbole As Symbole, ByVal Graphique As Graphics)
         ' The offsets put Xmin at pixel column 1 and Ymax at pixel row 1. For example, Xmin = -2
         ' gives H0 = 1 + 6.5714 = 7.5714, so x = -2 maps to 1.
-        H0 = CDbl(1 - Symbole.Xmin * RapportGlobal)
-        V0 = CDbl(1 + Symbole.Ymax * RapportGlobal)
+        H0 = 1 - Symbole.Xmin * RapportGlobal
+        V0 = 1 + Symbole.Ymax * RapportGlobal
         ' Elements are dispatched by their full type-name string, so renaming a geometry class or
         ' its namespace silently stops it being drawn. Types not listed here are skipped.
         ' One pen serves every line and arc, since each drawing routine sets its width first.
