@@ -40,7 +40,7 @@ Partial Public Class Planche
             B.Pt0.X = P
             B.Pt1.X = P
             Dim Intersection As New ModuleGéométrie.Coordonnées(P, 0, Dessin1.Profondeur)
-            Dim Coordonnées As New Collection
+            Dim Croisements As New Collection
             For Each G As Object In ModuleGlobal.Contour
                 Select Case G.GetType.ToString
                     Case "Vallevo.ModuleGéométrie+Droite"
@@ -51,7 +51,7 @@ Partial Public Class Planche
                         ' divide by zero, and skip a strip passing exactly through an end point.
                         If P > A.Pt0.X And P < A.Pt1.X Or P > A.Pt1.X And P < A.Pt0.X Then
                             Intersection.Y = A.Pt0.Y + (P - A.Pt0.X) / (A.Pt1.X - A.Pt0.X) * (A.Pt1.Y - A.Pt0.Y)
-                            Coordonnées.Add(Intersection)
+                            Croisements.Add(Intersection)
                         End If
                     Case "Vallevo.ModuleGéométrie+Cercle"
                         Dim CercleTmp As ModuleGéométrie.Cercle = CType(ModuleGéométrie.Monter(G, Dessin1.Matrice, New ModuleGéométrie.Vecteur), ModuleGéométrie.Cercle)
@@ -61,7 +61,7 @@ Partial Public Class Planche
                             A.Pt1 = CType(CercleTmp.Points(I + 1), ModuleGéométrie.Coordonnées)
                             If P > A.Pt0.X And P < A.Pt1.X Or P > A.Pt1.X And P < A.Pt0.X Then
                                 Intersection.Y = A.Pt0.Y + (P - A.Pt0.X) / (A.Pt1.X - A.Pt0.X) * (A.Pt1.Y - A.Pt0.Y)
-                                Coordonnées.Add(Intersection)
+                                Croisements.Add(Intersection)
                             End If
                         Next
                     Case "Vallevo.ModuleGéométrie+CourbeLT"
@@ -72,7 +72,7 @@ Partial Public Class Planche
                             A.Pt1 = CType(LTTmp.Points(I + 1), ModuleGéométrie.Coordonnées)
                             If P > A.Pt0.X And P < A.Pt1.X Or P > A.Pt1.X And P < A.Pt0.X Then
                                 Intersection.Y = A.Pt0.Y + (P - A.Pt0.X) / (A.Pt1.X - A.Pt0.X) * (A.Pt1.Y - A.Pt0.Y)
-                                Coordonnées.Add(Intersection)
+                                Croisements.Add(Intersection)
                             End If
                         Next
                     Case "Vallevo.ModuleGéométrie+Bézier"
@@ -83,7 +83,7 @@ Partial Public Class Planche
                             A.Pt1 = CType(CourbeTmp.Lieu(I + 1), ModuleGéométrie.Coordonnées)
                             If P > A.Pt0.X And P < A.Pt1.X Or P > A.Pt1.X And P < A.Pt0.X Then
                                 Intersection.Y = A.Pt0.Y + (P - A.Pt0.X) / (A.Pt1.X - A.Pt0.X) * (A.Pt1.Y - A.Pt0.Y)
-                                Coordonnées.Add(Intersection)
+                                Croisements.Add(Intersection)
                             End If
                         Next
 
@@ -94,11 +94,11 @@ Partial Public Class Planche
                 If ModuleGlobal.Contour.Count = 0 Then GoTo FinBalayage
             Next
             ' A strip that crosses nothing adds nothing to the sums.
-            If Coordonnées.Count <> 0 Then
-                Dim Tableau(Coordonnées.Count - 1) As ModuleGéométrie.Coordonnées
+            If Croisements.Count <> 0 Then
+                Dim Tableau(Croisements.Count - 1) As ModuleGéométrie.Coordonnées
 
                 For I As Integer = 0 To UBound(Tableau)
-                    Tableau(I) = CType(Coordonnées(I + 1), ModuleGéométrie.Coordonnées)
+                    Tableau(I) = CType(Croisements(I + 1), ModuleGéométrie.Coordonnées)
                 Next
                 ' Bubble sort on Y, so crossings from different elements end up in their order
                 ' along the strip before pairing.
@@ -111,17 +111,17 @@ Partial Public Class Planche
                         End If
                     Next
                 Next
-                Coordonnées = New Collection
+                Croisements = New Collection
                 For I As Integer = 0 To UBound(Tableau)
-                    Coordonnées.Add(Tableau(I))
+                    Croisements.Add(Tableau(I))
                 Next
                 ' Crossings sorted by Y are taken in pairs (1-2, 3-4, …), each pair being a chord
                 ' inside the outline. A trailing odd crossing has no partner and is ignored.
-                For I As Integer = 1 To Coordonnées.Count Step 2
-                    If I + 1 <= Coordonnées.Count Then
+                For I As Integer = 1 To Croisements.Count Step 2
+                    If I + 1 <= Croisements.Count Then
                         B = New ModuleGéométrie.Droite(0, 1)
-                        B.Pt0 = CType(Coordonnées(I), ModuleGéométrie.Coordonnées)
-                        B.Pt1 = CType(Coordonnées(I + 1), ModuleGéométrie.Coordonnées)
+                        B.Pt0 = CType(Croisements(I), ModuleGéométrie.Coordonnées)
+                        B.Pt1 = CType(Croisements(I + 1), ModuleGéométrie.Coordonnées)
                         Milieu = B.Milieu
                         Lg = B.Longueur
                         ' Every strip has the same width, so chord lengths stand in for strip
